@@ -1,0 +1,57 @@
+Partial Class FrmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ToolStrip1 As System.Windows.Forms.ToolStrip
+    Friend WithEvents NewToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents OpenToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents SaveToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents PrintToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents toolStripSeparator As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents CutToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents CopyToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents PasteToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents toolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents HelpToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents CrlMonitor As CrlMonitor
+    Friend WithEvents CrlComm As CrlComm
+    Friend WithEvents Btn_Cmd_LdMonitor As System.Windows.Forms.Button
+    Friend WithEvents Btn_Cmd_LdParm As System.Windows.Forms.Button
+    Friend WithEvents GroupBox_ValvCmd_Internal As System.Windows.Forms.GroupBox
+    Friend WithEvents Btn_Cmd_LdTrace As System.Windows.Forms.Button
+    Friend WithEvents CltTrace As CltTraceGph
+    Friend WithEvents SaveFileDialog1 As System.Windows.Forms.SaveFileDialog
+    Friend WithEvents OpenFileDialog1 As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents Btn_Cmd_UpAllParm As System.Windows.Forms.Button
+    Friend WithEvents PictureBox_Main As System.Windows.Forms.PictureBox
+    Friend WithEvents Btn_Cmd_EEStoreUsr As System.Windows.Forms.Button
+    Friend WithEvents Btn_Cmd_EEReloadCal As System.Windows.Forms.Button
+    Friend WithEvents Btn_Cmd_EEReloadFact As System.Windows.Forms.Button
+    Friend WithEvents Btn_Cmd_EEReloadUsr As System.Windows.Forms.Button
+    Friend WithEvents Btn_Cmd_EEStoreFact As System.Windows.Forms.Button
+    Friend WithEvents Btn_Cmd_EEStoreCal As System.Windows.Forms.Button
+    Friend WithEvents Btn_Cmd_EEReloadRomCal As System.Windows.Forms.Button
+    Friend WithEvents Btn_Cmd_EEReloadRomCfg As System.Windows.Forms.Button
+    Friend WithEvents Btn_Cmd_FwUpdate As System.Windows.Forms.Button
+    Friend WithEvents Btn_Cmd_DownLoadPar As System.Windows.Forms.Button
+    Friend WithEvents Ckb_CmdCompleteSequence As System.Windows.Forms.CheckBox
+    Friend WithEvents Chk_LoadStructure As System.Windows.Forms.CheckBox
+    Friend WithEvents Lbl_CmdReportErr As System.Windows.Forms.Label
+    Friend WithEvents Txt_CmdReportErr As System.Windows.Forms.TextBox
+    Friend WithEvents CrlDiagnostic_Bar As CrlDiagnostic
+    Friend WithEvents CtrlStatusBar1 As CtrlStatusBar
+    Friend WithEvents PrintParameters As System.Drawing.Printing.PrintDocument
+    Friend WithEvents HelpProvider1 As System.Windows.Forms.HelpProvider
+    Friend WithEvents UserLevToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents Ctlr_Userlevel_Main As Ctlr_Userlevel
+    Friend WithEvents Btn_Cmd_Save As System.Windows.Forms.Button
+    Friend WithEvents Btn_Cmd_LoadFactory As System.Windows.Forms.Button
+    Friend WithEvents Btn_SeletFileProdSave As System.Windows.Forms.Button
+    Friend WithEvents Btn_SeletFileProdLoad As System.Windows.Forms.Button
+    Friend WithEvents FolderBrowserDialog1 As System.Windows.Forms.FolderBrowserDialog
+    Friend WithEvents Btn_Cmd_ProdLoad As System.Windows.Forms.Button
+    Friend WithEvents Btn_Cmd_ProdSave As System.Windows.Forms.Button
+    Friend WithEvents Txb_ProdSave As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox1 As System.Windows.Forms.TextBox
+    Friend WithEvents GroupBox_Prod_Fnt As System.Windows.Forms.GroupBox
+    Friend WithEvents SaveCfgToolStripButton As System.Windows.Forms.ToolStripButton
+End Class

@@ -1,0 +1,50 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class Frm_Fnc_DSx
+    Inherits System.Windows.Forms.Form
+
+    'Das Formular überschreibt den Löschvorgang, um die Komponentenliste zu bereinigen.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Wird vom Windows Form-Designer benötigt.
+    Private components As System.ComponentModel.IContainer
+
+    'Hinweis: Die folgende Prozedur ist für den Windows Form-Designer erforderlich.
+    'Das Bearbeiten ist mit dem Windows Form-Designer möglich.  
+    'Das Bearbeiten mit dem Code-Editor ist nicht möglich.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.Ctl_Fnc_DSx1 = New SolneBex.Ctl_Fnc_DSx()
+        Me.SuspendLayout()
+        '
+        'Ctl_Fnc_DSx1
+        '
+        Me.Ctl_Fnc_DSx1.Location = New System.Drawing.Point(16, 25)
+        Me.Ctl_Fnc_DSx1.Margin = New System.Windows.Forms.Padding(1, 1, 1, 1)
+        Me.Ctl_Fnc_DSx1.Name = "Ctl_Fnc_DSx1"
+        Me.Ctl_Fnc_DSx1.Size = New System.Drawing.Size(690, 458)
+        Me.Ctl_Fnc_DSx1.TabIndex = 0
+        '
+        'Frm_Fnc_DSx
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(809, 505)
+        Me.Controls.Add(Me.Ctl_Fnc_DSx1)
+        Me.Margin = New System.Windows.Forms.Padding(2, 2, 2, 2)
+        Me.Name = "Frm_Fnc_DSx"
+        Me.Text = "Frm_Fnc_DSx"
+        Me.ResumeLayout(False)
+
+    End Sub
+
+    Friend WithEvents Ctl_Fnc_DSx1 As Ctl_Fnc_DSx
+End Class

@@ -1,0 +1,9 @@
+Public Class Frm_Fnc_EDM_J
+
+    'Steuerelementinitialisierung
+    Public Sub Set_Ctrls(ByVal Ref_CtrlComm As Controls.CrlComm, ByVal Ref_CtrlParm As Controls.CrlParam, ByVal Ref_CtrlMonitor As Controls.CrlMonitor, ByVal Ref_CtrlDiagnostic As Controls.CrlDiagnostic)
+        ' Forwards the four controllers unchanged and in order; this form stores none.
+        Me.Ctl_Fnc_EDM_J.Set_Ctrls(Ref_CtrlComm, Ref_CtrlParm, Ref_CtrlMonitor, Ref_CtrlDiagnostic)
+    End Sub
+
+End Class

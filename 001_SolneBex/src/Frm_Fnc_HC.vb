@@ -1,0 +1,11 @@
+''' <summary>
+''' Dialog hosting the HC panel; the form itself keeps no controller references.
+''' </summary>
+Public Class Frm_Fnc_HC
+
+    'Steuerelementinitialisierung
+    Public Sub Set_Ctrls(ByVal Ref_CtrlComm As Controls.CrlComm, ByVal Ref_CtrlParm As Controls.CrlParam, ByVal Ref_CtrlMonitor As Controls.CrlMonitor, ByVal Ref_CtrlDiagnostic As Controls.CrlDiagnostic)
+        Me.Ctl_Fnc_HC1.Set_Ctrls(Ref_CtrlComm, Ref_CtrlParm, Ref_CtrlMonitor, Ref_CtrlDiagnostic)
+    End Sub
+
+End Class

@@ -1,0 +1,7 @@
+Imports System.IO.Ports
+Imports SolneBex.clsConfigClass
+
+Partial Module MainModule
+
+
+End Module

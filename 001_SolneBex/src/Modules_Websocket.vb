@@ -1,0 +1,5 @@
+Imports SolneBex.clsConfigClass
+
+Module Modules_Websocket
+
+End Module
