@@ -18,6 +18,11 @@ namespace IxdeDex
     public static class Extensions
     {
         /// <summary>
+        /// Convert hex string to byte array, see <see cref="Varia.StringToByteArray(string)"/>
+        /// </summary>
+        public static byte[] StringToByteArray(this string hex) => Varia.StringToByteArray(hex);
+
+        /// <summary>
         /// Read byte from buffer and update index value
         /// </summary>
         /// <param name="buffer">Target buffer</param>

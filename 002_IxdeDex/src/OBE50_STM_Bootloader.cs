@@ -7,13 +7,10 @@ using System.Linq;
 using System.Security.AccessControl;
 using System.Threading.Tasks;
 using IxdeDex.Communication.SOLVETROProtocol;
-using IxdeDex.Communication.SOLVETROProtocol.SupportedDevice;
-using IxdeDex.Support;
 using Microsoft.Win32.SafeHandles;
 using Newtonsoft.Json;
 using NLog;
 using NLog.Targets;
-using Extensions = IxdeDex.Support.Extensions;
 
 namespace IxdeDex
 {

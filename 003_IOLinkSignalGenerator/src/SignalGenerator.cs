@@ -121,7 +121,7 @@ namespace IOLink_SignalGenerator
         public void Initialize()
         {
             // The worker loop never exits, so the thread lives until the process ends.
-            Thread t = new Thread(WorkerRoutine);
+            Thread t = new Thread(WorkerRoutine) { IsBackground = true };
             t.Start();
 
             // Output starts as soon as the worker is created; call Pause afterwards to hold it.

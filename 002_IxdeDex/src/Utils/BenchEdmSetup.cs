@@ -217,7 +217,7 @@ namespace IxdeDex.Utils
 
                 // For alpha types the Val comparison replaces the byte comparison made above
                 // instead of being combined with it.
-                if (par.VarType >= en_CfgVarType.FRM_VAR_TP_ALPHA_FIRST && par.VarType <= en_CfgVarType.FRM_VAR_TP_ALPHA_LAST)
+                if (par.VarType >= en_CfgVarType.FRM_VAR_TP_UCHAR && par.VarType <= en_CfgVarType.FRM_VAR_TP_FLOAT)
                     eq = retnPar != null && retnPar.Val == par.Val;
             }
 

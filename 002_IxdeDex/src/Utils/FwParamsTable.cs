@@ -4,7 +4,7 @@
 \date          (28.9.2022)
 
 *//*************************************************************************************/
-using IxdeDex.Communication;
+using SOLVETROProtocol = IxdeDex.Communication.SOLVETROProtocol;
 
 namespace IxdeDex.Utils
 {

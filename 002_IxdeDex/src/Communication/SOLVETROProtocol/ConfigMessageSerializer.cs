@@ -14,7 +14,7 @@ namespace IxdeDex.Communication.SOLVETROProtocol
         /// </summary>
         public int MessageIdEtend { get; set; }
 
-        public int HeaderNameLen { get; set; }
+        public int HeaderNameLen { get; set; } = 20;
 
         public bool ParamQueryAutoIdx { get; set; }
 
@@ -35,7 +35,7 @@ namespace IxdeDex.Communication.SOLVETROProtocol
             // Row replies get the serializer's name length and indexing settings, which the row
             // parse uses.
             if (solvetroMsgType == en_CFG_MsgType.MSG_CFG_PAR_REPLY)
-                return new ParamsTableRowMessage(linMsg.Data) { HeaderNameLen = this.HeaderNameLen, ParamQueryAutoIdx= ParamQueryAutoIdx  };
+                return new ParamsTableRowMessage(linMsg.Data, this.HeaderNameLen, ParamQueryAutoIdx);
 
 
             switch (mId)

@@ -21,9 +21,11 @@ namespace IxdeDex.Communication.SOLVETROProtocol
         /// min, 4-byte max, decimals, length-prefixed format and description, an optional typed
         /// value, and an optional ExConfig.
         /// </summary>
-        public ParamsTableRowMessage(byte[] rawMsg)
+        public ParamsTableRowMessage(byte[] rawMsg, int headerNameLen = 20, bool paramQueryAutoIdx = true)
             : base(rawMsg)
         {
+            HeaderNameLen = headerNameLen;
+            ParamQueryAutoIdx = paramQueryAutoIdx;
             TableRow = new Stc_ParRow();
             int position = 0;
             TableRow.VarType = (en_CfgVarType)Extensions.ReadUInt16(Data, ref position, false);

@@ -419,7 +419,7 @@ namespace IxdeDex.Communication.SOLVETROProtocol
 
         public async Task<ComResult> UpdateAllParRequest()
         {
-            var r = await SendAndReceive(en_CFG_MsgType.MSG_CFG_PAR_UPD_ALL_REQ, en_CFG_MsgType.MSG_CFG_PAR_UPD_ALL_REP, (int)MediumDelay.TotalMilliseconds);
+            var r = await SendAndReceive(en_CFG_MsgType.MSG_CFG_UPD_REQ, en_CFG_MsgType.MSG_CFG_UPD_ACK, (int)MediumDelay.TotalMilliseconds);
 
             // The cooldown is set after the exchange, so the next operation starts no sooner than
             // 100 ms after this one ends.
@@ -440,7 +440,7 @@ namespace IxdeDex.Communication.SOLVETROProtocol
             if (monitorsToSet.Length > 0)
             {
                 var message = new SetMonitorsMessage(monitorsToSet);
-                var res = await SendAndReceive(message, en_CFG_MsgType.MSG_CFG_PAR_MON_SET_REPLY, 500);
+                var res = await SendAndReceive(message, en_CFG_MsgType.MSG_MON_PAR_CFG_REPLY, 500);
                 ret = res;
             }
             return ret;
@@ -529,7 +529,7 @@ namespace IxdeDex.Communication.SOLVETROProtocol
         {
             try
             {
-                var messageToSend = new SOLVETROMessage(en_CFG_MsgType.MSG_CFG_PAR_MON_GET_REQUEST);
+                var messageToSend = new SOLVETROMessage(en_CFG_MsgType.MSG_MON_PAR_GET_REQ);
                 var sendResult = await SendMessageAsync(messageToSend, false);
 
                 if (sendResult.Successful)
@@ -564,49 +564,49 @@ namespace IxdeDex.Communication.SOLVETROProtocol
         /// </summary>
         public async Task<ComResult> SaveUserConfig()
         {
-            return await SendAndReceive(en_CFG_MsgType.MSG_SAVE_USER_CONFIG, 2500);
+            return await SendAndReceive(en_CFG_MsgType.MSG_SAVE_USR_PAR_REQ, 2500);
         }
 
         public async Task<ComResult> SaveCalibration()
         {
-            return await SendAndReceive(en_CFG_MsgType.MSG_SAVE_CALIBRATION, 1000);
+            return await SendAndReceive(en_CFG_MsgType.MSG_SAVE_CALIB_PAR_REQ, 1000);
         }
 
         public async Task<ComResult> SaveFactoryConfig()
         {
-            return await SendAndReceive(en_CFG_MsgType.MSG_SAVE_FACTORY_CONFIG, 2500);
+            return await SendAndReceive(en_CFG_MsgType.MSG_SAVE_FCTY_PAR_REQ, 2500);
         }
 
 
 
         public async Task<ComResult> ReloadUserConfig()
         {
-            return await SendAndReceive(en_CFG_MsgType.MSG_RELOAD_USER_CONFIG, 1000);
+            return await SendAndReceive(en_CFG_MsgType.MSG_REST_USR_PAR_REQ, 1000);
         }
 
         public async Task<ComResult> ReloadFactoryConfig()
         {
-            return await SendAndReceive(en_CFG_MsgType.MSG_RELOAD_FACTORY_CONFIG, 1000);
+            return await SendAndReceive(en_CFG_MsgType.MSG_REST_FCTY_PAR_REQ, 1000);
         }
 
         public async Task<ComResult> ReloadCalibConfig()
         {
-            return await SendAndReceive(en_CFG_MsgType.MSG_RELOAD_CALIB_CONFIG, 1000);
+            return await SendAndReceive(en_CFG_MsgType.MSG_REST_CALIB_PAR_REQ, 1000);
         }
 
         public async Task<ComResult> ReloadROMConfig()
         {
-            return await SendAndReceive(en_CFG_MsgType.MSG_RELOAD_ROM_CONFIG, 1000);
+            return await SendAndReceive(en_CFG_MsgType.MSG_REST_ROM_CFG_PAR_REQ, 1000);
         }
 
         public async Task<ComResult> ReloadROMCalibConfig()
         {
-            return await SendAndReceive(en_CFG_MsgType.MSG_RELOAD_ROM_CALIB_CON, 1000);
+            return await SendAndReceive(en_CFG_MsgType.MSG_REST_ROM_CALIB_PAR_REQ, 1000);
         }
 
         public async Task<ComResult> ReloadFormat()
         {
-            return await SendAndReceive(en_CFG_MsgType.MSG_RELOAD_FORMAT, 1000);
+            return await SendAndReceive(en_CFG_MsgType.MSG_REST_FORMAT_PAR_REQ, 1000);
         }
 
         
@@ -631,12 +631,12 @@ namespace IxdeDex.Communication.SOLVETROProtocol
         //************************************** Boot functions
         public async Task<ComResult> BootloaderStart(Guid lockKey = default(Guid))
         {
-            return await SendAndReceive(en_CFG_MsgType.MSG_BOOT_START_ADDR_READ, 200, lockKey);
+            return await SendAndReceive(en_CFG_MsgType.MSG_BOOT_MODE_CFG_REQ, 200, lockKey);
         }
 
         public async Task<ComResult> ResetBoard(Guid lockKey = default(Guid))
         {
-            return await SendAndReceive(en_CFG_MsgType.MSG_BOOT_RESET, 200, lockKey);
+            return await SendAndReceive(en_CFG_MsgType.MSG_BOARD_RESET_REQ, 200, lockKey);
         }
 
         #region Commands
@@ -728,7 +728,7 @@ namespace IxdeDex.Communication.SOLVETROProtocol
         /// </summary>
         public Task<ComResult<LINFrame>> SendAndReceiveLINMessage(byte[] linBody, TimeSpan timeout) => StartOperation(async () =>
         {
-            var sendResult = await Channel.SendMessageAsync(Address, linBody, timeout);
+            var sendResult = await Channel.SendMessageAsync(Address, linBody, timeout, false);
             if (sendResult.Successful)
             {
                 var res = await Channel.ReceiveOneAsync(timeout);
