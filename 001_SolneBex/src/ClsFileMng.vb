@@ -367,11 +367,11 @@ Public Class ClsFileMng
                             Dim TabID() As IxdeDex.Communication.SOLVETROProtocol.en_CfgTabID = {}
                             Select Case FrmLoadParmMode.Cbx_LoadTypeSet.SelectedIndex
                                 Case 0
-                                    TabID = {IxdeDex.Communication.SOLVETROProtocol.en_CfgTabID.Tab_Prm}
+                                    TabID = {IxdeDex.Communication.SOLVETROProtocol.en_CfgTabID.FRM_TAB_TP_CFG}
                                 Case 1
-                                    TabID = {IxdeDex.Communication.SOLVETROProtocol.en_CfgTabID.Tab_Cal}
+                                    TabID = {IxdeDex.Communication.SOLVETROProtocol.en_CfgTabID.FRM_TAB_TP_CALIB}
                                 Case 2
-                                    TabID = {IxdeDex.Communication.SOLVETROProtocol.en_CfgTabID.Tab_Cal, IxdeDex.Communication.SOLVETROProtocol.en_CfgTabID.Tab_Prm}
+                                    TabID = {IxdeDex.Communication.SOLVETROProtocol.en_CfgTabID.FRM_TAB_TP_CALIB, IxdeDex.Communication.SOLVETROProtocol.en_CfgTabID.FRM_TAB_TP_CFG}
                             End Select
 
                             Dim success = ImportParameters(LocalStoreSet, Recpa, ImportType, TabID, False)
@@ -382,13 +382,13 @@ Public Class ClsFileMng
                         FrmLoadParmMode.Dispose()
 
                     Else
-                        Dim success = ImportParameters(LocalStoreSet, Recpa, eImportType.ByName, {IxdeDex.Communication.SOLVETROProtocol.en_CfgTabID.Tab_Prm}, False)
+                        Dim success = ImportParameters(LocalStoreSet, Recpa, eImportType.ByName, {IxdeDex.Communication.SOLVETROProtocol.en_CfgTabID.FRM_TAB_TP_CFG}, False)
                         Result = IIf(success, eFileResult.OK, eFileResult.FILENOTCOMPATIBLE)
                     End If
                 Else
                     Dim fc = New List(Of IxdeDex.Communication.SOLVETROProtocol.en_CfgTabID)
-                    If Ld_cal Then fc.Add(IxdeDex.Communication.SOLVETROProtocol.en_CfgTabID.Tab_Cal)
-                    If ld_cfg Then fc.Add(IxdeDex.Communication.SOLVETROProtocol.en_CfgTabID.Tab_Prm)
+                    If Ld_cal Then fc.Add(IxdeDex.Communication.SOLVETROProtocol.en_CfgTabID.FRM_TAB_TP_CALIB)
+                    If ld_cfg Then fc.Add(IxdeDex.Communication.SOLVETROProtocol.en_CfgTabID.FRM_TAB_TP_CFG)
 
                     If fc.Count > 0 Then
                         ImportParameters(LocalStoreSet, Recpa, eImportType.ByName, fc.ToArray, True)

@@ -196,6 +196,15 @@ Public Class ClsHwCom
         FORCE_ANREF1 = &H1C
         FORCE_ANREF2 = &H1D
         FORCE_ANREF3 = &H1E
+        ' Names used by the TCP commands
+        Cmd0 = Cref0
+        Cmd1 = Cref1
+        OUT = Outputs
+        [IN] = FORCE_PIN8
+        DO2 = FORCE_PIN9
+        Lvdt0 = FORCE_CH0
+        Mx = FORCE_CH1
+        My = FORCE_CH2
     End Enum
 
     Public Enum en_CMD_DEVICE_DRIVER
@@ -1240,9 +1249,9 @@ Public Class ClsHwCom
 
     Public Sub Cmd_DrvEnable(ByVal Enb As Boolean)
         If Enb Then
-            Cmd_Device(en_CMD_DEVICE.DEVICE_DRIVER, en_CMD_DEVICE_DRIVER.ENABLE, 0, 0, -1)
+            Cmd_Device(en_CMD_DEVICE.DRIVER, en_CMD_DEVICE_DRIVER.ENABLE, 0, 0, -1)
         Else
-            Cmd_Device(en_CMD_DEVICE.DEVICE_DRIVER, en_CMD_DEVICE_DRIVER.DISABLE, 0, 0, -1)
+            Cmd_Device(en_CMD_DEVICE.DRIVER, en_CMD_DEVICE_DRIVER.DISABLE, 0, 0, -1)
         End If
     End Sub
 
@@ -1256,9 +1265,9 @@ Public Class ClsHwCom
             Val_2 = IIf(Ctrl_1, 1, 0) Or IIf(Ctrl_2, 2, 0)
         End If
         If Enb Then
-            Cmd_Device(en_CMD_DEVICE.DEVICE_DRIVER, en_CMD_DEVICE_DRIVER.ENABLE, Val_2, 0, -1)
+            Cmd_Device(en_CMD_DEVICE.DRIVER, en_CMD_DEVICE_DRIVER.ENABLE, Val_2, 0, -1)
         Else
-            Cmd_Device(en_CMD_DEVICE.DEVICE_DRIVER, en_CMD_DEVICE_DRIVER.DISABLE, Val_2, 0, -1)
+            Cmd_Device(en_CMD_DEVICE.DRIVER, en_CMD_DEVICE_DRIVER.DISABLE, Val_2, 0, -1)
         End If
     End Sub
 
@@ -1269,7 +1278,7 @@ Public Class ClsHwCom
             ' caller's thread then blocks for 100 ms plus "time" while forwarding is switched to
             ' monitor and back to UART.
             If sel = 1 Or sel = 12 Then
-                Dim Et As Integer = Cmd_DeviceX(en_CMD_DEVICE.FORCE_CMDREF, 1, sel, val, time, False)
+                Dim Et As Integer = Cmd_DeviceX(en_CMD_DEVICE.FORCE, 1, sel, val, time, False)
                 If TypeOf Me.ComManager.Channel Is LinPc_Manager Then
                     Dim manager = DirectCast(Me.ComManager.Channel, LinPc_Manager)
                     System.Threading.Thread.Sleep(100) 'Aspetta la coda del messaggio Comando 
@@ -1279,19 +1288,19 @@ Public Class ClsHwCom
 
                 End If
             Else
-                Cmd_Device(en_CMD_DEVICE.FORCE_CMDREF, 1, sel, val, time)
+                Cmd_Device(en_CMD_DEVICE.FORCE, 1, sel, val, time)
 
             End If
         Else
-            Cmd_Device(en_CMD_DEVICE.FORCE_CMDREF, 0, sel, val, time)
+            Cmd_Device(en_CMD_DEVICE.FORCE, 0, sel, val, time)
         End If
     End Sub
 
     Public Sub Cmd_ForceJog(ByVal Enb As Boolean, ByVal sel As Integer, ByVal val As Integer, ByVal time As Integer)
         If Enb Then
-            Cmd_Device(en_CMD_DEVICE.FORCE_JOGGING, 1, sel, val, time)
+            Cmd_Device(en_CMD_DEVICE.HANDJOG, 1, sel, val, time)
         Else
-            Cmd_Device(en_CMD_DEVICE.FORCE_JOGGING, 0, sel, val, time)
+            Cmd_Device(en_CMD_DEVICE.HANDJOG, 0, sel, val, time)
         End If
     End Sub
 
@@ -1335,7 +1344,7 @@ Public Class ClsHwCom
         ' ToArray runs both reads in order, factory then user, even if the first fails. Idx is
         ' then numbered across the concatenation, so factory rows come first. If either table is
         ' Nothing, Nothing is returned and ParametersAvailable is left unchanged.
-        Dim tables = {en_CfgTabID.Table_2_Factory, en_CfgTabID.Table_1_User}.Select(Function(tid) Me.ParamsTableSynchronize(tid)).ToArray()
+        Dim tables = {en_CfgTabID.FRM_TAB_TP_CFG, en_CfgTabID.FRM_TAB_TP_CALIB}.Select(Function(tid) Me.ParamsTableSynchronize(tid)).ToArray()
         Dim resultsSuccessful As Boolean = Not tables.Any(Function(t) IsNothing(t))
 
         Dim params As Stc_ParRow() = Nothing
@@ -1424,7 +1433,7 @@ Public Class ClsHwCom
 
         Select Case paramInfo.VarType
 
-            Case en_CfgVarType.stc_Frm_Var_LinTFnc
+            Case en_CfgVarType.FRM_VAR_TP_LINT_FNCT
                 Dim t As stc_Frm_Var_LinTFnc = CType(parVal.Value, stc_Frm_Var_LinTFnc)
                 ' The function-table value is initialized with the row's Format before it is
                 ' stored.
@@ -1496,8 +1505,8 @@ Public Class ClsHwCom
 
         'Request only value and send not formatte ascii name but idx
 
-        If (paa.TabType = en_CfgTabID.Table_1_User) Or
-          (paa.TabType = en_CfgTabID.Table_2_Factory) Then
+        If (paa.TabType = en_CfgTabID.FRM_TAB_TP_CALIB) Or
+          (paa.TabType = en_CfgTabID.FRM_TAB_TP_CFG) Then
             Select Case paa.Name
                 Case "EDMType", "EDM_Type"
                     _FWmode_EDM_Type = paa.Val
@@ -1525,9 +1534,9 @@ Public Class ClsHwCom
                     Select Case paa.TabType
                         ' User table TrackChanges goes to the calibration track, factory table
                         ' TrackChanges to the configuration track.
-                        Case en_CfgTabID.Table_1_User
+                        Case en_CfgTabID.FRM_TAB_TP_CALIB
                             _TrackChanges_Cal.FullString = paa.Val_Var_String
-                        Case en_CfgTabID.Table_2_Factory
+                        Case en_CfgTabID.FRM_TAB_TP_CFG
                             _TrackChanges_Cfg.FullString = paa.Val_Var_String
                     End Select
                 Case "HW_type" 'Hardware part number
@@ -1560,7 +1569,7 @@ Public Class ClsHwCom
         'Monitor defined to up date caontain the Name Index Position  as Key , value for access to the parameter 
         'and LinInfo
         Dim i As Integer = 0
-        Dim tableId As en_CfgTabID = en_CfgTabID.Table_3_Monitor
+        Dim tableId As en_CfgTabID = en_CfgTabID.FRM_TAB_TP_MON
         Dim resultFwTab = Me.ParamsTableSynchronize(tableId)
 
         Dim result As MonitorSubscription()
@@ -1773,7 +1782,7 @@ Public Class ClsHwCom
 
         ' Traces are built from the monitor table (Table_3_Monitor). Returns Nothing when that
         ' table cannot be read.
-        DatTabAvailable = Me.ParamsTableSynchronize(en_CfgTabID.Table_3_Monitor)
+        DatTabAvailable = Me.ParamsTableSynchronize(en_CfgTabID.FRM_TAB_TP_MON)
         If Not IsNothing(DatTabAvailable) Then
             param = DatTabAvailable.Rows
             ReDim Result(param.Length - 1)
@@ -1895,7 +1904,7 @@ Public Class ClsHwCom
                     If singlestTrc.Trace.ID = it.Id.ParamIndex Then
                         ' List(Of T) returns a copy of a structure. The updated copy is put back
                         ' with RemoveAt and Insert so the new samples reach the list.
-                        singlestTrc.TraceSamples = it.Items.Select(Function(el) el.Value).ToArray()
+                        singlestTrc.TraceSamples = it.Items.Select(Function(el) CSng(el.Value)).ToArray()
                         traces.RemoveAt(i)
                         traces.Insert(i, singlestTrc)
                     End If
@@ -1922,11 +1931,11 @@ Public Class ClsHwCom
     Public Function Cmd_EEStore(ByVal typeStore As EnumEEPromStore) As Boolean
         Dim wrRes As ComResult
         Select Case typeStore
-            Case EnumEEPromStore.EEPROM_USER
+            Case EnumEEPromStore.enSTORE_USER
                 wrRes = TaskEx.Run(Of ComResult)(Function() Me.ComManager.SaveUserConfig().Result).Result
-            Case EnumEEPromStore.EEPROM_CALIBRATION
+            Case EnumEEPromStore.enSTORE_CALIB
                 wrRes = TaskEx.Run(Of ComResult)(Function() Me.ComManager.SaveCalibration().Result).Result
-            Case EnumEEPromStore.EEPROM_FACTORY_CFG
+            Case EnumEEPromStore.enSTORE_FACTORY
                 wrRes = TaskEx.Run(Of ComResult)(Function() Me.ComManager.SaveFactoryConfig().Result).Result
             Case Else
                 Throw New InvalidOperationException("Unexpected en_ReLoad typeReload parameter value.")

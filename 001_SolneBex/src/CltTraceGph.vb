@@ -117,13 +117,13 @@ Public Class CltTraceGph
         Cbx_Conversion.Items.Clear()
         If (FrmMain.Instance.Ctlr_Userlevel_Main.UserLevel > 0) Then
             Cbx_Conversion.Items.Add(New clsSelItem(Cbx_Conversion.Items.Count, DataConversion.RAW, "Raw"))
-            Cbx_Conversion.Items.Add(New clsSelItem(Cbx_Conversion.Items.Count, DataConversion.LINEAR, "Scaled"))
-            Cbx_Conversion.Items.Add(New clsSelItem(Cbx_Conversion.Items.Count, DataConversion.PERCENTAGE, "Normalized"))
+            Cbx_Conversion.Items.Add(New clsSelItem(Cbx_Conversion.Items.Count, DataConversion.Scaled, "Scaled"))
+            Cbx_Conversion.Items.Add(New clsSelItem(Cbx_Conversion.Items.Count, DataConversion.Normalized, "Normalized"))
             Cbx_Conversion.Items.Add(New clsSelItem(Cbx_Conversion.Items.Count, DataConversion.ABSOLUTE, "Absolute"))
         Else
             ' Below user level 1 the LINEAR conversion is shown as "Percentage" and RAW is not
             ' offered.
-            Cbx_Conversion.Items.Add(New clsSelItem(Cbx_Conversion.Items.Count, DataConversion.LINEAR, "Percentage"))
+            Cbx_Conversion.Items.Add(New clsSelItem(Cbx_Conversion.Items.Count, DataConversion.Scaled, "Percentage"))
             Cbx_Conversion.Items.Add(New clsSelItem(Cbx_Conversion.Items.Count, DataConversion.ABSOLUTE, "Absolute"))
 
         End If

@@ -173,10 +173,10 @@ Public Class CrlMonitorElm
         Dim vl As String()()
 
         Select Case MonR.Mon.TabType
-            Case IxdeDex.Communication.SOLVETROProtocol.en_CfgTabID.en_CfgTab_Cal_ID : vl = _EDM30_20_Alias_List_Cal
-            Case IxdeDex.Communication.SOLVETROProtocol.en_CfgTabID.en_CfgTab_Cfg_ID : vl = _EDM30_20_Alias_List_Cfg
-            Case IxdeDex.Communication.SOLVETROProtocol.en_CfgTabID.en_CfgTab_Mon_ID : vl = _EDM30_20_Alias_List_Mon
-            Case IxdeDex.Communication.SOLVETROProtocol.en_CfgTabID.en_CfgTab_Trc_ID : vl = _EDM30_20_Alias_List_Trc
+            Case IxdeDex.Communication.SOLVETROProtocol.en_CfgTabID.FRM_TAB_TP_CALIB : vl = _EDM30_20_Alias_List_Cal
+            Case IxdeDex.Communication.SOLVETROProtocol.en_CfgTabID.FRM_TAB_TP_CFG : vl = _EDM30_20_Alias_List_Cfg
+            Case IxdeDex.Communication.SOLVETROProtocol.en_CfgTabID.FRM_TAB_TP_MON : vl = _EDM30_20_Alias_List_Mon
+            Case IxdeDex.Communication.SOLVETROProtocol.en_CfgTabID.FRM_TAB_TP_TRACE : vl = _EDM30_20_Alias_List_Trc
             Case Else
                 vl = Nothing
         End Select
@@ -213,10 +213,10 @@ Public Class CrlMonitorElm
         Dim vl As String()()
 
         Select Case TrcR.Trace.TabType
-            Case IxdeDex.Communication.SOLVETROProtocol.en_CfgTabID.en_CfgTab_Cal_ID : vl = _EDM30_20_Alias_List_Cal
-            Case IxdeDex.Communication.SOLVETROProtocol.en_CfgTabID.en_CfgTab_Cfg_ID : vl = _EDM30_20_Alias_List_Cfg
-            Case IxdeDex.Communication.SOLVETROProtocol.en_CfgTabID.en_CfgTab_Mon_ID : vl = _EDM30_20_Alias_List_Mon
-            Case IxdeDex.Communication.SOLVETROProtocol.en_CfgTabID.en_CfgTab_Trc_ID : vl = _EDM30_20_Alias_List_Trc
+            Case IxdeDex.Communication.SOLVETROProtocol.en_CfgTabID.FRM_TAB_TP_CALIB : vl = _EDM30_20_Alias_List_Cal
+            Case IxdeDex.Communication.SOLVETROProtocol.en_CfgTabID.FRM_TAB_TP_CFG : vl = _EDM30_20_Alias_List_Cfg
+            Case IxdeDex.Communication.SOLVETROProtocol.en_CfgTabID.FRM_TAB_TP_MON : vl = _EDM30_20_Alias_List_Mon
+            Case IxdeDex.Communication.SOLVETROProtocol.en_CfgTabID.FRM_TAB_TP_TRACE : vl = _EDM30_20_Alias_List_Trc
             Case Else
                 vl = Nothing
         End Select
@@ -244,9 +244,9 @@ Public Class CrlMonitorElm
         Dim vl As String()()
 
         Select Case MonR.Mon.TabType
-            Case IxdeDex.Communication.SOLVETROProtocol.en_CfgTabID.en_CfgTab_Cal_ID : vl = _Obes_30_Alias_List_Cal
-            Case IxdeDex.Communication.SOLVETROProtocol.en_CfgTabID.en_CfgTab_Cfg_ID : vl = _Obes_30_Alias_List_Cfg
-            Case IxdeDex.Communication.SOLVETROProtocol.en_CfgTabID.en_CfgTab_Mon_ID, IxdeDex.Communication.SOLVETROProtocol.en_CfgTabID.en_CfgTab_Trc_ID : vl = _Obes_30_Alias_List_Mon
+            Case IxdeDex.Communication.SOLVETROProtocol.en_CfgTabID.FRM_TAB_TP_CALIB : vl = _Obes_30_Alias_List_Cal
+            Case IxdeDex.Communication.SOLVETROProtocol.en_CfgTabID.FRM_TAB_TP_CFG : vl = _Obes_30_Alias_List_Cfg
+            Case IxdeDex.Communication.SOLVETROProtocol.en_CfgTabID.FRM_TAB_TP_MON, IxdeDex.Communication.SOLVETROProtocol.en_CfgTabID.FRM_TAB_TP_TRACE : vl = _Obes_30_Alias_List_Mon
             Case Else
                 vl = Nothing
         End Select
@@ -275,9 +275,9 @@ Public Class CrlMonitorElm
         Dim vl As String()()
 
         Select Case TrcR.Trace.TabType
-            Case IxdeDex.Communication.SOLVETROProtocol.en_CfgTabID.en_CfgTab_Cal_ID : vl = _Obes_30_Alias_List_Cal
-            Case IxdeDex.Communication.SOLVETROProtocol.en_CfgTabID.en_CfgTab_Cfg_ID : vl = _Obes_30_Alias_List_Cfg
-            Case IxdeDex.Communication.SOLVETROProtocol.en_CfgTabID.en_CfgTab_Mon_ID, IxdeDex.Communication.SOLVETROProtocol.en_CfgTabID.en_CfgTab_Trc_ID : vl = _Obes_30_Alias_List_Mon
+            Case IxdeDex.Communication.SOLVETROProtocol.en_CfgTabID.FRM_TAB_TP_CALIB : vl = _Obes_30_Alias_List_Cal
+            Case IxdeDex.Communication.SOLVETROProtocol.en_CfgTabID.FRM_TAB_TP_CFG : vl = _Obes_30_Alias_List_Cfg
+            Case IxdeDex.Communication.SOLVETROProtocol.en_CfgTabID.FRM_TAB_TP_MON, IxdeDex.Communication.SOLVETROProtocol.en_CfgTabID.FRM_TAB_TP_TRACE : vl = _Obes_30_Alias_List_Mon
             Case Else
                 vl = Nothing
         End Select

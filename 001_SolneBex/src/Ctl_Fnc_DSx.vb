@@ -53,8 +53,8 @@ Public Class Ctl_Fnc_DSx
         _IsSignalTypeModAllowed = False
         ' Changing the signal type needs Advanced or higher, or both special rights together. The
         ' other fields need only a level above Basic, or the read-write right on its own.
-        If ((Clt_UIlevel.UserLevel >= Ctlr_Userlevel.en_UserLevel.Advanced) Or (Clt_UIlevel.SpecialRigth_PARM_SHOW_EXT And Clt_UIlevel.SpecialRigth_PARM_RD_WR)) Then _IsSignalTypeModAllowed = True
-        If ((Clt_UIlevel.UserLevel > Ctlr_Userlevel.en_UserLevel.Basic) Or (Clt_UIlevel.SpecialRigth_PARM_RD_WR)) Then
+        If ((Clt_UIlevel.UserLevel >= Ctlr_Userlevel.enUI_Level.PROD) Or (Clt_UIlevel.SpecialRigth_PARM_SHOW_EXT And Clt_UIlevel.SpecialRigth_PARM_RD_WR)) Then _IsSignalTypeModAllowed = True
+        If ((Clt_UIlevel.UserLevel > Ctlr_Userlevel.enUI_Level.USER) Or (Clt_UIlevel.SpecialRigth_PARM_RD_WR)) Then
             _Elm_Signal_Enb = True
             _Elm_Param_Enb = True
         End If
@@ -91,8 +91,8 @@ Public Class Ctl_Fnc_DSx
         Select Case bMxMode
             Case en_BoardMxMode._1S, en_BoardMxMode._1P 'Board like EBCV_SO_AA ; EBCV_PRO_AA
                 PicBox_Sch.Image = ImageStore.GetImage("SCH_BLK_AA")
-                strc_type_a = SOLVETROProtocol.en_Frm_var_type.type0_UInt16
-                strc_type_b = SOLVETROProtocol.en_Frm_var_type.type3_Int32
+                strc_type_a = SOLVETROProtocol.en_Frm_var_type.SEL_TYPE_0_10V
+                strc_type_b = SOLVETROProtocol.en_Frm_var_type.SEL_TYPE_4_20MA
                 CtrlParam_Elm_SignalGain1.Visible = True
                 CtrlParam_Elm_SignalGain1.Title = "SIGNAL_GAIN"
                 CtrlParam_Elm_SignalGain1.Enabled = _Elm_Signal_Enb
@@ -132,8 +132,8 @@ Public Class Ctl_Fnc_DSx
 
             Case en_BoardMxMode._2S, en_BoardMxMode._2P, en_BoardMxMode._DD, en_BoardMxMode._HC 'Board like EBCV_SO_AP ; EBCV_SO_DA ; EBCV_PRO_DA
                 PicBox_Sch.Image = ImageStore.GetImage("SCH_BLK_AA")
-                strc_type_a = SOLVETROProtocol.en_Frm_var_type.type2_Int16
-                strc_type_b = SOLVETROProtocol.en_Frm_var_type.type4_UInt32
+                strc_type_a = SOLVETROProtocol.en_Frm_var_type.SEL_TYPE_10_10V
+                strc_type_b = SOLVETROProtocol.en_Frm_var_type.SEL_TYPE_4_12_20MA
                 CtrlParam_Elm_SignalGain1.Visible = True
                 CtrlParam_Elm_SignalGain1.Title = "SIGNAL_GAIN"
                 CtrlParam_Elm_SignalGain1.Enabled = _Elm_Signal_Enb
@@ -173,8 +173,8 @@ Public Class Ctl_Fnc_DSx
 
             Case en_BoardMxMode.Unknow 'Generic Board Mode Type
                 PicBox_Sch.Image = ImageStore.GetImage("SCH_BLK_AA")
-                strc_type_a = SOLVETROProtocol.en_Frm_var_type.type0_UInt16
-                strc_type_b = SOLVETROProtocol.en_Frm_var_type.type3_Int32
+                strc_type_a = SOLVETROProtocol.en_Frm_var_type.SEL_TYPE_0_10V
+                strc_type_b = SOLVETROProtocol.en_Frm_var_type.SEL_TYPE_4_20MA
                 CtrlParam_Elm_SignalGain1.Visible = True
                 CtrlParam_Elm_SignalGain1.Title = "SIGNAL_GAIN"
                 CtrlParam_Elm_SignalGain1.Enabled = _Elm_Signal_Enb

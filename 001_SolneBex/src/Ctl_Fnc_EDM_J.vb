@@ -249,8 +249,8 @@ Public Class Ctl_Fnc_EDM_J
 
                 Cbx_MxType.Visible = False
 
-                frm_Levl = en_Frm_var_type.frm_uint
-                frm_maxV = en_Frm_var_type.frm_int
+                frm_Levl = en_Frm_var_type.SEL_TYPE_0_10V
+                frm_maxV = en_Frm_var_type.SEL_TYPE_4_20MA
                 CtrlParam_Elm_EOMinfo.Visible = True
                 CtrlParam_Elm_EOMinfo.Title = "OEM_INFO"
                 CtrlParam_Elm_EOMinfo.Enabled = _Elm_MxMode_Enb

@@ -250,7 +250,7 @@ Partial Class Ctl_Fnc_HC
         Me.CrlMonitorElmTrs.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.CrlMonitorElmTrs.FixSelection = False
         Me.CrlMonitorElmTrs.Location = New System.Drawing.Point(134, 18)
-        Me.CrlMonitorElmTrs.MonitorConvertionUnit = IxdeDex.Communication.SOLVETROProtocol.ClsHwCom_Unit.DataConversion.VAL_NONE
+        Me.CrlMonitorElmTrs.MonitorConvertionUnit = IxdeDex.Communication.SOLVETROProtocol.ClsHwCom_Unit.DataConversion.Raw
         Me.CrlMonitorElmTrs.Name = "CrlMonitorElmTrs"
         Me.CrlMonitorElmTrs.Size = New System.Drawing.Size(104, 79)
         Me.CrlMonitorElmTrs.TabIndex = 16
@@ -261,7 +261,7 @@ Partial Class Ctl_Fnc_HC
         Me.CrlMonitorElmRef.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.CrlMonitorElmRef.FixSelection = False
         Me.CrlMonitorElmRef.Location = New System.Drawing.Point(13, 18)
-        Me.CrlMonitorElmRef.MonitorConvertionUnit = IxdeDex.Communication.SOLVETROProtocol.ClsHwCom_Unit.DataConversion.VAL_NONE
+        Me.CrlMonitorElmRef.MonitorConvertionUnit = IxdeDex.Communication.SOLVETROProtocol.ClsHwCom_Unit.DataConversion.Raw
         Me.CrlMonitorElmRef.Name = "CrlMonitorElmRef"
         Me.CrlMonitorElmRef.Size = New System.Drawing.Size(104, 79)
         Me.CrlMonitorElmRef.TabIndex = 15
@@ -272,7 +272,7 @@ Partial Class Ctl_Fnc_HC
         Me.CrlMonitorElmCil.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.CrlMonitorElmCil.FixSelection = False
         Me.CrlMonitorElmCil.Location = New System.Drawing.Point(250, 17)
-        Me.CrlMonitorElmCil.MonitorConvertionUnit = IxdeDex.Communication.SOLVETROProtocol.ClsHwCom_Unit.DataConversion.VAL_NONE
+        Me.CrlMonitorElmCil.MonitorConvertionUnit = IxdeDex.Communication.SOLVETROProtocol.ClsHwCom_Unit.DataConversion.Raw
         Me.CrlMonitorElmCil.Name = "CrlMonitorElmCil"
         Me.CrlMonitorElmCil.Size = New System.Drawing.Size(104, 79)
         Me.CrlMonitorElmCil.TabIndex = 13

@@ -88,9 +88,9 @@ Public Class Ctl_Fnc_HC
                     ' comes last.
                     _CtrlMonitor.ListUpdateMon()                            ' Update List of Monitoring Variable
 
-                    CrlMonitorElmRef.MonitorConvertionUnit = ClsHwCom_Unit.DataConversion.Standard_Eng_Value
-                    CrlMonitorElmTrs.MonitorConvertionUnit = ClsHwCom_Unit.DataConversion.Standard_Eng_Value
-                    CrlMonitorElmCil.MonitorConvertionUnit = ClsHwCom_Unit.DataConversion.Standard_Eng_Value
+                    CrlMonitorElmRef.MonitorConvertionUnit = ClsHwCom_Unit.DataConversion.Scaled
+                    CrlMonitorElmTrs.MonitorConvertionUnit = ClsHwCom_Unit.DataConversion.Scaled
+                    CrlMonitorElmCil.MonitorConvertionUnit = ClsHwCom_Unit.DataConversion.Scaled
 
                     CrlMonitorElmRef.AliasMod = True                         ' Alias Mode Avzilitate                                         
                     CrlMonitorElmRef.FixSelection = True                     ' Seleziona 
@@ -231,7 +231,7 @@ Public Class Ctl_Fnc_HC
                     CtrlParam_Elm_Jog_VelN.Init_param(_CtrlParm, "P.Jog_Cyl_Neg")
 
                     CtrlParam_DiagMode.Init_param(_CtrlParm, "P.DiagnMode", 18) ' sign ActSetup
-                    CtrlParam_Elm_SignalType1.Init_param(_CtrlParm, "P.R1_Scale", CtrlParam_Elm.enStrcScale.SchIncDec, en_Frm_var_type.U32_VT, en_Frm_var_type.FLT_VT) ' sign SignalType
+                    CtrlParam_Elm_SignalType1.Init_param(_CtrlParm, "P.R1_Scale", CtrlParam_Elm.enStrcScale.SchIncDec, en_Frm_var_type.SEL_TYPE_4_12_20MA, en_Frm_var_type.SEL_TYPE_UNDEF) ' sign SignalType
                     CtrlParam_Elm_MonitorMode.Init_param(_CtrlParm, "P.M_HC_Mode", 8)
 
                     CtrlParam_Elm_AdjMax1A.Init_param(_CtrlParm, "P.R1_maxP")

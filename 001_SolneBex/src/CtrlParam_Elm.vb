@@ -117,11 +117,11 @@ Public Class CtrlParam_Elm
                 'K convert is to convert in Volt
                 'Off convert is to add in Volt
                 Select Case _Parm.Val_Var_Scal.InType And &H7F
-                    Case en_Frm_var_type.en_10V, en_Frm_var_type.plus_10V, en_Frm_var_type.En_x5v_x5v, en_Frm_var_type.Puls_10V
+                    Case en_Frm_var_type.SEL_TYPE_0_10V, en_Frm_var_type.SEL_TYPE_10_10V, en_Frm_var_type.SEL_TYPE_0_5_10V, en_Frm_var_type.SEL_TYPE_USER_V
                         _if_K_convert = 1 / 1000.0
                         _if_Off_convert = 0
                         _if_PhisicalType = enStrcSignType.Voltage
-                    Case en_Frm_var_type.en_20mA, en_Frm_var_type.En_x12mA_x12mA, en_Frm_var_type.En_m10mA_p10mA, en_Frm_var_type.Puls_20mA
+                    Case en_Frm_var_type.SEL_TYPE_4_20MA, en_Frm_var_type.SEL_TYPE_4_12_20MA, en_Frm_var_type.SEL_TYPE_10_10MA, en_Frm_var_type.SEL_TYPE_USER_I
                         _if_K_convert = 2 / 1000.0
                         _if_Off_convert = 0
                         _if_PhisicalType = enStrcSignType.Voltage
@@ -132,7 +132,7 @@ Public Class CtrlParam_Elm
                 Cbx_PCombo.Visible = False
                 Cbx_UCombo.Visible = False
                 Select Case _Parm.Val_Var_Scal.InType And &H7F
-                    Case en_Frm_var_type.en_10V
+                    Case en_Frm_var_type.SEL_TYPE_0_10V
                         _Unit = "V"
                         _Dec = 3
                         _Kk = 1
@@ -145,7 +145,7 @@ Public Class CtrlParam_Elm
                         _Prefix = "0+"
                         _if_Off_convert = 0
                         _if_PhisicalType = enStrcSignType.Voltage
-                    Case en_Frm_var_type.En_x5v_x5v
+                    Case en_Frm_var_type.SEL_TYPE_0_5_10V
                         _Unit = "V"
                         _Dec = 3
                         _Kk = 1
@@ -157,7 +157,7 @@ Public Class CtrlParam_Elm
                         _Prefix = "5+-"
                         _if_Off_convert = 5
                         _if_PhisicalType = enStrcSignType.Voltage
-                    Case en_Frm_var_type.plus_10V
+                    Case en_Frm_var_type.SEL_TYPE_10_10V
                         _Unit = "V"
                         _Dec = 3
                         _Kk = 1
@@ -169,7 +169,7 @@ Public Class CtrlParam_Elm
                         _Prefix = "0+-"
                         _if_Off_convert = 0
                         _if_PhisicalType = enStrcSignType.Voltage
-                    Case en_Frm_var_type.Puls_10V
+                    Case en_Frm_var_type.SEL_TYPE_USER_V
                         _Unit = "V"
                         _Dec = 3
                         _Kk = 1
@@ -184,7 +184,7 @@ Public Class CtrlParam_Elm
                         _if_Off_convert = 0
                         _if_PhisicalType = enStrcSignType.Voltage
                         'CURRENT
-                    Case en_Frm_var_type.En_m10mA_p10mA
+                    Case en_Frm_var_type.SEL_TYPE_10_10MA
                         _Unit = "mA"
                         _Dec = 3
                         _Kk = 1
@@ -196,7 +196,7 @@ Public Class CtrlParam_Elm
                         _Prefix = "0+-"
                         _if_Off_convert = 0
                         _if_PhisicalType = enStrcSignType.Current
-                    Case en_Frm_var_type.En_x12mA_x12mA
+                    Case en_Frm_var_type.SEL_TYPE_4_12_20MA
                         _Unit = "mA"
                         _Dec = 3
                         ' Current offsets are stored at half scale. _Kk = 2 turns a stored off of
@@ -210,7 +210,7 @@ Public Class CtrlParam_Elm
                         _Prefix = "12+-"
                         _if_Off_convert = 12
                         _if_PhisicalType = enStrcSignType.Current
-                    Case en_Frm_var_type.en_20mA
+                    Case en_Frm_var_type.SEL_TYPE_4_20MA
                         _Unit = "mA"
                         _Dec = 3
                         _Kk = 2
@@ -223,7 +223,7 @@ Public Class CtrlParam_Elm
                         _Prefix = "4+"
                         _if_Off_convert = 4
                         _if_PhisicalType = enStrcSignType.Current
-                    Case en_Frm_var_type.Puls_20mA
+                    Case en_Frm_var_type.SEL_TYPE_USER_I
                         _Unit = "mA"
                         _Dec = 3
                         _Kk = 2
@@ -277,20 +277,20 @@ Public Class CtrlParam_Elm
                 'Creazione lista selezione modo
                 Cbx_PCombo.Items.Clear()
                 Select Case E0_mode
-                    Case en_Frm_var_type.en_10V
+                    Case en_Frm_var_type.SEL_TYPE_0_10V
                         Cbx_PCombo.Items.Add("E0: 0v..+10v")
-                    Case en_Frm_var_type.En_x5v_x5v
+                    Case en_Frm_var_type.SEL_TYPE_0_5_10V
                         Cbx_PCombo.Items.Add("E0: 0v..+5v..+10v")
-                    Case en_Frm_var_type.plus_10V
+                    Case en_Frm_var_type.SEL_TYPE_10_10V
                         Cbx_PCombo.Items.Add("E0: -10v..0..+10v")
                 End Select
 
                 Select Case E1_mode
-                    Case en_Frm_var_type.en_20mA
+                    Case en_Frm_var_type.SEL_TYPE_4_20MA
                         Cbx_PCombo.Items.Add("E1: 4mA..20mA")
-                    Case en_Frm_var_type.En_x12mA_x12mA
+                    Case en_Frm_var_type.SEL_TYPE_4_12_20MA
                         Cbx_PCombo.Items.Add("E1: 4mA..12mA..20mA")
-                    Case en_Frm_var_type.En_m10mA_p10mA
+                    Case en_Frm_var_type.SEL_TYPE_10_10MA
                         Cbx_PCombo.Items.Add("E1: -10mA..0..+10mA")
                 End Select
 
@@ -300,19 +300,19 @@ Public Class CtrlParam_Elm
                 ' Maps the stored input type to its list position. Any other type leaves
                 ' SelectedIndex unchanged.
                 Select Case _Parm.Val_Var_Scal.InType And &H7F
-                    Case en_Frm_var_type.en_10V, en_Frm_var_type.plus_10V, en_Frm_var_type.En_x5v_x5v
+                    Case en_Frm_var_type.SEL_TYPE_0_10V, en_Frm_var_type.SEL_TYPE_10_10V, en_Frm_var_type.SEL_TYPE_0_5_10V
                         Cbx_PCombo.SelectedIndex = 0
                         _if_UnitTxt = "V"
                         _if_PhisicalType = enStrcSignType.Voltage
-                    Case en_Frm_var_type.Puls_10V
+                    Case en_Frm_var_type.SEL_TYPE_USER_V
                         Cbx_PCombo.SelectedIndex = 2
                         _if_UnitTxt = "V"
                         _if_PhisicalType = enStrcSignType.Voltage
-                    Case en_Frm_var_type.en_20mA, en_Frm_var_type.En_x12mA_x12mA, en_Frm_var_type.En_m10mA_p10mA
+                    Case en_Frm_var_type.SEL_TYPE_4_20MA, en_Frm_var_type.SEL_TYPE_4_12_20MA, en_Frm_var_type.SEL_TYPE_10_10MA
                         Cbx_PCombo.SelectedIndex = 1
                         _if_UnitTxt = "mA"
                         _if_PhisicalType = enStrcSignType.Current
-                    Case en_Frm_var_type.Puls_20mA
+                    Case en_Frm_var_type.SEL_TYPE_USER_I
                         Cbx_PCombo.SelectedIndex = 3
                         _if_UnitTxt = "mA"
                         _if_PhisicalType = enStrcSignType.Current
@@ -336,14 +336,14 @@ Public Class CtrlParam_Elm
                 'Creazione lista selezione modo
                 Cbx_PCombo.Items.Clear()
                 Select Case _Parm.Val_Var_Scal.InType And &H7F
-                    Case en_Frm_var_type.en_10V, en_Frm_var_type.plus_10V, en_Frm_var_type.En_x5v_x5v, en_Frm_var_type.Puls_10V
+                    Case en_Frm_var_type.SEL_TYPE_0_10V, en_Frm_var_type.SEL_TYPE_10_10V, en_Frm_var_type.SEL_TYPE_0_5_10V, en_Frm_var_type.SEL_TYPE_USER_V
                         Cbx_PCombo.Items.Add("0-10V->0-100%")
                         Cbx_PCombo.Items.Add("0-10V->100-0%")
                         ' Bit &H80 set means the reversed "100-0%" entry, index 1.
                         Cbx_PCombo.SelectedIndex = IIf((_Parm.Val_Var_Scal.InType And &H80) = &H80, 1, 0)
                         _if_UnitTxt = "V"
 
-                    Case en_Frm_var_type.en_20mA, en_Frm_var_type.En_x12mA_x12mA, en_Frm_var_type.En_m10mA_p10mA, en_Frm_var_type.Puls_20mA
+                    Case en_Frm_var_type.SEL_TYPE_4_20MA, en_Frm_var_type.SEL_TYPE_4_12_20MA, en_Frm_var_type.SEL_TYPE_10_10MA, en_Frm_var_type.SEL_TYPE_USER_I
                         Cbx_PCombo.Items.Add("4-20mA->0-100%")
                         Cbx_PCombo.Items.Add("4-20mA->100-0%")
                         Cbx_PCombo.SelectedIndex = IIf((_Parm.Val_Var_Scal.InType And &H80) = &H80, 1, 0)
@@ -402,7 +402,7 @@ Public Class CtrlParam_Elm
             Lbl_PnameAlias.Text = _Parm.AddInfo.AliasName
         End If
         Select Case _Parm.VarType
-            Case en_CfgVarType.stc_Frm_Var_Type
+            Case en_CfgVarType.FRM_VAR_TP_SEL_UCHAR
                 Txb_PValue.Visible = False
                 Cbx_PCombo.Visible = False
                 Cbx_UCombo.Visible = True
@@ -436,7 +436,7 @@ Public Class CtrlParam_Elm
                 End Try
 
                 _if_IsNumeric = False
-            Case en_CfgVarType.stc_Frm_Var_VarGain
+            Case en_CfgVarType.FRM_VAR_TP_VAR_GAIN
                 Txb_PValue.Visible = True
                 Lbl_Unit.Visible = False
                 Lbl_Unit.Text = _Parm.Units.Unit()
@@ -454,7 +454,7 @@ Public Class CtrlParam_Elm
                 _Val = _Parm.Val_Var_VarGain.GUpperVal / 10 ^ _Dec
                 Txb_PValue.Text = FormatNumber(_Val, _Dec)
                 _if_IsNumeric = True
-            Case en_CfgVarType.stc_Frm_Var_String
+            Case en_CfgVarType.FRM_VAR_TP_STRING
                 Txb_PValue.Visible = True
                 If _Prefix <> "" Then  'immaginando prefisso
                     Lbl_Prefix.Visible = True
@@ -556,16 +556,16 @@ Public Class CtrlParam_Elm
         End If
         _Prefix = Prefix
         Select Case _Parm.VarType
-            Case en_CfgVarType.stc_Frm_Var_Type
+            Case en_CfgVarType.FRM_VAR_TP_SEL_UCHAR
                 Init_param(CrlPm, pName, &HFFFF)
-            Case en_CfgVarType.stc_Frm_Var_VarGain
+            Case en_CfgVarType.FRM_VAR_TP_VAR_GAIN
                 Init_param(CrlPm, pName, &HFFFF)
             Case Else
 
                 If ModeAbs Then
                     _Parm.Units.SetAbsoluteParm(Sunit, K, 0, dec, min, max)
                 Else
-                    _Parm.Units.Conversion = ClsHwCom_Unit.DataConversion.Primary
+                    _Parm.Units.Conversion = ClsHwCom_Unit.DataConversion.Scaled
                     ' K1 is one raw step. With DecV = 2, K1 = 0.01, and user limits 0..100 with K
                     ' = 0.5 become 0..2 (0.01 * 100 / 0.5).
                     Dim K1 As Single = 1 / 10 ^ _Parm.Units.DecV
@@ -674,7 +674,7 @@ Public Class CtrlParam_Elm
         If modrun Then
             If _Parm_Not_supported Then Exit Sub
             Select Case _Parm.VarType
-                Case en_CfgVarType.stc_Frm_Var_VarGain
+                Case en_CfgVarType.FRM_VAR_TP_VAR_GAIN
                     Try
                         Dim val As Double = Convert.ToDouble(Txb_PValue.Text)
                         ' Rounds to the shown decimals before the range check. Midpoints round to
@@ -691,7 +691,7 @@ Public Class CtrlParam_Elm
                     Catch ex As Exception
                     End Try
                     Txb_PValue.Text = FormatNumber(_Val, _Dec)
-                Case en_CfgVarType.stc_Frm_Var_String
+                Case en_CfgVarType.FRM_VAR_TP_STRING
                     Try
                         _ValS = Txb_PValue.Text
                         _Parm.Val_Var_String = _ValS
@@ -775,9 +775,9 @@ Public Class CtrlParam_Elm
                     Case 2
                         ' Not binds before And, and And before Or, so this equals the bracketed
                         ' form of cases 0 and 1.
-                        _Parm.Val_Var_Scal.InType = _Parm.Val_Var_Scal.InType And Not &H7F Or en_Frm_var_type.Puls_10V
+                        _Parm.Val_Var_Scal.InType = _Parm.Val_Var_Scal.InType And Not &H7F Or en_Frm_var_type.SEL_TYPE_USER_V
                     Case 3
-                        _Parm.Val_Var_Scal.InType = _Parm.Val_Var_Scal.InType And Not &H7F Or en_Frm_var_type.Puls_20mA
+                        _Parm.Val_Var_Scal.InType = _Parm.Val_Var_Scal.InType And Not &H7F Or en_Frm_var_type.SEL_TYPE_USER_I
                 End Select
 
             Else

@@ -26,7 +26,7 @@ Public Class CtrlParam_TpNum : Inherits CtrlParam_Tp
       Me.PlimMin = value.Min
       Me.PlimMax = value.Max
       Me.Punit = value.Format
-      If value.VarType = en_CfgVarType.Tp_float Then
+      If value.VarType = en_CfgVarType.FRM_VAR_TP_FLOAT Then
         Me.PValS(value.Val)
       Else
         Me.PValL(value.Val)

@@ -167,15 +167,15 @@ Partial Public Class FrmMain
                 MsgBox("Cmd_UpdateParAll failed")
             End If
             Select Case e.StoreType
-                Case ClsHwCom.en_Store.enSTORE_BASE, ClsHwCom.en_Store.enSTORE_CONSTR, ClsHwCom.en_Store.enSTORE_CALIB
+                Case ClsHwCom.en_Store.enSTORE_USER, ClsHwCom.en_Store.enSTORE_FACTORY, ClsHwCom.en_Store.enSTORE_CALIB
                     Dim ris As Boolean = True
                     ris = CrlComm.vCom.Cmd_EEStore(e.StoreType)
                     e.Res = CInt(IIf(ris, SendEventArgsClsSrv.enResult.OK, SendEventArgsClsSrv.enResult.NOTOK))
                 Case ClsHwCom.en_Store.enSTORE_ALL
                     Dim r1 As Boolean = True
-                    r1 = r1 And CrlComm.vCom.Cmd_EEStore(ClsHwCom.en_Store.enSTORE_BASE)
+                    r1 = r1 And CrlComm.vCom.Cmd_EEStore(ClsHwCom.en_Store.enSTORE_USER)
                     Thread.Sleep(300)
-                    r1 = r1 And CrlComm.vCom.Cmd_EEStore(ClsHwCom.en_Store.enSTORE_CONSTR)
+                    r1 = r1 And CrlComm.vCom.Cmd_EEStore(ClsHwCom.en_Store.enSTORE_FACTORY)
                     Thread.Sleep(300)
                     r1 = r1 And CrlComm.vCom.Cmd_EEStore(ClsHwCom.en_Store.enSTORE_CALIB)
                     Thread.Sleep(300)

@@ -447,9 +447,9 @@ Partial Public Class FrmMain
 
         ' Stores configuration, calibration and factory data in the board EEPROM before the record
         ' is written to disk.
-        CrlComm.vCom.Cmd_EEStore(IxdeDex.Communication.SOLVETROProtocol.EnumEEPromStore.EE_ROM_CFG)
-        CrlComm.vCom.Cmd_EEStore(IxdeDex.Communication.SOLVETROProtocol.EnumEEPromStore.EE_ROM_CAL)
-        CrlComm.vCom.Cmd_EEStore(IxdeDex.Communication.SOLVETROProtocol.EnumEEPromStore.EE_FACTORY_DATA)
+        CrlComm.vCom.Cmd_EEStore(IxdeDex.Communication.SOLVETROProtocol.EnumEEPromStore.enSTORE_USER)
+        CrlComm.vCom.Cmd_EEStore(IxdeDex.Communication.SOLVETROProtocol.EnumEEPromStore.enSTORE_CALIB)
+        CrlComm.vCom.Cmd_EEStore(IxdeDex.Communication.SOLVETROProtocol.EnumEEPromStore.enSTORE_FACTORY)
 
         ValvTYP = CrlParam_All.ValueParam("Valve_Type")
         ValvSN = CrlParam_All.ValueParam("Valve_S/N")

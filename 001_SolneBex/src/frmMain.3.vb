@@ -618,7 +618,7 @@ Partial Public Class FrmMain
                                            MsgBoxResult.Yes Then
             ' Cleared so the box shows only errors raised by this store.
             Txt_CmdReportErr.Text = ""
-            If CrlComm.vCom.Cmd_EEStore(IxdeDex.Communication.SOLVETROProtocol.EnumEEPromStore.EnEEStore_USER) Then
+            If CrlComm.vCom.Cmd_EEStore(IxdeDex.Communication.SOLVETROProtocol.EnumEEPromStore.enSTORE_USER) Then
                 MsgBox("Parameters correct Saved !")
                 Logs_ParametersChanges.RegDataOpStorage("Saved USR OK")
             Else
@@ -630,7 +630,7 @@ Partial Public Class FrmMain
 
     Private Sub Btn_Cmd_EEStoreFact_Click(sender As System.Object, e As System.EventArgs) Handles Btn_Cmd_EEStoreFact.Click
         Txt_CmdReportErr.Text = ""
-        If CrlComm.vCom.Cmd_EEStore(IxdeDex.Communication.SOLVETROProtocol.EnumEEPromStore.EnEEStore_FACTORY) Then
+        If CrlComm.vCom.Cmd_EEStore(IxdeDex.Communication.SOLVETROProtocol.EnumEEPromStore.enSTORE_FACTORY) Then
             MsgBox("Parameters correct Saved !")
             Logs_ParametersChanges.RegDataOpStorage("Saved Factory OK")
         Else
@@ -642,7 +642,7 @@ Partial Public Class FrmMain
 
     Private Sub Btn_Cmd_EEStoreCal_Click(sender As System.Object, e As System.EventArgs) Handles Btn_Cmd_EEStoreCal.Click
         Txt_CmdReportErr.Text = ""
-        If CrlComm.vCom.Cmd_EEStore(IxdeDex.Communication.SOLVETROProtocol.EnumEEPromStore.EnEEStore_CALIBRATION) Then
+        If CrlComm.vCom.Cmd_EEStore(IxdeDex.Communication.SOLVETROProtocol.EnumEEPromStore.enSTORE_CALIB) Then
             MsgBox("Parameters correct Saved !")
             Logs_ParametersChanges.RegDataOpStorage("Saved Calibration OK")
         Else

@@ -166,20 +166,20 @@ Public Structure Stc_ParRow
 
             ' Only the value block that matches VarType is carried over; the other blocks stay at
             ' their defaults in the new row. Any type not listed here copies Val instead.
-            If (.VarType = Communication.SOLVETROProtocol.en_CfgVarType.ptLinTFnc) Then
+            If (.VarType = Communication.SOLVETROProtocol.en_CfgVarType.FRM_VAR_TP_LINT_FNCT) Then
                 .Val_Var_LinTFnc = Me.Val_Var_LinTFnc
-            ElseIf (.VarType = Communication.SOLVETROProtocol.en_CfgVarType.ptFnc) Then
+            ElseIf (.VarType = Communication.SOLVETROProtocol.en_CfgVarType.FRM_VAR_TP_LIN_FNCT) Then
                 .Val_Var_LinFnc = Me.Val_Var_LinFnc
-            ElseIf (.VarType = Communication.SOLVETROProtocol.en_CfgVarType.ptScalare) Then
+            ElseIf (.VarType = Communication.SOLVETROProtocol.en_CfgVarType.FRM_VAR_TP_SCALE) Then
                 ' This explicit CType uses the widening operator declared on stc_Frm_Var_Scal
                 ' below.
                 .Val_Var_Scal = CType(Me.Val_Var_Scal,
                                       Communication.SOLVETROProtocol.stc_Frm_Var_Scal)
-            ElseIf (.VarType = Communication.SOLVETROProtocol.en_CfgVarType.ptVarGain) Then
+            ElseIf (.VarType = Communication.SOLVETROProtocol.en_CfgVarType.FRM_VAR_TP_VAR_GAIN) Then
                 .Val_Var_VarGain = Me.Val_Var_VarGain
-            ElseIf (.VarType = Communication.SOLVETROProtocol.en_CfgVarType.ptVarGainN) Then
+            ElseIf (.VarType = Communication.SOLVETROProtocol.en_CfgVarType.FRM_VAR_TP_VAR_GAINN) Then
                 .Val_Var_VarGainN = Me.Val_Var_VarGainN
-            ElseIf (.VarType = Communication.SOLVETROProtocol.en_CfgVarType.ptString) Then
+            ElseIf (.VarType = Communication.SOLVETROProtocol.en_CfgVarType.FRM_VAR_TP_STRING) Then
                 .Val_Var_String = Me.Val_Var_String
             Else
                 .Val = Me.Val
