@@ -4,7 +4,7 @@
 Public Class Frm_Fnc_HC
 
     'Steuerelementinitialisierung
-    Public Sub Set_Ctrls(ByVal Ref_CtrlComm As Controls.CrlComm, ByVal Ref_CtrlParm As Controls.CrlParam, ByVal Ref_CtrlMonitor As Controls.CrlMonitor, ByVal Ref_CtrlDiagnostic As Controls.CrlDiagnostic)
+    Public Sub Set_Ctrls(ByVal Ref_CtrlComm As CrlComm, ByVal Ref_CtrlParm As CrlParam, ByVal Ref_CtrlMonitor As CrlMonitor, ByVal Ref_CtrlDiagnostic As CrlDiagnostic)
         Me.Ctl_Fnc_HC1.Set_Ctrls(Ref_CtrlComm, Ref_CtrlParm, Ref_CtrlMonitor, Ref_CtrlDiagnostic)
     End Sub
 
