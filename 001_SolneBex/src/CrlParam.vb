@@ -60,8 +60,9 @@ Public Class CrlParam
 
     Public Sub ListClear()
         ReDim _ParRow(-1)
-        Ctrl_TP = Nothing
+        ' Clearing the rows can still select one of them, so the editor goes after.
         DGW_Param.Rows.Clear()
+        Ctrl_TP = Nothing
     End Sub
 
     ''' <summary>
