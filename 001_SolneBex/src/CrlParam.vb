@@ -253,7 +253,8 @@ Public Class CrlParam
                     ok = SetRaw(row, idx)
                 Case Else
                     Dim val As Double
-                    If Double.TryParse(txt, val) Then
+                    ' ConvertedValue is written with a dot whatever the culture, so it is read back so.
+                    If Double.TryParse(txt, Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture, val) Then
                         ' FLOAT is shown unscaled.
                         Dim dec As Integer = If(row.VarType = en_CfgVarType.FRM_VAR_TP_FLOAT, 0, row.Dec)
                         ok = SetRaw(row, CLng(Math.Round(val * 10 ^ dec, MidpointRounding.ToEven)))
