@@ -173,7 +173,6 @@ Public Class CtrlParam_TpLinFnct
         ' Undoes the AddControl calls made in Load.
         FrmMain.Instance.CrlMonitor.RemoveControl(Me.CrlMonitorElm_X)
         FrmMain.Instance.CrlMonitor.RemoveControl(Me.CrlMonitorElm_Y)
-        MyBase.Dispose()
     End Sub
 
 
