@@ -35,7 +35,7 @@ Public Class PdfPrint
         Dim item As String_PrintItem
         ' ID
         item = New String_PrintItem(0, d.ID_str & " - " & d.Name)
-        item.Font = New XFont("Courier New", 8, XFontStyle.Bold)
+        item.Font = New XFont("Courier New", 8, XFontStyleEx.Bold)
         item.X = 0
         item.Y = 0
         item.Width = 60
@@ -44,7 +44,7 @@ Public Class PdfPrint
 
         ' Description
         item = New String_PrintItem(1, CStr(IIf(d.Descr Is Nothing, "", d.Descr)))
-        item.Font = New XFont("Courier New", 8, XFontStyle.Regular)
+        item.Font = New XFont("Courier New", 8, XFontStyleEx.Regular)
         item.X = 60
         item.Y = 0
         item.Width = 70
@@ -54,7 +54,7 @@ Public Class PdfPrint
         ' Value(s)
         Dim val As String = SolneBex.ParRowToStringConverter.GetSimplifiedValue(d)
         item = New String_PrintItem(2, val)
-        item.Font = New XFont("Courier New", 8, XFontStyle.Regular)
+        item.Font = New XFont("Courier New", 8, XFontStyleEx.Regular)
         ' The value stays inline only when it begins with "Value = " and fits its 50 mm column;
         ' anything else goes to the lines below.
         If val.StartsWith("Value = ") And px2mm(xGraph.MeasureString(val, item.Font).Width) <= 50 Then
@@ -141,7 +141,7 @@ Public Class PdfPrint
 
         ' General Identification Title
         item = New String_PrintItem(1, "Identification")
-        item.Font = New XFont("Courier New", headerSize, XFontStyle.Bold)
+        item.Font = New XFont("Courier New", headerSize, XFontStyleEx.Bold)
         item.X = 0
         item.Y = 0
         item.Width = 90
@@ -151,7 +151,7 @@ Public Class PdfPrint
 
         ' -External Reference Section-
         item = New String_PrintItem(2, "ID = " & d.ID.ToString & " - ID String = " & d.ID_str)
-        item.Font = New XFont("Courier New", headerSize, XFontStyle.Regular)
+        item.Font = New XFont("Courier New", headerSize, XFontStyleEx.Regular)
         item.X = 5
         item.Y = row.Height
         item.Width = 90
@@ -160,7 +160,7 @@ Public Class PdfPrint
 
         ' -Parameter Name-
         item = New String_PrintItem(3, "Nome = " & d.Name)
-        item.Font = New XFont("Courier New", headerSize, XFontStyle.Regular)
+        item.Font = New XFont("Courier New", headerSize, XFontStyleEx.Regular)
         item.X = 90
         ' Same Y as the ID text, because row.Height was not advanced after it; right alignment
         ' makes the name end at 180 mm.
@@ -177,7 +177,7 @@ Public Class PdfPrint
 
         ' General Data Title
         item = New String_PrintItem(4, "General Data")
-        item.Font = New XFont("Courier New", headerSize, XFontStyle.Bold)
+        item.Font = New XFont("Courier New", headerSize, XFontStyleEx.Bold)
         item.X = 0
         item.Y = row.Height
         item.Width = 90
@@ -187,7 +187,7 @@ Public Class PdfPrint
 
         ' -Min int , -Max int , -Dec int-
         item = New String_PrintItem(5, "Min = " & d.Min.ToString & " - Max = " & d.Max.ToString & " - Decimal places = " & d.Dec.ToString)
-        item.Font = New XFont("Courier New", bodySize, XFontStyle.Regular)
+        item.Font = New XFont("Courier New", bodySize, XFontStyleEx.Regular)
         item.X = 5
         item.Y = row.Height
         item.Width = 90
@@ -197,7 +197,7 @@ Public Class PdfPrint
 
         ' -Parameter Description-
         item = New String_PrintItem(6, "Description = " & d.Descr)
-        item.Font = New XFont("Courier New", bodySize, XFontStyle.Regular)
+        item.Font = New XFont("Courier New", bodySize, XFontStyleEx.Regular)
         item.X = 5
         item.Y = row.Height
         item.Width = 90
@@ -207,7 +207,7 @@ Public Class PdfPrint
 
         ' -Formato(Tipo/Dimensione/n°array) Tabtype(1=Ok, 0=non presente)- -Permissions attrib-
         item = New String_PrintItem(7, "Format <" & d.Format & "> TabType = " & d.TabType.ToString & " - Attrib <" & d.Atrib.ToString & ">")
-        item.Font = New XFont("Courier New", bodySize, XFontStyle.Regular)
+        item.Font = New XFont("Courier New", bodySize, XFontStyleEx.Regular)
         item.X = 5
         item.Y = row.Height
         item.Width = 90
@@ -232,7 +232,7 @@ Public Class PdfPrint
         For Each str As String In splitStr
             If Not String.IsNullOrEmpty(str.Trim()) Then
                 item = New String_PrintItem(StartItemsID, str.Trim)
-                item.Font = New XFont("Courier New", bodySize, XFontStyle.Regular)
+                item.Font = New XFont("Courier New", bodySize, XFontStyleEx.Regular)
                 item.X = 5
                 item.Y = row.Height
                 item.Width = 160
@@ -245,7 +245,7 @@ Public Class PdfPrint
 
         ' End Dividing Line
         row.Height += 2
-        Dim line As New Line_PrintItem(1, New Pen(Color.Gray, 0.5), 0, 0, 180, 0)
+        Dim line As New Line_PrintItem(1, New XPen(XColors.Gray, 0.5), 0, 0, 180, 0)
         row.Items.Add(line)
 
         Return row
@@ -322,7 +322,7 @@ Public Class PdfPrint
                     stringFormat.Alignment = XStringAlignment.Center
                     stringFormat.LineAlignment = XLineAlignment.Center
                     Dim txtSize As XSize = xGraph.MeasureString(title(ind), f, stringFormat)
-                    xGraph.DrawString(title(ind), f, XBrushes.Black, New Rectangle(marginLeft, row_Y, bodyWidth, txtSize.Height), stringFormat)
+                    xGraph.DrawString(title(ind), f, XBrushes.Black, New XRect(marginLeft, row_Y, bodyWidth, txtSize.Height), stringFormat)
                     row_Y += txtSize.Height + 1
                 Next
                 row_Y += mm2px(10)
@@ -335,12 +335,12 @@ Public Class PdfPrint
                 If Not String.IsNullOrEmpty(HeaderText) Then
                     ' Header and top date sit in the 20 mm top margin strip starting 7.5 mm from
                     ' the left edge; the date is right-aligned to end at 202.5 mm.
-                    xGraph.DrawString(HeaderText, New XFont(settings.HeaderFooterFontInfo.FontFamily, settings.HeaderFooterFontInfo.FontSize, settings.HeaderFooterFontInfo.FontStyle), New SolidBrush(Color.Black), New RectangleF(mm2px(7.5), 0, mm2px(105), mm2px(20)), New XStringFormat() With {.Alignment = XStringAlignment.Near, .LineAlignment = XLineAlignment.Center})
+                    xGraph.DrawString(HeaderText, New XFont(settings.HeaderFooterFontInfo.FontFamily, settings.HeaderFooterFontInfo.FontSize, settings.HeaderFooterFontInfo.FontStyle), XBrushes.Black, New XRect(mm2px(7.5), 0, mm2px(105), mm2px(20)), New XStringFormat() With {.Alignment = XStringAlignment.Near, .LineAlignment = XLineAlignment.Center})
                 End If
 
                 ' Date - Top Right
                 If mnDateTime = PdfDateTime.DateTopRight Or mnDateTime = PdfDateTime.DateTimeTopRight Then
-                    xGraph.DrawString(IIf(mnDateTime = PdfDateTime.DateTopRight, DateTime.Now.Date.ToString, DateTime.Now.ToString), New XFont(settings.HeaderFooterFontInfo.FontFamily, settings.HeaderFooterFontInfo.FontSize, settings.HeaderFooterFontInfo.FontStyle), New SolidBrush(Color.Black), New RectangleF(mm2px(7.5), 0, mm2px(195), mm2px(20)), New XStringFormat() With {.Alignment = XStringAlignment.Far, .LineAlignment = XLineAlignment.Center})
+                    xGraph.DrawString(IIf(mnDateTime = PdfDateTime.DateTopRight, DateTime.Now.Date.ToString, DateTime.Now.ToString), New XFont(settings.HeaderFooterFontInfo.FontFamily, settings.HeaderFooterFontInfo.FontSize, settings.HeaderFooterFontInfo.FontStyle), XBrushes.Black, New XRect(mm2px(7.5), 0, mm2px(195), mm2px(20)), New XStringFormat() With {.Alignment = XStringAlignment.Far, .LineAlignment = XLineAlignment.Center})
                 End If
             End If
 
@@ -358,7 +358,7 @@ Public Class PdfPrint
                         Case "String"
                             Dim it As String_PrintItem = item
                             Dim space As Double = IIf(it.StringFormat.LineAlignment = XLineAlignment.BaseLine, 0, mm2px(it.Height))
-                            xGraph.DrawString(it.Value, it.Font, New SolidBrush(Color.Black), New XRect(marginLeft + mm2px(it.X), row_Y + mm2px(it.Y), mm2px(it.Width), mm2px(it.Height)), it.StringFormat)
+                            xGraph.DrawString(it.Value, it.Font, XBrushes.Black, New XRect(marginLeft + mm2px(it.X), row_Y + mm2px(it.Y), mm2px(it.Width), mm2px(it.Height)), it.StringFormat)
                         Case "Line"
                             Dim line As Line_PrintItem = item
                             xGraph.DrawLine(line.Pen, marginLeft + mm2px(line.Point1.X), row_Y + mm2px(line.Point1.Y), marginLeft + mm2px(line.Point2.X), row_Y + mm2px(line.Point2.Y))
@@ -366,10 +366,10 @@ Public Class PdfPrint
                             Dim abg As AlternateBackground_PrintItem = item
                             ' Fills the full body width and the whole row height, whatever the
                             ' item positions.
-                            xGraph.DrawRectangle(New SolidBrush(abg.GetColor(rowID)), New Rectangle(marginLeft, row_Y, bodyWidth, mm2px(DocBodyPrint.Item(rowID).Height)))
+                            xGraph.DrawRectangle(New XSolidBrush(abg.GetColor(rowID)), New XRect(marginLeft, row_Y, bodyWidth, mm2px(DocBodyPrint.Item(rowID).Height)))
                         Case "Background"
                             Dim bg As Background_PrintItem = item
-                            xGraph.DrawRectangle(New SolidBrush(bg.Color), New Rectangle(marginLeft + mm2px(bg.Rectangle.X), row_Y + mm2px(bg.Rectangle.Y), mm2px(bg.Rectangle.Width), mm2px(bg.Rectangle.Height)))
+                            xGraph.DrawRectangle(New XSolidBrush(bg.Color), New XRect(marginLeft + mm2px(bg.Rectangle.X), row_Y + mm2px(bg.Rectangle.Y), mm2px(bg.Rectangle.Width), mm2px(bg.Rectangle.Height)))
                     End Select
                 Next
                 row_Y += mm2px(DocBodyPrint.Item(rowID).Height)
@@ -380,7 +380,7 @@ Public Class PdfPrint
             If advancePage Or rowID = DocBodyPrint.Count - 1 Then
                 ' Date - Bottom Left
                 If mnDateTime = PdfDateTime.DateBottomLeft Or mnDateTime = PdfDateTime.DateTimeBottomLeft Then
-                    xGraph.DrawString(IIf(mnDateTime = PdfDateTime.DateBottomLeft, DateTime.Now.Date.ToString, DateTime.Now.ToString), New XFont(settings.HeaderFooterFontInfo.FontFamily, settings.HeaderFooterFontInfo.FontSize, settings.HeaderFooterFontInfo.FontStyle), New SolidBrush(Color.Black), New RectangleF(mm2px(7.5), marginBottom, mm2px(100), mm2px(15)), New XStringFormat() With {.Alignment = XStringAlignment.Near, .LineAlignment = XLineAlignment.Center})
+                    xGraph.DrawString(IIf(mnDateTime = PdfDateTime.DateBottomLeft, DateTime.Now.Date.ToString, DateTime.Now.ToString), New XFont(settings.HeaderFooterFontInfo.FontFamily, settings.HeaderFooterFontInfo.FontSize, settings.HeaderFooterFontInfo.FontStyle), XBrushes.Black, New XRect(mm2px(7.5), marginBottom, mm2px(100), mm2px(15)), New XStringFormat() With {.Alignment = XStringAlignment.Near, .LineAlignment = XLineAlignment.Center})
                 End If
 
                 ' Page 
@@ -388,7 +388,7 @@ Public Class PdfPrint
                     ' OnlyPageNumber prints just the number and ShortNotation prefixes "Page ".
                     ' Both are right-aligned in the 15 mm strip under the bottom margin, ending at
                     ' 202.5 mm.
-                    xGraph.DrawString(IIf(mnPageNumber = PdfPageNumber.OnlyPageNumber, "", "Page ") + page.ToString, New XFont(settings.HeaderFooterFontInfo.FontFamily, settings.HeaderFooterFontInfo.FontSize, settings.HeaderFooterFontInfo.FontStyle), New SolidBrush(Color.Black), New RectangleF(marginLeft, marginBottom, bodyWidth + mm2px(7.5), mm2px(15)), New XStringFormat() With {.Alignment = XStringAlignment.Far, .LineAlignment = XLineAlignment.Center})
+                    xGraph.DrawString(IIf(mnPageNumber = PdfPageNumber.OnlyPageNumber, "", "Page ") + page.ToString, New XFont(settings.HeaderFooterFontInfo.FontFamily, settings.HeaderFooterFontInfo.FontSize, settings.HeaderFooterFontInfo.FontStyle), XBrushes.Black, New XRect(marginLeft, marginBottom, bodyWidth + mm2px(7.5), mm2px(15)), New XStringFormat() With {.Alignment = XStringAlignment.Far, .LineAlignment = XLineAlignment.Center})
                 End If
                 xGraph.Dispose()
 
@@ -406,7 +406,7 @@ Public Class PdfPrint
             Dim pageNumber = 1
             For Each docPage As PdfPage In pdfDoc.Pages
                 xGraph = XGraphics.FromPdfPage(docPage)
-                xGraph.DrawString("Page " & pageNumber.ToString & " of " & pdfDoc.Pages.Count.ToString, New XFont(settings.HeaderFooterFontInfo.FontFamily, settings.HeaderFooterFontInfo.FontSize, settings.HeaderFooterFontInfo.FontStyle), New SolidBrush(Color.Black), New RectangleF(marginLeft, marginBottom, bodyWidth + mm2px(7.5), mm2px(15)), New XStringFormat() With {.Alignment = XStringAlignment.Far, .LineAlignment = XLineAlignment.Center})
+                xGraph.DrawString("Page " & pageNumber.ToString & " of " & pdfDoc.Pages.Count.ToString, New XFont(settings.HeaderFooterFontInfo.FontFamily, settings.HeaderFooterFontInfo.FontSize, settings.HeaderFooterFontInfo.FontStyle), XBrushes.Black, New XRect(marginLeft, marginBottom, bodyWidth + mm2px(7.5), mm2px(15)), New XStringFormat() With {.Alignment = XStringAlignment.Far, .LineAlignment = XLineAlignment.Center})
                 pageNumber += 1
             Next
         End If

@@ -1,0 +1,52 @@
+Imports IxdeDex.Communication.SOLVETROProtocol.ClsHwCom_Unit
+
+''' <summary>
+''' Program settings kept in data\App[Rtm][_n].xmt through BinaryFormatter: the field names and
+''' types below are the stored layout. Mon is created here because LoadConfig writes Mon.ISet when
+''' the file cannot be read.
+''' </summary>
+<Serializable()>
+Public Class ClsStoreApp
+    Public Com As ClsStoreApp_Com
+    Public Prm As ClsStoreApp_Prm
+    Public Mon As ClsStoreApp_Mon
+    Public Trc As ClsStoreApp_Trc
+    Public LinearizationFormConfig As List(Of TpLinTFnct_Config)
+    Public LastFullCfgName As String = ""
+    Public LastFullHexName As String = ""
+    Public LastFullParCalName As String = ""
+    Public LastFullParCfgName As String = ""
+
+    Public Sub New()
+        Mon = New ClsStoreApp_Mon
+    End Sub
+End Class
+
+''' <summary>
+''' CrlMonitor settings: the monitor selected in each of the five elements (-1 = none), the
+''' DataConversion value and the cyclic reading.
+''' </summary>
+<Serializable()>
+Public Class ClsStoreApp_Mon
+    Public ISet() As Integer = {-1, -1, -1, -1, -1}
+    Public Cbx_Conversion As Integer = DataConversion.Absolute
+    Public Ckb_Cyclic As Boolean
+End Class
+
+''' <summary>
+''' CltTraceGph settings: the monitor of each of the four traces (-1 = none), samples, period in
+''' ms, DataConversion value, switches and the graph limits (NaN = automatic). The defaults are
+''' the designer's.
+''' </summary>
+<Serializable()>
+Public Class ClsStoreApp_Trc
+    Public ISet() As Integer = {-1, -1, -1, -1}
+    Public Txb_Nsamp As Integer = 32
+    Public Txb_Time As Integer = 300
+    Public Cbx_Conversion As Integer = DataConversion.Absolute
+    Public Ckb_Cyclic As Boolean
+    Public Ckb_ReadBuffered As Boolean
+    Public Ckb_Autoscale As Integer = CInt(True)
+    Public Gph_Max As Double = Double.NaN
+    Public Gph_Min As Double = Double.NaN
+End Class
