@@ -54,8 +54,7 @@ Public Class ClsStoreSetParameter
 End Class
 
 ''' <summary>
-''' Placeholder of the XML set (rows of ClsHwCom.Stc_ParRowStoreXml); no XML file is written or
-''' read.
+''' ClsFileMng keeps one in LocalStoreSetXml; nothing reads or writes it.
 ''' </summary>
 Public Class ClsStoreSetXml
 End Class
