@@ -86,10 +86,10 @@ Public Class CtrlParam_TpLinTFnct
 
     ''' <summary>
     ''' Finds this parameter's settings in the app config, or adds them, and applies them. The
-    ''' config asks for them back through UpdateRequest before the app config is saved.
+    ''' config asks for them back through UpdateRequest before the app config is saved. Linked once.
     ''' </summary>
     Private Sub LinkConfig()
-        If Me._par Is Nothing Then Return
+        If Me._par Is Nothing Or Me._Config IsNot Nothing Then Return
         Dim list As List(Of TpLinTFnct_Config) = FrmMain.Instance.FileMan.LocalStoreApp.LinearizationFormConfig
         Me._Config = list.Find(Function(c) c.ParName = Me._par.Name)
         If Me._Config Is Nothing Then
