@@ -2,8 +2,8 @@ Imports IxdeDex.Communication.SOLVETROProtocol.ClsHwCom_Unit
 
 ''' <summary>
 ''' Program settings kept in data\App[Rtm][_n].xmt through BinaryFormatter: the field names and
-''' types below are the stored layout. Mon is created here because LoadConfig writes Mon.ISet when
-''' the file cannot be read.
+''' types below are the stored layout. All parts are created here, because LoadConfig leaves them
+''' as they are when the file cannot be opened or read.
 ''' </summary>
 <Serializable()>
 Public Class ClsStoreApp
@@ -18,7 +18,11 @@ Public Class ClsStoreApp
     Public LastFullParCfgName As String = ""
 
     Public Sub New()
+        Com = New ClsStoreApp_Com
+        Prm = New ClsStoreApp_Prm
         Mon = New ClsStoreApp_Mon
+        Trc = New ClsStoreApp_Trc
+        LinearizationFormConfig = New List(Of TpLinTFnct_Config)
     End Sub
 End Class
 
