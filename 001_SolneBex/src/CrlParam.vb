@@ -302,7 +302,6 @@ Public Class CrlParam
                     ed = tp
                 Case en_CfgVarType.FRM_VAR_TP_LINT_FNCT
                     Dim tp As New CtrlParam_TpLinTFnct
-                    tp.SetCommunicator(vCom)
                     AddHandler tp.ValChange, AddressOf Editor_ValChange
                     AddHandler tp.ParamSend, AddressOf Editor_ValChange
                     AddHandler tp.ForceRef, AddressOf Editor_ForceRef
