@@ -16,6 +16,10 @@ Namespace Global.IOLinkSignalGen
         Private Shared Generator As SignalGenerator
         Private Shared GeneratorStarted As Boolean = False
         Private Shared LogForm As Form_IOLSignalGen
+        ''' <summary>
+        ''' True while the controls are filled, so that filling them changes nothing on the generator.
+        ''' </summary>
+        Private Loading As Boolean = True
 
         ''' <summary>
         ''' The generator talks to the IO-Link master, not to the board on Ref_vCom.
@@ -24,46 +28,57 @@ Namespace Global.IOLinkSignalGen
             ' Chiamata richiesta da Progettazione.
             InitializeComponent()
 
+            LogForm = Me
             If IsNothing(Generator) Then
-                Generator = New SignalGenerator()
-                Generator.Frequency = 1.0
-                Generator.Maximum = 1.0
+                ' Routed first, so the master's info lines of the generator's creation show too.
                 Dim cfg As Config.LoggingConfiguration = If(LogManager.Configuration, New Config.LoggingConfiguration())
                 cfg.AddRule(LogLevel.Info, LogLevel.Fatal, New IxdeDex.NLogCallbackTarget(New Action(Of String)(AddressOf LogLine)) With {.Name = "IOLSignalGen"}, "IOLink_SignalGenerator.*")
                 LogManager.Configuration = cfg
+                Generator = New SignalGenerator()
+                Generator.Frequency = 1.0
+                Generator.Maximum = 1.0
             End If
-            LogForm = Me
 
             Cbx_Shape.Items.AddRange([Enum].GetNames(GetType(SignalShape)))
             Cbx_Shape.SelectedIndex = CInt(Generator.OutputShape)
             Nud_Min.Value = CDec(Generator.Minimum)
             Nud_Max.Value = CDec(Generator.Maximum)
             Nud_Frequency.Value = CDec(Generator.Frequency)
+            Loading = False
             ShowStatus()
         End Sub
 
         ''' <summary>
-        ''' Log lines of the generator go to the open form, on its own thread.
+        ''' Log lines of the generator go to the last opened form, on its own thread.
         ''' </summary>
         Private Shared Sub LogLine(ByVal msg As String)
             Dim frm As Form_IOLSignalGen = LogForm
-            If IsNothing(frm) OrElse Not frm.IsHandleCreated Then Exit Sub
-            frm.BeginInvoke(Sub() frm.Rtb_Log.AppendText(msg & vbNewLine))
+            If IsNothing(frm) Then Exit Sub
+            If frm.IsHandleCreated Then
+                frm.BeginInvoke(Sub() frm.Rtb_Log.AppendText(msg & vbNewLine))
+            Else
+                ' Only while the form is being built, on its own thread.
+                frm.Rtb_Log.AppendText(msg & vbNewLine)
+            End If
         End Sub
 
         Private Sub Cbx_Shape_SelectedIndexChanged(sender As Object, e As EventArgs) Handles Cbx_Shape.SelectedIndexChanged
+            If Loading Then Exit Sub
             Generator.OutputShape = CType(Cbx_Shape.SelectedIndex, SignalShape)
         End Sub
 
         Private Sub Nud_Min_ValueChanged(sender As Object, e As EventArgs) Handles Nud_Min.ValueChanged
+            If Loading Then Exit Sub
             Generator.Minimum = Nud_Min.Value
         End Sub
 
         Private Sub Nud_Max_ValueChanged(sender As Object, e As EventArgs) Handles Nud_Max.ValueChanged
+            If Loading Then Exit Sub
             Generator.Maximum = Nud_Max.Value
         End Sub
 
         Private Sub Nud_Frequency_ValueChanged(sender As Object, e As EventArgs) Handles Nud_Frequency.ValueChanged
+            If Loading Then Exit Sub
             ' The period follows the frequency.
             Generator.Frequency = Nud_Frequency.Value
             ShowStatus()
