@@ -8,6 +8,7 @@ Public Class FormsMwi
     Public Shared Sub NewForm()
         Dim ProcInfo As New ProcessStartInfo(Application.ExecutablePath, "PKEY=" & My.Application.Run_ACode)
         ProcInfo.WorkingDirectory = IO.Directory.GetCurrentDirectory
+        ProcInfo.UseShellExecute = False
         Process.Start(ProcInfo)
     End Sub
 

@@ -8,11 +8,11 @@ Public Class Frm_Production
 
     ''' <summary>
     ''' Board parameter set supplied by the caller before Show. It is the board's own record, so the
-    ''' page shows its latest values each time it is activated.
+    ''' page shows its latest values when it opens and each time it is activated.
     ''' </summary>
     Public RecParBoard As ClsStoreSet
 
-    Private Sub Frm_Production_Activated(sender As Object, e As EventArgs) Handles Me.Activated
+    Private Sub Frm_Production_Activated(sender As Object, e As EventArgs) Handles Me.Load, Me.Activated
         ShowRecord()
     End Sub
 
