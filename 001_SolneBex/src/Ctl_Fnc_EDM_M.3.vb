@@ -371,7 +371,7 @@ Partial Public Class Ctl_Fnc_EDM_M
 
     Private Sub Cbx_MxType_SelectedIndexChanged(sender As Object, e As EventArgs) Handles Cbx_MxType.SelectedIndexChanged
         ' Only a new mode is written; the reload shows its elements before the host reconfigures.
-        If Not Cbx_MxType.SelectedIndex = CInt(bMxMode) And Cbx_MxType.SelectedIndex >= 0 Then
+        If Not Cbx_MxType.SelectedIndex = CInt(bMxMode) Then
             _CtrlParm.ValueParamSet(P_MxType, Cbx_MxType.SelectedIndex)
             Ctl_ReLoad()
             RaiseEvent BoardRiconfigure(sender, New EventArgs())
