@@ -107,8 +107,8 @@ Partial Public Class Ctl_Fnc_EDM_M
         ' Equal to bMxMode, so SelectedIndexChanged writes nothing.
         Cbx_MxType.SelectedIndex = CInt(bMxMode)
 
-        frm_Levl = en_Frm_var_type.frm_uint
-        frm_maxV = en_Frm_var_type.frm_int
+        frm_Levl = en_Frm_var_type.SEL_TYPE_0_10V
+        frm_maxV = en_Frm_var_type.SEL_TYPE_4_20MA
 
         Elm_Set(CtrlParam_Elm_EOMinfo, True, _Elm_MxMode_Enb)
         Elm_Set(CtrlParam_Elm_Diag, True, _Elm_xxxxxx_Enb)

@@ -17,7 +17,7 @@ Public Class ParameterFileTests
         Assert.Equal(ClsFileMng.eFileResult.OK, fileMng.LoadByFileName(file, opened, True, 0, False, False))
         Assert.Equal({"Valve_Type", "Gain"}, opened.Param.ParmList.Select(Function(r) r.Name))
         Assert.Equal({12L, -345L}, opened.Param.ParmList.Select(Function(r) r.Val))
-        Assert.Equal({en_CfgTabID.FRM_TAB_TP_CFG, en_CfgTabID.FRM_TAB_TP_CALIB}, opened.Param.ParmList.Select(Function(r) r.TabType))
+        Assert.Equal({"P000", "C000"}, opened.Param.ParmList.Select(Function(r) r.ID_str))
     End Sub
 
 End Class
