@@ -13,7 +13,7 @@ shim=$stubs/ptyshim/ptyshim.so; exe=$stubs/BoardStandIn/bin/Debug/net48/BoardSta
 [ -f "$exe" ] || dotnet build "$stubs/BoardStandIn" -nologo -v quiet >/dev/null
 if [ -f "$dir/pids" ]; then kill $(cat "$dir/pids") 2>/dev/null || true; sleep 0.3; fi
 rm -f "$dir/board" "$dir/port"
-socat pty,raw,echo=0,link="$dir/board" pty,raw,echo=0,link="$dir/port" 2>"$dir/socat.log" &
+socat pty,raw,echo=0,link="$dir/board" pty,raw,echo=0,link="$dir/port" >"$dir/socat.log" 2>&1 &
 socat_pid=$!
 for _ in $(seq 50); do [ -e "$dir/board" ] && [ -e "$dir/port" ] && break; sleep 0.1; done
 mono "$exe" "$dir/board" "$version" >"$dir/board.log" 2>&1 &

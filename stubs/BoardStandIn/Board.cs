@@ -132,7 +132,7 @@ namespace BoardStandIn
 
         void Request(byte addr, int type, byte[] p)
         {
-            int ext = type & 0x1C0, tab = p.Length > 0 ? p[0] : 0;
+            int ext = type - 0x51, tab = p.Length > 0 ? p[0] : 0;
             var rows = tab >= 1 && tab <= 3 ? Tables[tab] : null;
             switch (type)
             {

@@ -359,7 +359,7 @@ namespace IxdeDex.Communication.SOLVETROProtocol
         }
 
         /// <summary>
-        /// Sends a parameter value and expects MSG_CFG_PAR_SET_ACK.
+        /// Sends a parameter value and expects MSG_CFG_PAR_SET_ACK, or MSG_CFG_PAR_STC_SET_ACK for a struct.
         /// </summary>
         public Task<ComResult> SetParamValueAsync(Stc_ParRow param) => StartOperation(async () =>
         {
@@ -379,7 +379,7 @@ namespace IxdeDex.Communication.SOLVETROProtocol
 
                     var res = await ReceiveOneAsync(TimeSpan.FromMilliseconds(450));
 
-                    readAriState = readAriState || (res.Successful && res.Result.MessageType == en_CFG_MsgType.MSG_CFG_PAR_SET_ACK);
+                    readAriState = readAriState || (res.Successful && res.Result is SetParamValueReplyMessage);
 
                     if (readAriState)
                     {
@@ -391,7 +391,7 @@ namespace IxdeDex.Communication.SOLVETROProtocol
                         // reported as failed.
                         ComResult<SOLVETROMessage> res1 = null;
                         res1 = await ReceiveOneAsync(TimeSpan.FromMilliseconds(50));
-                        readAriState = readAriState || (res1.Successful && res1.Result.MessageType == en_CFG_MsgType.MSG_CFG_PAR_SET_ACK);
+                        readAriState = readAriState || (res1.Successful && res1.Result is SetParamValueReplyMessage);
                         if (readAriState)
                         {
                             return ComResult.SuccessfulResult();
@@ -924,8 +924,9 @@ namespace IxdeDex.Communication.SOLVETROProtocol
                 if (!Channel.Connected) Channel.ConnectRecover();
 
                 // Drops bytes left over from an earlier exchange so the next receive reads only
-                // this operation's reply.
-                await Channel.ClearBuffers(5);
+                // this operation's reply; a call of the open transaction keeps them, as the
+                // bootloader reads one reply in parts and sends one packet in parts.
+                if (lockKey != LockKey) await Channel.ClearBuffers(5);
 
                 var operationResult = await operation();
 
@@ -967,7 +968,7 @@ namespace IxdeDex.Communication.SOLVETROProtocol
                 while (!CooldownElapsed) await TaskEx.Delay(5);
 
                 if (!Channel.Connected) Channel.ConnectRecover();
-                await Channel.ClearBuffers(5);
+                if (lockKey != LockKey) await Channel.ClearBuffers(5);
 
                 var operationResult = await operation();
 
