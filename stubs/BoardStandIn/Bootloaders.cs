@@ -90,7 +90,7 @@ namespace BoardStandIn
                 case 3: case 5: case 7: case 0: case 0xFF:
                     if (cmd == 7) foreach (var k in PicMemory.Keys.Where(k => k.StartsWith("CM")).ToList()) PicMemory.Remove(k);
                     var key = cmd == 3 ? $"PM {addr:X6}" : cmd == 5 ? $"EE {addr:X6}" : $"CM {PicMemory.Keys.Count(k => k.StartsWith("CM")):D2}";
-                    PicMemory[key] = pk.Skip(cmd == 3 || cmd == 5 ? 4 : 1).ToArray();
+                    PicMemory[key] = pk.Skip(cmd == 3 || cmd == 5 ? 4 : cmd == 7 ? 1 : 0).ToArray();
                     File.WriteAllLines(Path.Combine(DumpDir, "pic-memory.txt"), PicMemory.Select(kv => kv.Key + " " + Hex(kv.Value).Replace(" ", "")));
                     Write(1);
                     break;

@@ -77,7 +77,7 @@ namespace BoardTests
             Assert.Equal("Open,Closed,Auto", cfg.Single(r => r.Name == "Loop").Format);
             Assert.Equal(100000, ((NumericVariable)cfg.Single(r => r.Name == "Timeout").VariableValue).Value);
             Assert.Equal(-5000, ((NumericVariable)cfg.Single(r => r.Name == "Offset").VariableValue).Value);
-            Assert.Equal(1000, ((stc_Frm_Var_Scal)cfg.Single(r => r.Name == "R1_Scale").VariableValue).GetBytes()[2] | 0x300);
+            Assert.Equal(1000, ((stc_Frm_Var_Scal)cfg.Single(r => r.Name == "R1_Scale").VariableValue).coeff);
             Assert.Contains(Table(en_CfgTabID.FRM_TAB_TP_MON), r => r.Name == "F1_Final");
         }
 
