@@ -1,8 +1,10 @@
 // Stand-in for TMGIOLUSBIF20_DOTNET, the .NET library of the TMG USB IO-Link master, which is a
 // device this machine lacks. Only the members that IOLink_SignalGenerator.TMGMaster calls.
 // It reports one master with one port and a connected device; the process data written to the
-// port's outputs come back as its inputs.
+// port's outputs come back as its inputs. With TMG_OUTPUTS_LOG set, each write of the outputs adds
+// a line "time byte byte ..." to the file it names.
 using System;
+using System.IO;
 using System.Linq;
 
 namespace TMGIOLUSBIF20_DOTNET
@@ -64,7 +66,13 @@ namespace TMGIOLUSBIF20_DOTNET
                 return eError.e_OK;
             }
 
-            public eError IOL_WriteOutputs() => eError.e_OK;
+            public eError IOL_WriteOutputs()
+            {
+                var log = Environment.GetEnvironmentVariable("TMG_OUTPUTS_LOG");
+                if (!string.IsNullOrEmpty(log))
+                    File.AppendAllText(log, $"{DateTime.Now:HH:mm:ss.fff} {BitConverter.ToString(Outputs.Data, 0, Outputs.Length).Replace("-", " ")}\n");
+                return eError.e_OK;
+            }
         }
 
         public class clsConfiguration

@@ -291,6 +291,10 @@ namespace IxdeDex.Utils
                 // whole upload fail.
                 foreach (var par in TargetSet.Parameters.Where(p => p.TabType == en_CfgTabID.FRM_TAB_TP_CFG))
                 {
+                    // The comparison stops at the first difference, so a function table may not
+                    // be decoded yet; undecoded it would be sent as an empty table.
+                    if (par.VarType == en_CfgVarType.FRM_VAR_TP_LINT_FNCT)
+                        par.Val_Var_LinTFnc.InitializeInfo(par.Format);
                     var retn = await ComManager.SetParamValueAsync(par);
                     Thread.Sleep(10);
 
