@@ -66,12 +66,16 @@ namespace BoardStandIn
             foreach (var line in File.ReadAllLines(DataFile).Where(l => l.Trim().Length > 0 && !l.StartsWith("#")))
             {
                 var f = line.Split('|');
-                var r = new Row { Table = int.Parse(f[0]), Name = f[1], Min = long.Parse(f[4]), Max = long.Parse(f[5]), Dec = int.Parse(f[6]), Format = f[7], Descr = f[8] };
+                // "2@EDMJ" in the table column: a row only for versions starting so, in place of the row of that name.
+                var only = f[0].Split('@');
+                if (only.Length > 1 && !Version.StartsWith(only[1])) continue;
+                var r = new Row { Table = int.Parse(only[0]), Name = f[1], Min = long.Parse(f[4]), Max = long.Parse(f[5]), Dec = int.Parse(f[6]), Format = f[7], Descr = f[8] };
                 r.Type = StructTypes.TryGetValue(f[2], out var t) ? t : Array.IndexOf(TypeNames, f[2]);
                 if (r.Type == 0x15) r.Bytes = Encoding.ASCII.GetBytes(f[3]);
                 else if (r.Type > 16) r.Bytes = Enumerable.Range(0, f[3].Length / 2).Select(i => Convert.ToByte(f[3].Substring(2 * i, 2), 16)).ToArray();
                 else r.Value = long.Parse(f[3]);
-                tables[r.Table].Add(r);
+                int same = only.Length > 1 ? tables[r.Table].FindIndex(x => x.Name == r.Name) : -1;
+                if (same >= 0) tables[r.Table][same] = r; else tables[r.Table].Add(r);
             }
             return tables;
         }
