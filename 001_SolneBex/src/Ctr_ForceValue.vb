@@ -25,7 +25,8 @@ Public Class Ctr_ForceValue
     End Property
 
     Private Sub Button_Cmd_ForceRef_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_Cmd_ForceRef.Click
-        If IsNothing(vCom) = False Then
+        ' A value or time that is not a number is refused: nothing is sent.
+        If IsNothing(vCom) = False And IsNumeric(Txb_CmdForce.Text) And IsNumeric(Txb_CmdFrzTime.Text) Then
             Dim sel As ClsHwCom.en_CMD_DEVICE_SELECTION = CType(Cbx_ForceReftype.SelectedItem, ClsHwCom.en_CMD_DEVICE_SELECTION)
             Select Case sel
                 Case ClsHwCom.en_CMD_DEVICE_SELECTION.Cref0, ClsHwCom.en_CMD_DEVICE_SELECTION.Cref1,

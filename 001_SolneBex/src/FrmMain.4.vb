@@ -503,21 +503,25 @@ Partial Public Class FrmMain
 
     Private Sub Btn_HCmPage_Click(sender As System.Object, e As System.EventArgs) Handles Btn_HCmPage.Click
         Frm_Fnc_HC.Set_Ctrls(CrlComm, CrlParam_All, CrlMonitor, CrlDiagnostic_Bar)
+        Frm_Fnc_HC.Ctl_Fnc_HC1.SetUserLevel(Ctlr_Userlevel_Main)
         Frm_Fnc_HC.Show(Me)
     End Sub
 
     Private Sub Btn_EDMMPage_Click(sender As System.Object, e As System.EventArgs) Handles Btn_EDMMPage.Click
         Frm_Fnc_EDM_M.Set_Ctrls(CrlComm, CrlParam_All, CrlMonitor, CrlDiagnostic_Bar)
+        Frm_Fnc_EDM_M.Ctl_Fnc_EDM_M1.SetUserLevel(Ctlr_Userlevel_Main)
         Frm_Fnc_EDM_M.Show(Me)
     End Sub
 
     Private Sub Btn_EDMJPage_Click(sender As System.Object, e As System.EventArgs) Handles Btn_EDMJPage.Click
         Frm_Fnc_EDM_J.Set_Ctrls(CrlComm, CrlParam_All, CrlMonitor, CrlDiagnostic_Bar)
+        Frm_Fnc_EDM_J.Ctl_Fnc_EDM_J.SetUserLevel(Ctlr_Userlevel_Main)
         Frm_Fnc_EDM_J.Show(Me)
     End Sub
 
     Private Sub Btn_OBEsPage_Click(sender As System.Object, e As System.EventArgs) Handles Btn_OBEsPage.Click
         Frm_Fnc_DSx.Set_Ctrls(CrlComm, CrlParam_All, CrlMonitor, CrlDiagnostic_Bar)
+        Frm_Fnc_DSx.Ctl_Fnc_DSx1.SetUserLevel(Ctlr_Userlevel_Main)
         Frm_Fnc_DSx.Show(Me)
     End Sub
 
