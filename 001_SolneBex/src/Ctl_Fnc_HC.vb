@@ -287,7 +287,6 @@ Public Class Ctl_Fnc_HC
             Catch ex As Exception
 
             End Try
-            MyBase.Dispose()
         End If
     End Sub
 #End Region

@@ -4,6 +4,7 @@ Imports System.Windows.Forms
 ''' J26 EDM-M: the "EDM Func" page on an EDMM board, joined as FrmMain joins it (parameter list from
 ''' the board, its ParmSend sent with Cmd_SetPar).
 ''' </summary>
+<Collection("Windows on the board stand-in")>
 Public Class EdmMPageTests
 
     Private Shared Function Find(Of T As Control)(parent As Control, name As String) As T

@@ -1,0 +1,62 @@
+Imports System.Windows.Forms
+
+''' <summary>
+''' J23 valve enable/disable and J24 force value, as the "Valve Commands" group sends them.
+''' </summary>
+<Collection("Windows on the board stand-in")>
+Public Class ValveCommandTests
+
+    Private Shared Function Connect(board As BoardStandIn) As ClsHwCom
+        Dim com As New ClsHwCom
+        com.OpenCom(False, board.Port, 19200, IO.Ports.Parity.None, 8, IO.Ports.StopBits.One)
+        Assert.True(com.Cmd_QueryVers(False))
+        Return com
+    End Function
+
+    <Fact>
+    Public Sub DriverCommand_CarriesTheMaskOfTheCtrlBoxes_NoneMeansBoth()
+        Using board As New BoardStandIn("OBE4_FW_v40.04.00")
+            EdmMPageTests.OwnThread(Function()
+                                        Dim com As ClsHwCom = Connect(board)
+                                        com.Cmd_DrvEnable(True, True, False)
+                                        com.Cmd_DrvEnable(False, False, False)
+                                        com.ComManager.Disconnect()
+                                        Return True
+                                    End Function)
+            Assert.Contains("0x0049 [01 00 00 00 01 00 00 00 01 00 00 00 00 00 00 00 FF FF FF FF]", board.Log)
+            Assert.Contains("0x0049 [01 00 00 00 00 00 00 00 03 00 00 00 00 00 00 00 FF FF FF FF]", board.Log)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ForceValue_ClampsToTheSignalRange_RefusesText_NoForceEndsIt()
+        Using board As New BoardStandIn("OBE4_FW_v40.04.00")
+            Dim log As String = EdmMPageTests.OwnThread(
+                Function()
+                    Dim com As ClsHwCom = Connect(board)
+                    Using form As New Form, force As New Ctr_ForceValue
+                        form.Controls.Add(force)
+                        form.Show()
+                        force.SetCommunicator(com)
+                        force.Enable = True
+                        Dim value As TextBox = CType(force.Controls.Find("Txb_CmdForce", True).Single(), TextBox)
+                        Dim forceRef As Button = CType(force.Controls.Find("Button_Cmd_ForceRef", True).Single(), Button)
+                        ' Cmd0 (the reference) is clamped to 100 % = 24000, held 0.100 s.
+                        value.Text = "150"
+                        forceRef.PerformClick()
+                        Dim afterForce As String = board.Log
+                        value.Text = "abc"
+                        forceRef.PerformClick()
+                        Assert.Equal(afterForce, board.Log)
+                        value.Text = "20"
+                        CType(force.Controls.Find("Button_Cmd_ForceNo", True).Single(), Button).PerformClick()
+                    End Using
+                    com.ComManager.Disconnect()
+                    Return board.Log
+                End Function)
+            Assert.Contains("0x0049 [02 00 00 00 01 00 00 00 00 00 00 00 C0 5D 00 00 64 00 00 00]", log)
+            Assert.Contains("0x0049 [02 00 00 00 00 00 00 00 00 00 00 00 14 00 00 00 FF FF FF FF]", log)
+        End Using
+    End Sub
+
+End Class
