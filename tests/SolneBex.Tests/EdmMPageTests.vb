@@ -45,6 +45,7 @@ Public Class EdmMPageTests
 
             ' EDMM_Mode 2 on the board: M3, two signals with their own limits.
             Assert.Equal("M3", Find(Of ComboBox)(page, "Cbx_MxType").Text)
+            Assert.NotNull(Find(Of PictureBox)(page, "PicBox_Sch").Image)
             Assert.Equal(FormatNumber(10000, 0), ValueText(page, "CtrlParam_Elm_AdjMax1A"))
             Assert.Equal(FormatNumber(9000 * 0.8, 0), ValueText(page, "CtrlParam_Elm_AdjMax2A"))
 
