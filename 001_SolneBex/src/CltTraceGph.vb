@@ -261,7 +261,7 @@ Public Class CltTraceGph
                 ' MonRowReq.Active in the same order, so the columns line up.
                 If _LogHeadsToDo Then
                     For Each Trace As CrlMonitorElm In _TraceClt
-                        If Trace.MonRowReq.Active Then
+                        If Trace.MonRowReq?.Active Then
                             stringa = stringa & Trace.MonRowReq.Mon.Name & " ;"
                         End If
                     Next
@@ -272,7 +272,7 @@ Public Class CltTraceGph
 
                 stringa = ""
                 For Each Trace As CrlMonitorElm In _TraceClt
-                    If Trace.MonRowReq.Active Then
+                    If Trace.MonRowReq?.Active Then
                         stringa = stringa & Trace.GetSampleTraceVal().ToString() & " ;"
                     End If
                 Next

@@ -212,7 +212,7 @@ Public Class CrlMonitor
             If _LogHeadsToDo Then
                 'Leggo COMPLETE HEAD  - means that logs file will consists: HEAD+ DATA (FROM TIMER)
                 For Each crlelm In _MonClt
-                    If crlelm.MonRowReq.Active Then
+                    If crlelm.MonRowReq?.Active Then
                         str += crlelm.MonRowReq.Mon.Name + " ;"
                     End If
                 Next
@@ -223,7 +223,7 @@ Public Class CrlMonitor
 
             str = ""
             For Each crlelm In _MonClt
-                If crlelm.MonRowReq.Active Then
+                If crlelm.MonRowReq?.Active Then
                     'Scrivo DATI in campi
                     str += crlelm.MonRowReq.Mon.Units.ValFormatted(crlelm.GetSample) + " ;"
                 End If
@@ -429,7 +429,7 @@ Public Class CrlMonitor
 
     End Sub
 
-    Private Sub Txb_CycTime_TextChanged(sender As Object, e As EventArgs) Handles Txb_CycTime.TextChanged, Txb_CycTime.Leave, Txb_CycTime.Click, Txb_CycTime.Validating
+    Private Sub Txb_CycTime_TextChanged(sender As Object, e As EventArgs) Handles Txb_CycTime.Leave, Txb_CycTime.Click, Txb_CycTime.Validating
         If IsNumeric(Txb_CycTime.Text) Then
             ' Only intervals above 200 ms are accepted. The text is then rewritten with the
             ' interval in use: "150" reverts to the current value, while "250.6" becomes 251

@@ -586,7 +586,7 @@ Partial Public Class FrmMain
             MsgBox("Paramater not correct send")
         End If
         ' The change is logged whether or not the send succeeded.
-        logstr = vpar.par.ID_str.ToString + " : " + vpar.par.Name.ToString + " - " + vpar.par.Descr.ToString + " " + vpar.par.VariableValue.ToString
+        logstr = vpar.par.ID_str.ToString + " : " + vpar.par.Name.ToString + " - " + vpar.par.Descr.ToString + " " + vpar.par.ConvertedValue
         Logs_ParametersChanges.RegDataOnStorage(logstr)
 
     End Sub
