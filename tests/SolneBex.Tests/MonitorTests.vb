@@ -121,11 +121,14 @@ Public Class MonitorTests
     End Sub
 
     <Fact>
-    Public Sub CyclePeriod_AtOrBelow200ms_IsRefused()
+    Public Sub CyclePeriod_IsCheckedWhenLeft_AndAtOrBelow200ms_Refused()
         Dim main As FrmMain = NewMain()
         Dim panel As CrlMonitor = Child(Of CrlMonitor)(main, "CrlMonitor")
         Dim box As TextBox = Child(Of TextBox)(panel, "Txb_CycTime")
 
+        ' The first key of "150" stays as typed.
+        box.Text = "1"
+        Assert.Equal("1", box.Text)
         box.Text = "150"
         Handler(panel, "Txb_CycTime_TextChanged")
         Assert.Equal("300", box.Text)
