@@ -756,7 +756,7 @@ Public Class CltTraceGph
 
         ' Any edit of Max or Min switches autoscale off, so the typed limits take effect.
         Ckb_Autoscale.Checked = False
-        If Txb_Max.Text = "" Then Exit Sub
+        If Txb_Max.Text = "" Or Not IsNumeric(Txb_Min.Text) Then Exit Sub
         If IsNumeric(Txb_Max.Text) Then
             If Convert.ToDouble(Txb_Max.Text) <= Convert.ToDouble(Txb_Min.Text) Then
                 MsgBox("Data error, verify parameters", MsgBoxStyle.Critical)
@@ -775,7 +775,7 @@ Public Class CltTraceGph
     Private Sub Txb_Min_TextLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles Txb_Min.Leave
 
         Ckb_Autoscale.Checked = False
-        If Txb_Min.Text = "" Then Exit Sub
+        If Txb_Min.Text = "" Or Not IsNumeric(Txb_Max.Text) Then Exit Sub
         If IsNumeric(Txb_Min.Text) Then
             If Convert.ToDouble(Txb_Max.Text) <= Convert.ToDouble(Txb_Min.Text) Then
                 MsgBox("Data error, verify parameters", MsgBoxStyle.Critical)

@@ -69,4 +69,20 @@ Public Class TraceTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ManualLimits_SetTheAxisOnceBothAreGiven()
+        Dim graph As CltTraceGph = MonitorTests.Child(Of CltTraceGph)(MonitorTests.NewMain(), "CltTrace")
+        graph.update_datasource()
+        Dim chart As Object = graph.Controls.Find("Cht_Sample", True)(0)
+        Dim axis As Object = chart.ChartAreas(0).AxisY
+
+        MonitorTests.Child(Of TextBox)(graph, "Txb_Max").Text = "300"
+        MonitorTests.Handler(graph, "Txb_Max_TextLeave")
+        MonitorTests.Child(Of TextBox)(graph, "Txb_Min").Text = "-300"
+        MonitorTests.Handler(graph, "Txb_Min_TextLeave")
+
+        Assert.False(MonitorTests.Child(Of CheckBox)(graph, "Ckb_Autoscale").Checked)
+        Assert.Equal({300.0, -300.0, 100.0}, {CDbl(axis.Maximum), CDbl(axis.Minimum), CDbl(axis.Interval)})
+    End Sub
+
 End Class
