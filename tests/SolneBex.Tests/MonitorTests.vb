@@ -2,8 +2,11 @@ Imports System.Reflection
 Imports System.Windows.Forms
 
 ''' <summary>
-''' J20: the monitor panel and the diagnostic flags, on the main form's own controls.
+''' J20: the monitor panel and the diagnostic flags, on the main form's own controls. The tests
+''' that make the main form share one collection, so no two forms are built at once (Mono's
+''' drawing library fails when several threads build them together).
 ''' </summary>
+<Collection("Main form")>
 Public Class MonitorTests
 
     Friend Shared Function Connect(board As BoardStandIn) As ClsHwCom

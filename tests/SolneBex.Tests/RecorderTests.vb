@@ -4,6 +4,7 @@ Imports System.Windows.Forms
 ''' <summary>
 ''' J22: the log files of the monitor panel and of the parameter changes.
 ''' </summary>
+<Collection("Main form")>
 Public Class RecorderTests
 
     Friend Shared Function FileOf(recorder As Cls_Recorder) As String

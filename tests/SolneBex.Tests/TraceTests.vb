@@ -4,6 +4,7 @@ Imports System.Windows.Forms
 ''' <summary>
 ''' J21: the trace graph of the main form, buffered on the board and polled from the monitors.
 ''' </summary>
+<Collection("Main form")>
 Public Class TraceTests
 
     Friend Shared Function TraceOn(main As FrmMain, com As ClsHwCom, name As String) As CltTraceGph
