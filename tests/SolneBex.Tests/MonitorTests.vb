@@ -2,11 +2,10 @@ Imports System.Reflection
 Imports System.Windows.Forms
 
 ''' <summary>
-''' J20: the monitor panel and the diagnostic flags, on the main form's own controls. The tests
-''' that make the main form share one collection, so no two forms are built at once (Mono's
-''' drawing library fails when several threads build them together).
+''' J20: the monitor panel and the diagnostic flags, on the main form's own controls. Like the other
+''' form tests they run one at a time (Mono's drawing library fails when several threads build forms).
 ''' </summary>
-<Collection("Main form")>
+<Collection("Windows on the board stand-in")>
 Public Class MonitorTests
 
     Friend Shared Function Connect(board As BoardStandIn) As ClsHwCom
@@ -68,8 +67,8 @@ Public Class MonitorTests
             elm.SelMonitorByName("F1_Final")
             Assert.Equal(ClsHwCom.en_CommErr.CommOK, com.Cmd_ReqMon())
 
-            ' Errors is row 9 (ULONG), F1_Final row 3 (INT) of the stand-in's monitor table.
-            Assert.Contains("0x1000 [02 03 00 03 03 06 00 09 03]", board.Log)
+            ' Errors is row 11 (ULONG), F1_Final row 3 (INT) of the stand-in's monitor table.
+            Assert.Contains("0x1000 [02 03 00 03 03 06 00 0B 03]", board.Log)
             Assert.InRange(elm.GetSample(), -240, 240)
             Assert.Equal(elm.MonRowReq.Mon.Units.ValFormatted(elm.GetSample()), elm.Controls("Txb_Mon").Text)
             Assert.Equal("%", elm.Controls("Lbl_Mon").Text)

@@ -4,7 +4,7 @@ Imports System.Windows.Forms
 ''' <summary>
 ''' J22: the log files of the monitor panel and of the parameter changes.
 ''' </summary>
-<Collection("Main form")>
+<Collection("Windows on the board stand-in")>
 Public Class RecorderTests
 
     Friend Shared Function FileOf(recorder As Cls_Recorder) As String

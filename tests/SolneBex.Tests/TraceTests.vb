@@ -4,7 +4,7 @@ Imports System.Windows.Forms
 ''' <summary>
 ''' J21: the trace graph of the main form, buffered on the board and polled from the monitors.
 ''' </summary>
-<Collection("Main form")>
+<Collection("Windows on the board stand-in")>
 Public Class TraceTests
 
     Friend Shared Function TraceOn(main As FrmMain, com As ClsHwCom, name As String) As CltTraceGph
@@ -33,8 +33,10 @@ Public Class TraceTests
             Dim com As ClsHwCom = MonitorTests.Connect(board)
             Dim graph As CltTraceGph = TraceOn(main, com, "F1_Final")
 
-            ' A period under 100 ms reads the board's buffer; the progress timer then reads it.
+            ' A period under 100 ms reads the board's buffer (below developer level the period
+            ' chooses); the progress timer then reads it.
             MonitorTests.Child(Of TextBox)(graph, "Txb_Time").Text = "10"
+            MonitorTests.Child(Of CheckBox)(graph, "Ckb_ReadBuffered").Checked = True
             MonitorTests.Handler(graph, "Btn_Start_Click")
             MonitorTests.Handler(graph, "Btn_Read_Click")
 
