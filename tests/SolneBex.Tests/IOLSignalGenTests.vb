@@ -2,10 +2,17 @@ Public Class IOLSignalGenTests
 
     ''' <summary>
     ''' What the generator wrote to the IO-Link master stand-in's outputs: control word and reference
-    ''' (big-endian, reference scaled by 10000), one pair per write.
+    ''' (big-endian, reference scaled by 10000), one pair per write. The generator goes on writing
+    ''' while the file is read, so it is opened for shared writing.
     ''' </summary>
     Private Shared Function Outputs(log As String) As List(Of Integer())
-        Return File.ReadAllLines(log).Select(Function(l) l.Split(" "c).Skip(1).Select(Function(b) Convert.ToInt32(b, 16)).ToArray()).
+        Dim lines As New List(Of String)
+        Using reader As New StreamReader(New FileStream(log, FileMode.Open, FileAccess.Read, FileShare.ReadWrite))
+            While Not reader.EndOfStream
+                lines.Add(reader.ReadLine())
+            End While
+        End Using
+        Return lines.Where(Function(l) l.Length > 0).Select(Function(l) l.Split(" "c).Skip(1).Select(Function(b) Convert.ToInt32(b, 16)).ToArray()).
             Select(Function(b) {b(0) << 8 Or b(1), CShort(b(2) << 8 Or b(3))}).ToList()
     End Function
 

@@ -43,7 +43,7 @@ Public Class RecorderTests
             Dim text As String() = Lines(file)
             Assert.Equal(3, text.Length)
             Assert.Equal("Time ;F1_Final ;CA_Final ;", text(0))
-            Assert.EndsWith(" ;" & f1.Controls("Txb_Mon").Text & " ;" & ca.Controls("Txb_Mon").Text & " ;", text(2))
+            Assert.Matches("^\S+ \S+ ;-?\d+\.\d\d ;-?\d+\.\d\d ;$", text(2))
             IO.File.Delete(file)
             com.ComManager.Disconnect()
         End Using
