@@ -27,12 +27,13 @@ Public Class ClsStoreApp
 End Class
 
 ''' <summary>
-''' CrlMonitor settings: the monitor selected in each of the five elements (-1 = none), the
-''' DataConversion value and the cyclic reading.
+''' CrlMonitor settings: the monitor selected in each element of its pool (-1 = none), keyed by the
+''' element's position, the DataConversion value and the cyclic reading. The pool holds the five
+''' elements and those that diagnostics, traces and pages add, so its size is not fixed.
 ''' </summary>
 <Serializable()>
 Public Class ClsStoreApp_Mon
-    Public ISet() As Integer = {-1, -1, -1, -1, -1}
+    Public ISet As New Dictionary(Of Integer, Integer)
     Public Cbx_Conversion As Integer = DataConversion.Absolute
     Public Ckb_Cyclic As Boolean
 End Class
