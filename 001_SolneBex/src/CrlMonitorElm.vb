@@ -757,9 +757,9 @@ Public Class CrlMonitorElm
             ' The event carries the row index and row. The "nothing selected" branch sends -1.
             RaiseEvent Change_Item(Me, New ClsMonitorElmChgItem_EventArgs(idx, MonRow(idx), "w"))
         Else
-            ' Both requests, where the element had any, are turned off, so the board stops supplying
+            ' Both requests are turned off (the monitor one where the element had any), so the board stops supplying
             ' this control's values.
-            If TraceRowReq IsNot Nothing Then TraceRowReq.Active = False
+            TraceRowReq.Active = False
             If MonRowReq IsNot Nothing Then MonRowReq.Active = False
 
             Txb_Mon.Text = ""
