@@ -757,8 +757,8 @@ Public Class CrlMonitorElm
             ' The event carries the row index and row. The "nothing selected" branch sends -1.
             RaiseEvent Change_Item(Me, New ClsMonitorElmChgItem_EventArgs(idx, MonRow(idx), "w"))
         Else
-            ' Both requests are turned off (the monitor one where the element had any), so the board stops supplying
-            ' this control's values.
+            ' Both requests are turned off (the monitor one where the element had one), so the board
+            ' stops supplying this control's values.
             TraceRowReq.Active = False
             If MonRowReq IsNot Nothing Then MonRowReq.Active = False
 
