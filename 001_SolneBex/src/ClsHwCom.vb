@@ -2186,10 +2186,9 @@ Public Class ClsHwCom
                 Case En_EE_SizeHole.FW_BOOT
                     TxBuf(0) = COMMAND_READ_ID_16K
                     TxLen = 1
-                    ' RxLen asks for COMMAND_READ_ID_UPD + TxLen = 13 bytes, but a reply is
-                    ' accepted below only when exactly 12 bytes (COMMAND_READ_ID_UPD) arrive. The
-                    ' Pause argument is NUM_MAX_RETRY, which means a 100 ms pause.
-                    RxLen = Me.MsgTxRx(TxBuf, TxLen, RxBuf, COMMAND_READ_ID_UPD + TxLen, en_TxRxMode.RX_NO_PROTO_FIXLEN, NUM_MAX_RETRY, 2000)
+                    ' Read like the other ids: up to 13 bytes, taken as they come, after a pause
+                    ' of NUM_MAX_RETRY = 100 ms; a reply is accepted below when it has 12.
+                    RxLen = Me.MsgTxRx(TxBuf, TxLen, RxBuf, COMMAND_READ_ID_UPD + TxLen, en_TxRxMode.RX_NO_PROTO_XXLEN, NUM_MAX_RETRY, 2000)
                 Case En_EE_SizeHole.EE_24K
                     TxBuf(0) = COMMAND_READ_ID_24K
                     TxLen = 1

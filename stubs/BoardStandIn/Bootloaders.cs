@@ -1,6 +1,7 @@
 // Part of the plain stand-in for the valve-controller board (a device this machine lacks): the
 // bootloaders' raw byte modes. The PIC one follows ClsHwCom's Btl_* (read id, row writes, reset); the
-// STM one follows OBE50_STM_Bootloader (GetID, version, erase, write, go). What is written is kept and
+// STM one follows OBE50_STM_Bootloader (GetID, version, erase, write, go; the version's count comes
+// 30 ms before its bytes, as the program reads them in two requests). What is written is kept and
 // dumped beside the pty (stm-flash.bin from 0x08000000, pic-memory.txt) so a run can compare it.
 using System;
 using System.Collections.Generic;
@@ -32,7 +33,7 @@ namespace BoardStandIn
             if (!ok) { Write(Nack); return true; }
             if (cmd < 0)
             {
-                if (pk[0] == 0x00) Write(Ack, 7, 0x10, 0x00, 0x02, 0x21, 0x31, 0x43, Ack);
+                if (pk[0] == 0x00) { Write(Ack, 7); System.Threading.Thread.Sleep(30); Write(0x10, 0x00, 0x02, 0x21, 0x31, 0x43, Ack); }
                 else if (pk[0] == 0x02) Write(Ack, 0x10, 0x13, 0x04, Ack);
                 else if (pk[0] == 0x43 || pk[0] == 0x31) { StmCmd = pk[0]; StmStage = 0; Write(Ack); }
                 else if (pk[0] == 0x21) { Write(Ack); Mode = "LIN"; Console.WriteLine("boot mode LIN"); }
