@@ -1,0 +1,72 @@
+Imports System.Windows.Forms
+
+''' <summary>
+''' J27: firmware update of PIC boards (FrmBootUpdate over ClsHwCom's Btl_*), against the board
+''' stand-in's PIC bootloader. The hex files are in Hex/: pic-ok.Hex passes the file check of the
+''' stand-in's boot (EE.24K22), pic-16k.Hex is refused by it.
+''' </summary>
+<Collection("Boot forms")>
+Public Class PicUpdateTests
+
+    Friend Shared Function HexFile(name As String) As String
+        Dim dir As String = Path.GetDirectoryName(GetType(PicUpdateTests).Assembly.Location)
+        While Not File.Exists(Path.Combine(dir, "SolneBex.slnx"))
+            dir = Path.GetDirectoryName(dir)
+        End While
+        Return Path.Combine(dir, "tests", "SolneBex.Tests", "Hex", name)
+    End Function
+
+    Private Shared Function OpenBoot(board As BoardStandIn) As ClsHwCom
+        Dim com As New ClsHwCom
+        com.OpenCom(False, board.Port, 19200, IO.Ports.Parity.None, 8, IO.Ports.StopBits.One)
+        Return com
+    End Function
+
+    ' The remote PROG_UPDATE path: a new form, shown, then AutomatedDownload of the file, at the
+    ' service level (below it the form's Load enters boot mode already). The test thread gets no
+    ' forms synchronization context: ClsHwCom waits on its tasks, and one that runs inline on this
+    ' thread would wait for itself.
+    <Fact>
+    Public Sub AutomatedDownload_LeavesTheFileRowsInTheBoardMemory()
+        WindowsFormsSynchronizationContext.AutoInstall = False
+        Using board As New BoardStandIn("OBE4_FW_v40.04.00")
+            Dim main As New FrmMain
+            Dim level As Ctlr_Userlevel = main.Controls.Find("Ctlr_Userlevel_Main", True)(0)
+            level.setlevel(Ctlr_Userlevel.enUI_Level.SERVICE)
+            Dim com As ClsHwCom = OpenBoot(board)
+            Try
+                Using boot As New FrmBootUpdate With {.vCom = com}
+                    boot.Show()
+                    Assert.True(boot.AutomatedDownload(HexFile("pic-ok.Hex")))
+                    Dim check As New StreamReader(HexFile("pic-16k.Hex"))
+                    Assert.False(com.Btl_EEsizeFile(check))
+                    check.Close()
+                End Using
+            Finally
+                level.setlevel(Ctlr_Userlevel.enUI_Level.USER)
+                com.ComManager.Disconnect()
+            End Try
+
+            Assert.Equal("0.50.6", com._BootVersion)
+            ' Word address 0x1200 is instruction 256 of the row at 0x1000: 3 bytes each.
+            Dim row As String = File.ReadAllLines(Path.Combine(board.Dir, "pic-memory.txt")).Single(Function(l) l.StartsWith("PM 001000")).Substring(10)
+            Assert.Equal("000F78010F78020F78030F78000037FEFF37", row.Substring(256 * 6, 36))
+            Assert.Contains("boot mode LIN", board.Log)
+        End Using
+    End Sub
+
+    ' "Boot_16k" asks with READ_ID_16K and must take the same 12-byte reply the other reads take.
+    <Fact>
+    Public Sub SixteenKIdRead_TakesTheTwelveByteReply()
+        Using board As New BoardStandIn("OBE4_FW_v40.04.00")
+            Dim com As ClsHwCom = OpenBoot(board)
+            com.Cmd_BootLoaderStart()
+            com.Btl_Init(New RichTextBox)
+
+            Assert.Equal(ClsHwCom.eFamily.dsPIC33E, com.Btl_ReadID(ClsHwCom.En_EE_SizeHole.FW_BOOT))
+            Assert.Contains("PIC 0x09", board.Log)
+            com.ComManager.Disconnect()
+        End Using
+    End Sub
+
+End Class

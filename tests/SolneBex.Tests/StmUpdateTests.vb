@@ -1,0 +1,42 @@
+''' <summary>
+''' J29: firmware update of STM32 boards as FrmBootUpdateST joins ClsHwCom and 002's
+''' OBE50_STM_Bootloader: boot start at LIN address 0x41, the ST boot link, id and version, the file
+''' check, the upload and the return to the application. Hex/stm-ok.Hex is a valid application,
+''' Hex/stm-boot.Hex also writes into the bootloader's area.
+''' </summary>
+Public Class StmUpdateTests
+
+    <Fact>
+    Public Sub BootStartAndUpload_LeaveTheFileInFlashAndReturnToTheApplication()
+        Using board As New BoardStandIn("OBE50_FW_v40.03.02")
+            Dim com As New ClsHwCom
+            com.OpenCom(False, board.Port, 19200, IO.Ports.Parity.None, 8, IO.Ports.StopBits.One)
+            Dim boot As New IxdeDex.OBE50_STM_Bootloader(com.ComManager, com.SerialPortName)
+
+            com.CommSetLinbus()
+            com.SetDeviceAddress(65)
+            com.Cmd_BootLoaderStartAsync().Wait()
+            Threading.Thread.Sleep(400)
+            com.CommSetStBoot()
+            Assert.True(boot.ReadVersionAndDeviceId().Result)
+            Assert.Equal(&H413, boot.DeviceId)
+
+            Assert.False(boot.IsFileValid(PicUpdateTests.HexFile("stm-boot.Hex")))
+            boot.UploadHexFileAsync(PicUpdateTests.HexFile("stm-boot.Hex")).Wait()
+            Assert.DoesNotContain("STM 0x43", board.Log)
+
+            Assert.True(boot.IsFileValid(PicUpdateTests.HexFile("stm-ok.Hex")))
+            boot.UploadHexFileAsync(PicUpdateTests.HexFile("stm-ok.Hex")).Wait()
+            Assert.True(boot.StartApplicationAsync().Result)
+            com.CommSetLinbus()
+            com.ComManager.Disconnect()
+
+            Assert.Contains("LIN 41 0x4000", board.Log)
+            Assert.Contains("boot mode LIN", board.Log)
+            Dim flash As Byte() = File.ReadAllBytes(Path.Combine(board.Dir, "stm-flash.bin"))
+            Assert.Equal(New Byte() {0, 0, 1, &H20, &HC1, &H91, 0, 8}, flash.Skip(&H9000).Take(8))
+            Assert.Equal(New Byte() {&HDE, &HAD, &HBE, &HEF, 1, 2, 3, 4, &HFF}, flash.Skip(&H9800).Take(9))
+        End Using
+    End Sub
+
+End Class
