@@ -137,13 +137,14 @@ Public Class FrmBootUpdateST
     End Sub
 
     ''' <summary>
-    ''' Every close returns the board to its application and the port to LIN, whatever mode the
-    ''' board was left in.
+    ''' Every close returns the board to its application and the port to LIN at the application's
+    ''' address 64 (boot start used 65), whatever mode the board was left in.
     ''' </summary>
     Private Sub FrmBootUpdateT_FormClosingAsync(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
         Dim result As Boolean
         result = TaskEx.Run(Function() Bootloader.StartApplicationAsync().Result).Result
         vCom.CommSetLinbus()
+        vCom.SetDeviceAddress(64)
     End Sub
 
     Private Async Sub Btn_UpdateFw_ClickAsync(sender As Object, e As EventArgs) Handles Btn_UpdateFw.Click

@@ -1,9 +1,12 @@
+Imports System.Windows.Forms
+
 ''' <summary>
 ''' J29: firmware update of STM32 boards as FrmBootUpdateST joins ClsHwCom and 002's
 ''' OBE50_STM_Bootloader: boot start at LIN address 0x41, the ST boot link, id and version, the file
 ''' check, the upload and the return to the application. Hex/stm-ok.Hex is a valid application,
 ''' Hex/stm-boot.Hex also writes into the bootloader's area.
 ''' </summary>
+<Collection("Boot forms")>
 Public Class StmUpdateTests
 
     <Fact>
@@ -36,6 +39,37 @@ Public Class StmUpdateTests
             Dim flash As Byte() = File.ReadAllBytes(Path.Combine(board.Dir, "stm-flash.bin"))
             Assert.Equal(New Byte() {0, 0, 1, &H20, &HC1, &H91, 0, 8}, flash.Skip(&H9000).Take(8))
             Assert.Equal(New Byte() {&HDE, &HAD, &HBE, &HEF, 1, 2, 3, 4, &HFF}, flash.Skip(&H9800).Take(9))
+        End Using
+    End Sub
+
+    ' Boot start talks to LIN address 65; closing the form goes back to the application at 64, so the
+    ' monitor requests that resume before the main form reconnects reach the board.
+    <Fact>
+    Public Sub ClosingTheForm_ReturnsTheLinkToTheApplicationAddress()
+        WindowsFormsSynchronizationContext.AutoInstall = False
+        Using board As New BoardStandIn("OBE50_FW_v40.03.02")
+            Dim main As New FrmMain
+            Dim level As Ctlr_Userlevel = main.Controls.Find("Ctlr_Userlevel_Main", True)(0)
+            level.setlevel(Ctlr_Userlevel.enUI_Level.SERVICE)
+            Dim com As New ClsHwCom
+            com.OpenCom(False, board.Port, 19200, IO.Ports.Parity.None, 8, IO.Ports.StopBits.One)
+            Try
+                Using form As New FrmBootUpdateST With {.vCom = com}
+                    form.Show()
+                    CType(form.Controls.Find("Btn_BootModeStart", True)(0), Button).PerformClick()
+                    For i As Integer = 1 To 50
+                        If board.Log.Contains("STM cmd [02 FD]") Then Exit For
+                        Threading.Thread.Sleep(100)
+                    Next
+                    Threading.Thread.Sleep(500)
+                    form.Close()
+                End Using
+                Assert.Contains("LIN 41 0x4000", board.Log)
+                Assert.Equal(64, CInt(com.ComManager.Address))
+            Finally
+                level.setlevel(Ctlr_Userlevel.enUI_Level.USER)
+                com.ComManager.Disconnect()
+            End Try
         End Using
     End Sub
 
