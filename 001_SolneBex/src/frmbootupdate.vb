@@ -275,9 +275,10 @@ Public Class FrmBootUpdate
             Tbx_HexFile.Text = Filename
             FrmMain.Instance.FileMan.LocalStoreApp.LastFullHexName = Filename
             Dim e As New EventArgs
-            ' BootModeStart already reads the id. The second read below runs only if that one left
-            ' BootloaderReady False.
-            Btn_BootModeStart_Click(Me, e)
+            ' Below the service level Load has entered boot mode and read the id already; a second
+            ' boot request would reach the bootloader as commands. BootModeStart also reads the id.
+            ' The second read below runs only if that one left BootloaderReady False.
+            If Not BootloaderReady Then Btn_BootModeStart_Click(Me, e)
             Thread.Sleep(500)
             If Not BootloaderReady Then Btn_ReadId_Click(Me, e)
             If ((vCom._DeviceId <> 0) And BootloaderReady) Then

@@ -22,30 +22,24 @@ Public Class PicUpdateTests
         Return com
     End Function
 
-    ' The remote PROG_UPDATE path: a new form, shown, then AutomatedDownload of the file, at the
-    ' service level (below it the form's Load enters boot mode already). The test thread gets no
-    ' forms synchronization context: ClsHwCom waits on its tasks, and one that runs inline on this
-    ' thread would wait for itself.
+    ' The remote PROG_UPDATE path: a new form, shown (at the user level its Load enters boot mode and
+    ' reads the id), then AutomatedDownload of the file. The test thread gets no forms
+    ' synchronization context: ClsHwCom waits on its tasks, and one that runs inline on this thread
+    ' would wait for itself.
     <Fact>
     Public Sub AutomatedDownload_LeavesTheFileRowsInTheBoardMemory()
         WindowsFormsSynchronizationContext.AutoInstall = False
         Using board As New BoardStandIn("OBE4_FW_v40.04.00")
             Dim main As New FrmMain
-            Dim level As Ctlr_Userlevel = main.Controls.Find("Ctlr_Userlevel_Main", True)(0)
-            level.setlevel(Ctlr_Userlevel.enUI_Level.SERVICE)
             Dim com As ClsHwCom = OpenBoot(board)
-            Try
-                Using boot As New FrmBootUpdate With {.vCom = com}
-                    boot.Show()
-                    Assert.True(boot.AutomatedDownload(HexFile("pic-ok.Hex")))
-                    Dim check As New StreamReader(HexFile("pic-16k.Hex"))
-                    Assert.False(com.Btl_EEsizeFile(check))
-                    check.Close()
-                End Using
-            Finally
-                level.setlevel(Ctlr_Userlevel.enUI_Level.USER)
-                com.ComManager.Disconnect()
-            End Try
+            Using boot As New FrmBootUpdate With {.vCom = com}
+                boot.Show()
+                Assert.True(boot.AutomatedDownload(HexFile("pic-ok.Hex")))
+                Dim check As New StreamReader(HexFile("pic-16k.Hex"))
+                Assert.False(com.Btl_EEsizeFile(check))
+                check.Close()
+            End Using
+            com.ComManager.Disconnect()
 
             Assert.Equal("0.50.6", com._BootVersion)
             ' Word address 0x1200 is instruction 256 of the row at 0x1000: 3 bytes each.
