@@ -10,7 +10,7 @@ version=${1:-OBE50_FW_v40.03.02}; n=${2:-3}
 stubs=$(cd "$(dirname "$0")" && pwd); repo=$(dirname "$stubs"); prog=$repo/001_SolneBex/src/bin/Debug
 dir=${BOARD_DIR:-/tmp/board-standin}; mkdir -p "$dir"
 shim=$stubs/ptyshim/ptyshim.so; exe=$stubs/BoardStandIn/bin/Debug/net48/BoardStandIn.exe
-[ -f "$shim" ] || gcc -shared -fPIC -O2 -o "$shim" "$stubs/ptyshim/ptyshim.c" -ldl
+[ "$shim" -nt "$stubs/ptyshim/ptyshim.c" ] || gcc -shared -fPIC -O2 -o "$shim" "$stubs/ptyshim/ptyshim.c" -ldl
 [ -f "$exe" ] || dotnet build "$stubs/BoardStandIn" -nologo -v quiet >/dev/null
 if [ -f "$dir/pids" ]; then kill $(cat "$dir/pids") 2>/dev/null || true; sleep 0.3; fi
 rm -f "$dir/board" "$dir/port"
