@@ -5,7 +5,7 @@ Imports System.Windows.Forms
 ''' stand-in's PIC bootloader. The hex files are in Hex/: pic-ok.Hex passes the file check of the
 ''' stand-in's boot (EE.24K22), pic-16k.Hex is refused by it.
 ''' </summary>
-<Collection("Boot forms")>
+<Collection("Windows on the board stand-in")>
 Public Class PicUpdateTests
 
     Friend Shared Function HexFile(name As String) As String

@@ -6,7 +6,7 @@ Imports System.Windows.Forms
 ''' check, the upload and the return to the application. Hex/stm-ok.Hex is a valid application,
 ''' Hex/stm-boot.Hex also writes into the bootloader's area.
 ''' </summary>
-<Collection("Boot forms")>
+<Collection("Windows on the board stand-in")>
 Public Class StmUpdateTests
 
     <Fact>

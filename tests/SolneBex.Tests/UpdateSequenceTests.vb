@@ -6,7 +6,7 @@ Imports System.Windows.Forms
 ''' Data and calls Btl_EraseEEData, which reads the EE window that Read Id set on the form the
 ''' program shows (the default instance).
 ''' </summary>
-<Collection("Boot forms")>
+<Collection("Windows on the board stand-in")>
 Public Class UpdateSequenceTests
 
     <Fact>
