@@ -202,7 +202,7 @@ Public Class ClsHwCom
         OUT = Outputs
         [IN] = FORCE_PIN8
         DO2 = FORCE_PIN9
-        Lvdt0 = FORCE_CH0
+        Lvdt0 = Monitor1
         Mx = FORCE_CH1
         My = FORCE_CH2
     End Enum
@@ -1652,7 +1652,7 @@ Public Class ClsHwCom
         mon = Me.Cmd_MonAdd(mon.Mon, Sub(v) result = CInt(v))
         Me.Cmd_SetMon()
         Me.Cmd_ReqMon()
-        FrmMain.Instance.CrlMonitor.Monitor_Suspend(True)
+        FrmMain.Instance.CrlMonitor.Monitor_Suspend(False)
         Me.Cmd_MonRemove(mon)
 
 

@@ -71,6 +71,8 @@ Public Class CrlParam
     ''' </summary>
     Public Sub ListAddPar(ByVal comm As ClsHwCom, ByVal ParamArray ParRow() As Stc_ParRow)
         vCom = comm
+        ' A set not read or loaded yet has no rows (Nothing).
+        If ParRow Is Nothing Then ParRow = {}
         _ParRow = _ParRow.Concat(ParRow).ToArray()
         For Each row As Stc_ParRow In ParRow
             If row IsNot Nothing Then
@@ -122,8 +124,8 @@ Public Class CrlParam
         ElseIf row.VarType = en_CfgVarType.FRM_VAR_TP_STRING Then
             row.Val_Var_String = value.ToString
         Else
-            Dim raw As Long
-            If Not Long.TryParse(value.ToString, raw) OrElse Not SetRaw(row, raw) Then Return False
+            Dim raw As Double
+            If Not Double.TryParse(value.ToString, raw) OrElse Not SetRaw(row, CLng(raw)) Then Return False
         End If
 
         Refresh_Row(row)

@@ -305,6 +305,8 @@ Partial Public Class FrmMain
         CrlDiagnostic_Bar.Location = New System.Drawing.Point(ToolStrip1.Location.X + ToolStrip1.Width + 100, ToolStrip1.Location.Y)
         If My.Application.Run_mode <> My.MyApplication.En_AppRunMode.USE_REMOTE Then
             _TcpStartReq = True
+            ' The start timer may have ticked already while a start-up message box was open.
+            Timer_OnTime_Start.Enabled = True
         End If
         Icon = My.Resources.Continental
 

@@ -33,9 +33,9 @@ Partial Public Class FrmMain
         frmServer = New FrmServerCon()
         FlagMainFlagAbort = False
         RecParAR = New ClsStoreSet()
-        ' An upper bound of 0 gives a one-element array, not an empty one, and the same holds for
-        ' TraceAR.
-        MonAR = New ClsHwCom.MonitorSubscription(0) {}
+        ' Empty until the board or the saved monitor list fills it. An upper bound of 0 gives
+        ' TraceAR one element, not none.
+        MonAR = New ClsHwCom.MonitorSubscription(-1) {}
         TraceAR = New ClsHwCom.Stc_TraceRow(0) {}
         InitializeComponent()
         ' Instance is assigned only after InitializeComponent, and CrlDiagnostic_Load reads

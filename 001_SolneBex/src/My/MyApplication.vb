@@ -94,7 +94,7 @@ Namespace My
                     ' The quotes keep a path with spaces as one argument.
                     cmd_LN &= " FCFG=" & Chr(34) & Run_ConfFile & Chr(34)
                 End If
-                Dim ProcInfo As New ProcessStartInfo(Process.GetCurrentProcess.MainModule.FileName, cmd_LN)
+                Dim ProcInfo As New ProcessStartInfo(System.Windows.Forms.Application.ExecutablePath, cmd_LN)
                 ' The new copy gets the same working directory, so a relative config path points
                 ' to the same file.
                 ProcInfo.WorkingDirectory = IO.Directory.GetCurrentDirectory
