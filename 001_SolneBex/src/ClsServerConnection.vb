@@ -62,7 +62,7 @@ Public Class ClsServerConnection
             ServerStream.Write(OutStream, 0, OutStream.Length)
             ServerStream.Flush()
 
-            ServerStream.Read(bytesFrom, 0, ClientSocket.ReceiveBufferSize)
+            ServerStream.Read(bytesFrom, 0, bytesFrom.Length)
 
 
             ReceivedData = System.Text.Encoding.ASCII.GetString(bytesFrom, 0, bytesFrom.Length)
@@ -74,7 +74,7 @@ Public Class ClsServerConnection
             ServerStream.Write(OutStream, 0, OutStream.Length)
             ServerStream.Flush()
 
-            ServerStream.Read(bytesFrom, 0, ClientSocket.ReceiveBufferSize)
+            ServerStream.Read(bytesFrom, 0, bytesFrom.Length)
 
 
             ReceivedData = System.Text.Encoding.ASCII.GetString(bytesFrom, 0, bytesFrom.Length)
@@ -108,7 +108,7 @@ Public Class ClsServerConnection
             Valve_con.Flush()
 
             Dim bytesFrom1(100000) As Byte
-            Valve_con.Read(bytesFrom1, 0, ClientSocket.ReceiveBufferSize)
+            Valve_con.Read(bytesFrom1, 0, bytesFrom1.Length)
 
 
             ReceivedData = System.Text.Encoding.ASCII.GetString(bytesFrom1, 0, bytesFrom1.Length)
@@ -147,7 +147,7 @@ Public Class ClsServerConnection
             Valve_con.Flush()
 
             Dim bytesFrom1(100000) As Byte
-            Valve_con.Read(bytesFrom1, 0, ClientSocket.ReceiveBufferSize)
+            Valve_con.Read(bytesFrom1, 0, bytesFrom1.Length)
 
 
             ReceivedData = System.Text.Encoding.ASCII.GetString(bytesFrom1, 0, bytesFrom1.Length)
@@ -178,7 +178,7 @@ Public Class ClsServerConnection
             Valve_con.Flush()
 
             Dim bytesFrom1(100000) As Byte
-            Valve_con.Read(bytesFrom1, 0, ClientSocket.ReceiveBufferSize)
+            Valve_con.Read(bytesFrom1, 0, bytesFrom1.Length)
 
 
             ReceivedData = System.Text.Encoding.ASCII.GetString(bytesFrom1, 0, bytesFrom1.Length)

@@ -93,6 +93,10 @@ Public Class CrlComm
     ''' </summary>
     Public Sub CommOpCl(ByVal open As Boolean)
         Dim ok As Boolean = False
+        If My.Application.Run_mode = My.MyApplication.En_AppRunMode.USE_REMOTE Then
+            RemoteOpCl(open)
+            Return
+        End If
         Try
             If vCom.ComManager.Connected Then vCom.Disconnect()
             If open Then
@@ -127,6 +131,35 @@ Public Class CrlComm
     Private Sub Btn_Connect_Click(sender As Object, e As EventArgs) Handles Btn_Connect.Click
         CommOpCl(Not _Connected)
     End Sub
+
+#Region "Remote copy"
+    ''' <summary>
+    ''' Link to the REMOTE_USED copy that a USE_REMOTE start runs: its TCP service on IP= (or this
+    ''' machine), port 11100 + instance.
+    ''' </summary>
+    Private SrvConn As ClsServerConnection
+
+    ''' <summary>
+    ''' With MODE=USE_REMOTE the copy holds the board: Connect asks it to connect (the first time
+    ''' with the handshake) and shows its firmware string; Disconnect asks it to disconnect.
+    ''' </summary>
+    Private Sub RemoteOpCl(ByVal open As Boolean)
+        Label_fw.Text = ""
+        Try
+            If open And SrvConn Is Nothing Then
+                SrvConn = New ClsServerConnection(My.Application.Run_IP)
+                If Not SrvConn.connect().StartsWith("OK") Then SrvConn = Nothing
+            ElseIf SrvConn IsNot Nothing Then
+                SrvConn.Direct_Cmd(IIf(open, "VALVE_CONNECT", "VALVE_DISCONNECT"))
+            End If
+            ' The reply is GET_FW_REV = "<version>"; no copy or no reply leaves the label empty.
+            If open Then Label_fw.Text = SrvConn.Direct_Cmd("GET_FW_REV").Split(Chr(34))(1)
+        Catch ex As Exception
+        End Try
+        _Connected = Label_fw.Text <> ""
+        Btn_Connect.Text = IIf(_Connected, "Disconnect", "Connect")
+    End Sub
+#End Region
 
 #Region "Link check"
     ''' <summary>
