@@ -164,10 +164,10 @@ Public Class CrlComm
 #Region "Link check"
     ''' <summary>
     ''' A link closed under the panel (adapter removed, port reopened by another job) ends the
-    ''' connection.
+    ''' connection. A link through the remote copy has no port here.
     ''' </summary>
     Private Sub Tmr_CommChk_Tick(sender As Object, e As EventArgs) Handles Tmr_CommChk.Tick
-        If _Connected AndAlso Not vCom.ComManager.Connected Then CommOpCl(False)
+        If _Connected AndAlso SrvConn Is Nothing AndAlso Not vCom.ComManager.Connected Then CommOpCl(False)
     End Sub
 
     ''' <summary>
