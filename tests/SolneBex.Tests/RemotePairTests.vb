@@ -2,7 +2,7 @@
 ''' J02: MODE=USE_REMOTE starts a REMOTE_USED copy, which connects to the board, loads the file and
 ''' downloads it; the pair's client (ClsServerConnection) then talks to the copy over TCP.
 ''' </summary>
-<Collection("Program runs")>
+<Collection("Windows on the board stand-in")>
 Public Class RemotePairTests
 
     <Fact>
@@ -15,7 +15,7 @@ Public Class RemotePairTests
 
             Using master As New ProgramRun(board.Port, "MODE=USE_REMOTE", "FCFG=" & file)
                 ' The client shows its link in the main form's title, as in the master.
-                Dim main As New FrmMain
+                MonitorTests.NewMain()
                 Dim copy As New ClsServerConnection("127.0.0.1")
                 ProgramRun.Client().Close()
                 Assert.StartsWith("OK; VALVE_CONNECT;", copy.connect())

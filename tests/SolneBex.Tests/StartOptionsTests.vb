@@ -1,7 +1,7 @@
 ''' <summary>
 ''' J01: the start options the program reads.
 ''' </summary>
-<Collection("Program runs")>
+<Collection("Windows on the board stand-in")>
 Public Class StartOptionsTests
 
     <Fact>

@@ -2,7 +2,7 @@
 ''' J30: the program's TCP service, driven by a local client; the commands that reach the board go
 ''' to the board stand-in.
 ''' </summary>
-<Collection("Program runs")>
+<Collection("Windows on the board stand-in")>
 Public Class TcpRemoteControlTests
 
     <Fact>
