@@ -67,7 +67,7 @@ Public Class CrlParam
 
     ''' <summary>
     ''' The rows are kept by reference, so edits land in the caller's list. comm may be Nothing for a
-    ''' list loaded from a file.
+    ''' list loaded from a file. Each row listed is flagged for the printed report.
     ''' </summary>
     Public Sub ListAddPar(ByVal comm As ClsHwCom, ByVal ParamArray ParRow() As Stc_ParRow)
         vCom = comm
@@ -76,6 +76,7 @@ Public Class CrlParam
             If row IsNot Nothing Then
                 Dim gr As DataGridViewRow = DGW_Param.Rows(DGW_Param.Rows.Add())
                 gr.Tag = row
+                row.print = True
                 FillRow(gr)
             End If
         Next

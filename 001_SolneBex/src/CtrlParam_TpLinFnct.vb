@@ -1153,11 +1153,17 @@ Public Class CtrlParam_TpLinFnct
         Me.UpdateValuesLines()
     End Sub
     ''' <summary>
-    ''' Both subs leave result unchanged.
+    ''' Polynomial state and order as the two boxes show them; the complete form adds the
+    ''' coefficient/shift pairs of both sides.
     ''' </summary>
     Public Shared Shadows Sub GetSimplifiedValue(ByVal d As IxdeDex.Communication.SOLVETROProtocol.Stc_ParRow, ByRef result As String)
+        Dim v As stc_Frm_Var_LinFnc = d.Val_Var_LinFnc
+        result = "Polynomial = " & If(v.Active = 0, "Not Active", "Active") & " - Order = " & (v.Type + 1)
     End Sub
 
     Public Shared Shadows Sub GetCompleteValue(ByVal d As IxdeDex.Communication.SOLVETROProtocol.Stc_ParRow, ByRef result As String)
+        GetSimplifiedValue(d, result)
+        result &= vbCr & "Positive coef/shift = " & String.Join(" ", d.Val_Var_LinFnc.Pcoef.Array.Select(Function(c) c.Coef & "/" & c.Shf))
+        result &= vbCr & "Negative coef/shift = " & String.Join(" ", d.Val_Var_LinFnc.Ncoef.Array.Select(Function(c) c.Coef & "/" & c.Shf))
     End Sub
 End Class

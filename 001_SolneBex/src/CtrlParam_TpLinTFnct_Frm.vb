@@ -77,10 +77,18 @@ Public Class CtrlParam_TpLinTFnct_Frm
     End Sub
 
 
+    ''' <summary>
+    ''' Curve type and point counts; the complete form adds the x;y points of both sides.
+    ''' </summary>
     Public Shared Sub GetSimplifiedValue(d As IxdeDex.Communication.SOLVETROProtocol.Stc_ParRow, ByRef result As String)
-
+        Dim v As IxdeDex.Communication.SOLVETROProtocol.stc_Frm_Var_LinTFnc = d.Val_Var_LinTFnc
+        v.InitializeInfo(d.Format)
+        result = "Type = " & v.Type.ToString & " - Positive points = " & v.Npts_p & " - Negative points = " & v.Npts_n
     End Sub
     Public Shared Sub GetCompleteValue(d As IxdeDex.Communication.SOLVETROProtocol.Stc_ParRow, ByRef result As String)
-
+        GetSimplifiedValue(d, result)
+        Dim v As IxdeDex.Communication.SOLVETROProtocol.stc_Frm_Var_LinTFnc = d.Val_Var_LinTFnc
+        result &= vbCr & "Positive x;y = " & String.Join(" ", v.xp.Select(Function(x, i) x & ";" & v.yp(i)))
+        result &= vbCr & "Negative x;y = " & String.Join(" ", v.xn.Select(Function(x, i) x & ";" & v.yn(i)))
     End Sub
 End Class

@@ -138,8 +138,12 @@ Public Class CtrlParam_TpNum : Inherits CtrlParam_Tp
 
   'Funzioni di conversione SOLVETROValue
   Public Shared Sub GetSimplifiedValue(ByVal d As Stc_ParRow, ByRef result As String)
+    result = "Value = " & d.ConvertedValue
+    If Not String.IsNullOrEmpty(d.Format) Then result &= " " & d.Format.Split(";"c)(0)
   End Sub
 
   Public Shared Sub GetCompleteValue(ByVal d As Stc_ParRow, ByRef result As String)
+    GetSimplifiedValue(d, result)
+    result &= vbCr & "Raw value = " & d.Val
   End Sub
 End Class

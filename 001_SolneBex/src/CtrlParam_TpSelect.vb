@@ -94,9 +94,18 @@ Public Class CtrlParam_TpSelect
     End Sub
 
     Public Shared Sub GetSimplifiedValue(ByVal d As IxdeDex.Communication.SOLVETROProtocol.Stc_ParRow, ByRef result As String)
+        result = "Value = " & d.ConvertedValue
     End Sub
 
+    ''' <summary>
+    ''' The chosen option, then one line per option of Format with the value that selects it.
+    ''' </summary>
     Public Shared Sub GetCompleteValue(ByVal d As IxdeDex.Communication.SOLVETROProtocol.Stc_ParRow, ByRef result As String)
+        result = "Value = " & d.Val & " : " & d.ConvertedValue
+        Dim values() As String = d.Format.Split(","c)
+        For idx As Integer = 0 To values.Length - 1
+            result &= vbCr & idx & " = " & values(idx)
+        Next
     End Sub
 
 

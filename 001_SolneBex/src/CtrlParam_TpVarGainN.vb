@@ -1354,9 +1354,20 @@ Public Class CtrlParam_TpVarGainN
         End If
     End Sub
 
+    ''' <summary>
+    ''' Reference/gain of the lower, intermediate and upper points and the curve type of each side;
+    ''' the complete form adds each side's x;y points.
+    ''' </summary>
     Public Shared Sub GetSimplifiedValue(d As Stc_ParRow, ByRef result As String)
+        Dim v As stc_Frm_Var_VarGainN = d.Val_Var_VarGainN
+        result = "Ref/Gain Lower = " & v.GLowerRef & "/" & v.GLowerGain & " - Interm = " & v.GIntermRef & "/" & v.GIntermGain & " - Upper = " & v.GUpperRef & "/" & v.GUpperGain
+        result &= vbCr & "Type N = " & v.NSide.CurvType.ToString & " - Type P = " & v.PSide.CurvType.ToString
     End Sub
     Public Shared Sub GetCompleteValue(d As Stc_ParRow, ByRef result As String)
+        GetSimplifiedValue(d, result)
+        Dim v As stc_Frm_Var_VarGainN = d.Val_Var_VarGainN
+        result &= vbCr & "N side x;y = " & String.Join(" ", v.NSide.x.Select(Function(x, i) x & ";" & v.NSide.y(i)))
+        result &= vbCr & "P side x;y = " & String.Join(" ", v.PSide.x.Select(Function(x, i) x & ";" & v.PSide.y(i)))
     End Sub
 #End Region
 

@@ -145,6 +145,48 @@ Partial Public Class FrmMain
 
         End If
     End Sub
+
+    ''' <summary>
+    ''' One page of the parameter print: the form title and page number, then per row flagged for
+    ''' print "ID - Name", its description and its value lines (simplified or complete). A row's
+    ''' lines go on over the page break; after the last row the counters start again at 0.
+    ''' </summary>
+    Private Sub PrintParameters_PrintPage(sender As Object, e As Printing.PrintPageEventArgs) Handles PrintParameters.PrintPage
+        Dim fnt As New Font("Courier New", 8)
+        Dim lineHeight As Single = fnt.GetHeight(e.Graphics)
+        Dim rows() As IxdeDex.Communication.SOLVETROProtocol.Stc_ParRow = RecParAR.Param.ParmList
+        ' OriginAtMargins puts (0, 0) at the top-left margin; the margins bound the body.
+        xMargin = e.MarginBounds.Width
+        yMargin = e.MarginBounds.Height
+        PageNum += 1
+        e.Graphics.DrawString(FormMainText, fnt, Brushes.Black, 0, 0)
+        e.Graphics.DrawString("Page " & PageNum, fnt, Brushes.Black, xMargin, 0, New StringFormat With {.Alignment = StringAlignment.Far})
+        Dim y As Single = 2 * lineHeight
+        While parCounter < rows.Length
+            Dim d As IxdeDex.Communication.SOLVETROProtocol.Stc_ParRow = rows(parCounter)
+            If d.print Then
+                Dim value As String = If(simplified, ParRowToStringConverter.GetSimplifiedValue(d), ParRowToStringConverter.GetCompleteValue(d))
+                Dim lines() As String = (d.ID_str & " - " & d.Name & vbCr & d.Descr & vbCr & value.Replace(vbLf, "")).Split(vbCr)
+                parCounterCountLines = lines.Length
+                If parCounterRemainLines = 0 Then parCounterRemainLines = parCounterCountLines
+                While parCounterRemainLines > 0
+                    If y + lineHeight > yMargin Then
+                        e.HasMorePages = True
+                        Return
+                    End If
+                    Dim line As Integer = parCounterCountLines - parCounterRemainLines
+                    e.Graphics.DrawString(lines(line).Trim, fnt, Brushes.Black, If(line = 0, 0, xMargin / 10), y)
+                    y += lineHeight
+                    parCounterRemainLines -= 1
+                End While
+                y += lineHeight / 2
+            End If
+            parCounter += 1
+        End While
+        e.HasMorePages = False
+        PageNum = 0
+        parCounter = 0
+    End Sub
     Sub ClientsBoardParEEWrite(sender As Object, e As SendEventArgsClsSrv) Handles SrvService.ClientsBoardParEEWrite
         If Me.InvokeRequired Then
             Dim d As New ClientsBoardParEEWrite_CallBack(AddressOf ClientsBoardParEEWrite)

@@ -2,8 +2,8 @@ Imports IxdeDex.Communication.SOLVETROProtocol
 
 ''' <summary>
 ''' Text of a parameter row's value for the PDF report. The editor of the row's VarType gives the
-''' text; where it gives none, simple types fall back to "Value = " and the row's ConvertedValue
-''' (with its unit), which the report prints inline. Multi-line text is separated by vbCr.
+''' text; types with no editor fall back to "Value = " and the row's ConvertedValue, which the
+''' report prints inline. Multi-line text is separated by vbCr.
 ''' </summary>
 Public Class ParRowToStringConverter
 
@@ -38,11 +38,7 @@ Public Class ParRowToStringConverter
     End Function
 
     Private Shared Function Fallback(ByVal d As Stc_ParRow) As String
-        Dim unit As String = ""
-        If d.VarType < en_CfgVarType.FRM_VAR_TP_STRUCT And d.VarType <> en_CfgVarType.FRM_VAR_TP_SEL_UCHAR And Not String.IsNullOrEmpty(d.Format) Then
-            unit = " " & d.Format.Split(";"c)(0)
-        End If
-        Return "Value = " & d.ConvertedValue & unit
+        Return "Value = " & d.ConvertedValue
     End Function
 
 End Class

@@ -13,6 +13,10 @@ Public Class PdfPrint
     Public Shared ReadOnly Property cParSpace As String = " "
     Public Shared ReadOnly Property cParSpaceBig As String = "     "
 
+    Shared Sub New()
+        PdfSharp.Fonts.GlobalFontSettings.FontResolver = New PdfFontResolver
+    End Sub
+
     Public Sub New(ByRef owner As Form)
         Me.owner = owner
         settings = New PdfPrinterSettings
