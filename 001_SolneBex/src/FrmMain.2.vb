@@ -138,6 +138,7 @@ Partial Public Class FrmMain
             Me.Invoke(d, New Object() {sender, e})
         Else
             simplified = True
+            PrintParameters.PrinterSettings.PrintToFile = True
             PrintParameters.PrinterSettings.PrintFileName = e.NameFile
             PrintParameters.DocumentName = e.NameFile
             PrintParameters.Print()
@@ -153,15 +154,17 @@ Partial Public Class FrmMain
     ''' </summary>
     Private Sub PrintParameters_PrintPage(sender As Object, e As Printing.PrintPageEventArgs) Handles PrintParameters.PrintPage
         Dim fnt As New Font("Courier New", 8)
-        Dim lineHeight As Single = fnt.GetHeight(e.Graphics)
         Dim rows() As IxdeDex.Communication.SOLVETROProtocol.Stc_ParRow = RecParAR.Param.ParmList
-        ' OriginAtMargins puts (0, 0) at the top-left margin; the margins bound the body.
-        xMargin = e.MarginBounds.Width
-        yMargin = e.MarginBounds.Height
+        ' Drawn in points; OriginAtMargins puts (0, 0) at the top-left margin and the margins
+        ' (hundredths of an inch) bound the body.
+        e.Graphics.PageUnit = GraphicsUnit.Point
+        Dim lineHeight As Single = fnt.GetHeight(e.Graphics)
+        xMargin = e.MarginBounds.Width * 72 / 100
+        yMargin = e.MarginBounds.Height * 72 / 100
         PageNum += 1
         e.Graphics.DrawString(FormMainText, fnt, Brushes.Black, 0, 0)
-        e.Graphics.DrawString("Page " & PageNum, fnt, Brushes.Black, xMargin, 0, New StringFormat With {.Alignment = StringAlignment.Far})
-        Dim y As Single = 2 * lineHeight
+        e.Graphics.DrawString("Page " & PageNum, fnt, Brushes.Black, xMargin, lineHeight, New StringFormat With {.Alignment = StringAlignment.Far})
+        Dim y As Single = 3 * lineHeight
         While parCounter < rows.Length
             Dim d As IxdeDex.Communication.SOLVETROProtocol.Stc_ParRow = rows(parCounter)
             If d.print Then
