@@ -6,6 +6,10 @@ Imports PdfSharp.Pdf.Content
 Imports PdfSharp.Pdf.Content.Objects
 Imports PdfSharp.Pdf.IO
 
+' Windows Forms and GDI+ (libgdiplus, pango) under Mono are not safe across threads: the test
+' classes of this assembly run one after the other.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' J16 PDF report (PdfPrint) and the parameter print of FrmMain (PrintParameters, TCP PARAM_PRINT).
 ''' </summary>
