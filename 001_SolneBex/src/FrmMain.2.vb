@@ -138,12 +138,57 @@ Partial Public Class FrmMain
             Me.Invoke(d, New Object() {sender, e})
         Else
             simplified = True
+            PrintParameters.PrinterSettings.PrintToFile = True
             PrintParameters.PrinterSettings.PrintFileName = e.NameFile
             PrintParameters.DocumentName = e.NameFile
             PrintParameters.Print()
             e.Res = SendEventArgsClsSrv.enResult.OK
 
         End If
+    End Sub
+
+    ''' <summary>
+    ''' One page of the parameter print: the form title and page number, then per row flagged for
+    ''' print "ID - Name", its description and its value lines (simplified or complete). A row's
+    ''' lines go on over the page break; after the last row the counters start again at 0.
+    ''' </summary>
+    Private Sub PrintParameters_PrintPage(sender As Object, e As Printing.PrintPageEventArgs) Handles PrintParameters.PrintPage
+        Dim fnt As New Font("Courier New", 8)
+        Dim rows() As IxdeDex.Communication.SOLVETROProtocol.Stc_ParRow = RecParAR.Param.ParmList
+        ' Drawn in points; OriginAtMargins puts (0, 0) at the top-left margin and the margins
+        ' (hundredths of an inch) bound the body.
+        e.Graphics.PageUnit = GraphicsUnit.Point
+        Dim lineHeight As Single = fnt.GetHeight(e.Graphics)
+        xMargin = e.MarginBounds.Width * 72 / 100
+        yMargin = e.MarginBounds.Height * 72 / 100
+        PageNum += 1
+        e.Graphics.DrawString(FormMainText, fnt, Brushes.Black, 0, 0)
+        e.Graphics.DrawString("Page " & PageNum, fnt, Brushes.Black, xMargin, lineHeight, New StringFormat With {.Alignment = StringAlignment.Far})
+        Dim y As Single = 3 * lineHeight
+        While parCounter < rows.Length
+            Dim d As IxdeDex.Communication.SOLVETROProtocol.Stc_ParRow = rows(parCounter)
+            If d.print Then
+                Dim value As String = If(simplified, ParRowToStringConverter.GetSimplifiedValue(d), ParRowToStringConverter.GetCompleteValue(d))
+                Dim lines() As String = (d.ID_str & " - " & d.Name & vbCr & d.Descr & vbCr & value.Replace(vbLf, "")).Split(vbCr)
+                parCounterCountLines = lines.Length
+                If parCounterRemainLines = 0 Then parCounterRemainLines = parCounterCountLines
+                While parCounterRemainLines > 0
+                    If y + lineHeight > yMargin Then
+                        e.HasMorePages = True
+                        Return
+                    End If
+                    Dim line As Integer = parCounterCountLines - parCounterRemainLines
+                    e.Graphics.DrawString(lines(line).Trim, fnt, Brushes.Black, If(line = 0, 0, xMargin / 10), y)
+                    y += lineHeight
+                    parCounterRemainLines -= 1
+                End While
+                y += lineHeight / 2
+            End If
+            parCounter += 1
+        End While
+        e.HasMorePages = False
+        PageNum = 0
+        parCounter = 0
     End Sub
     Sub ClientsBoardParEEWrite(sender As Object, e As SendEventArgsClsSrv) Handles SrvService.ClientsBoardParEEWrite
         If Me.InvokeRequired Then
