@@ -57,8 +57,7 @@ Partial Class CrlParam
         '
         'Btn_Expand
         '
-        Me.Btn_Expand.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Btn_Expand.Location = New System.Drawing.Point(580, 1)
+        Me.Btn_Expand.Location = New System.Drawing.Point(210, 1)
         Me.Btn_Expand.Name = "Btn_Expand"
         Me.Btn_Expand.Size = New System.Drawing.Size(95, 23)
         Me.Btn_Expand.TabIndex = 2

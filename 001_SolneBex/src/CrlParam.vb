@@ -372,10 +372,14 @@ Public Class CrlParam
             ' LinFnct has no form of its own: a plain dialog holds it at its full size.
             Dim tp As CtrlParam_TpLinFnct = ed
             Dim sz As Size = tp.Size
-            Using frm As New Form With {.Text = tp.Ppar.Name & " - " & tp.Ppar.Descr, .ClientSize = New Size(760, 565), .StartPosition = FormStartPosition.CenterParent}
+            ' Its full view reads the units of the X monitor, and its reads sample Y: the forced
+            ' reference and the feedback, unless chosen before.
+            If tp.CrlMonitorElm_X.MonRowReq Is Nothing Then tp.CrlMonitorElm_X.SelMonitorByName("R1_Final")
+            If tp.CrlMonitorElm_Y.MonRowReq Is Nothing Then tp.CrlMonitorElm_Y.SelMonitorByName("F1_Final")
+            Using frm As New Form With {.Text = tp.Ppar.Name & " - " & tp.Ppar.Descr, .ClientSize = sz, .StartPosition = FormStartPosition.CenterParent}
+                tp.SetPreview(False)
                 tp.Dock = DockStyle.Fill
                 frm.Controls.Add(tp)
-                tp.SetPreview(False)
                 frm.ShowDialog(Me)
                 tp.SetPreview(True)
                 tp.ForceOff()
