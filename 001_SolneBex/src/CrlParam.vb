@@ -317,8 +317,9 @@ Public Class CrlParam
                     ed = tp
             End Select
         End If
-        Ctrl_TP = ed
+        ' The editors' Load works on the row, so it is given before the panel shows them.
         If ed IsNot Nothing Then LoadEditor(ed, row)
+        Ctrl_TP = ed
     End Sub
 
     Private Sub LoadEditor(ByVal ed As CtrlParam_Tp, ByVal row As Stc_ParRow)
