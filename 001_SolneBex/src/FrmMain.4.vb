@@ -106,7 +106,7 @@ Partial Public Class FrmMain
                       CType(MsgBoxStyle.Question + MsgBoxStyle.YesNo,
                   MsgBoxStyle), "Format Board Memory")
         If RrispMsg = MsgBoxResult.Yes Then
-            CrlComm.vCom.Cmd_EELoadBase(ClsHwCom.en_ReLoad.enRELOAD_ROM_CAL)
+            CrlComm.vCom.Cmd_EELoadBase(ClsHwCom.en_ReLoad.enRELOAD_FORMAT)
             Threading.Thread.Sleep(1000)
             If Ckb_CmdCompleteSequence.Checked = True Then
                 Threading.Thread.Sleep(100)

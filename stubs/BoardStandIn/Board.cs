@@ -138,6 +138,13 @@ namespace BoardStandIn
         {
             int ext = type - 0x51, tab = p.Length > 0 ? p[0] : 0;
             var rows = tab >= 1 && tab <= 3 ? Tables[tab] : null;
+            // Request types listed (hex) in a file "nack" beside the pty get a NACK, to show a program's error path.
+            var nack = Path.Combine(DumpDir, "nack");
+            if (File.Exists(nack) && File.ReadAllText(nack).Split(',', ' ', '\n').Contains(type.ToString("X")))
+            {
+                Reply(addr, 0x30);
+                return;
+            }
             switch (type)
             {
                 case 0x200: Reply(addr, 0x201, Encoding.ASCII.GetBytes(Version + "\0")); return;
