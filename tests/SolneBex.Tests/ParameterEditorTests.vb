@@ -1,0 +1,40 @@
+''' <summary>
+''' J08: a curve editor opens on the row the parameter list gives it, and a value edited for that
+''' row reaches the board.
+''' </summary>
+Public Class ParameterEditorTests
+
+    <Fact>
+    Public Sub GainCurveEditor_OpensOnItsRowAndAnEditReachesTheBoard()
+        ' The program's calls block on tasks whose continuations a Windows Forms context on this
+        ' unpumped thread would hold, so controls made here install none.
+        Windows.Forms.WindowsFormsSynchronizationContext.AutoInstall = False
+        Using board As New BoardStandIn("OBE4_FW_v40.04.00"), frm As New Windows.Forms.Form
+            Dim com As New ClsHwCom
+            com.OpenCom(False, board.Port, 19200, IO.Ports.Parity.None, 8, IO.Ports.StopBits.One)
+            Assert.True(com.Cmd_QueryVers(False))
+            Dim pars As Stc_ParRow() = com.Cmd_QueryPar(com.Extra_ExtededConf_Supported)
+
+            ' As CrlParam.ShowEditor does: the row first, since the editor's Load works out its
+            ' curve from it.
+            Dim editor As New CtrlParam_TpVarGainN
+            editor.Ppar = pars.First(Function(r) r.Name = "Gain_NL")
+            frm.Controls.Add(editor)
+            frm.Show()
+            Windows.Forms.Application.DoEvents()
+
+            Dim list As New CrlParam
+            Dim level As New Ctlr_Userlevel
+            level.setlevel(Ctlr_Userlevel.enUI_Level.DEVELOPER)
+            list.SetUserLevel(level)
+            list.ListAddPar(com, pars)
+            AddHandler list.ParmSend, Sub() com.Cmd_SetPar(list.SearchParam("Gain_NL"))
+            Dim gain = CType(CType(list.ValueParam("Gain_NL"), stc_Frm_Var_VarGainN).Clone(), stc_Frm_Var_VarGainN)
+            gain.GUpperGain = 150
+            Assert.True(list.ValueParamSet("Gain_NL", gain))
+            Assert.Contains("LIN 40 0x0064 [17 00 10 02 F0 D8 64 00 00 00 64 00 10 27 96 00", board.Log)
+            com.ComManager.Disconnect()
+        End Using
+    End Sub
+
+End Class
