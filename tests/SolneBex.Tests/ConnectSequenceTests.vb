@@ -2,35 +2,30 @@
 ''' J04: the connection panel opens the board's port, reads its version, and then the tables load
 ''' through the connection it owns; a board that does not answer leaves the panel usable.
 ''' </summary>
+<Collection("Windows on the board stand-in")>
 Public Class ConnectSequenceTests
 
     <Fact>
-    Public Sub Connect_IdentifiesTheBoardAndLoadsItsTables()
-        ' The program's calls block on tasks whose continuations a Windows Forms context on this
-        ' unpumped thread would hold, so controls made here install none.
-        Windows.Forms.WindowsFormsSynchronizationContext.AutoInstall = False
-        Using board As New BoardStandIn("OBE10_FW_v40.01.00")
-            Dim comm As New CrlComm
-            Dim events As New List(Of String)
-            AddHandler comm.Connection, Sub() events.Add("Connection")
-            AddHandler comm.ConnectionClose, Sub() events.Add("Close")
+    Public Sub Connect_LoadsTheBoard_NamesTheValveAndShowsItsTabs_DisconnectResetsThem()
+        Using board As New BoardStandIn("OBE50_FW_v40.03.02")
+            Dim main As FrmMain = MonitorTests.NewMain()
+            Dim comm As CrlComm = MonitorTests.Child(Of CrlComm)(main, "CrlComm")
+            Dim tabs As Windows.Forms.TabControl = MonitorTests.Child(Of Windows.Forms.TabControl)(main, "TabCtrl_Pages")
+            Dim names = Function() tabs.TabPages.Cast(Of Windows.Forms.TabPage).Select(Function(p) p.Name).ToArray()
             comm.CommFixComm(board.Port)
 
             comm.CommOpCl(True)
-            Assert.Equal({"Connection"}, events)
-            Assert.Equal("OBE10_FW_v40.01.00", comm.Controls("Label_fw").Text)
-            Assert.Equal(ClsHwCom.enBoardType.Obe10, comm.vCom.BoardType)
-            Dim pars As Stc_ParRow() = comm.vCom.Cmd_QueryPar(comm.vCom.Extra_ExtededConf_Supported)
-            Assert.Equal("DS3-50", comm.vCom.Valve_Type)
-            Assert.Equal("SN-4711", comm.vCom.Valve_SN)
-            Assert.Contains(pars, Function(r) r.Name = "HW_type")
-            Assert.NotEmpty(comm.vCom.Cmd_QueryMon(comm.vCom.Extra_ExtededConf_Supported))
-            ' The extended table request of a version 40 board.
-            Assert.Contains("LIN 40 0x0191 [02]", board.Log)
+            Assert.Equal("OBE50_FW_v40.03.02", comm.Controls("Label_fw").Text)
+            Assert.EndsWith("[ DS3-50 = SN-4711 ]", main.Text)
+            Assert.Equal({"TabPg_Param"}, names())
+            ' Parameters (tables 2 and 1), then monitors and traces (table 3, the second time by its values).
+            Assert.Contains("LIN 40 0x0191 [02]" & vbLf & "LIN 40 0x0FF2 [01]" & vbLf & "LIN 40 0x0191 [01]" & vbLf & "LIN 40 0x0FF2 [03]" & vbLf & "LIN 40 0x0191 [03]", board.Log)
+            Assert.Contains("LIN 40 0x0FF1 [03]", board.Log)
+            Assert.NotNull(MonitorTests.Child(Of CrlParam)(main, "CrlParam_All").SearchParam("HW_type"))
 
             comm.CommOpCl(False)
-            Assert.Equal({"Connection", "Close"}, events)
             Assert.False(comm.vCom.ComManager.Connected)
+            Assert.Equal({"TabPg_Empty"}, names())
             Assert.Equal("Connect", comm.Controls("Btn_Connect").Text)
         End Using
     End Sub

@@ -1,6 +1,7 @@
 ''' <summary>
 ''' J05: the traffic window shows the frames of the link while it is open, and nothing after.
 ''' </summary>
+<Collection("Windows on the board stand-in")>
 Public Class LinkTrafficWindowTests
 
     Private Shared Function Pump(ByVal frm As FrmComMsg) As String
@@ -17,21 +18,26 @@ Public Class LinkTrafficWindowTests
         ' unpumped thread would hold, so controls made here install none.
         Windows.Forms.WindowsFormsSynchronizationContext.AutoInstall = False
         Using board As New BoardStandIn("OBE4_FW_v40.04.00")
-            Dim com As New ClsHwCom
-            com.OpenCom(False, board.Port, 19200, IO.Ports.Parity.None, 8, IO.Ports.StopBits.One)
-            Dim frm As New FrmComMsg
-            com.OpenMsgForm(frm)
+            ' On a thread of its own, so pumping its window runs no other test's timers.
+            Assert.True(EdmMPageTests.OwnThread(
+                Function()
+                    Dim com As New ClsHwCom
+                    com.OpenCom(False, board.Port, 19200, IO.Ports.Parity.None, 8, IO.Ports.StopBits.One)
+                    Dim frm As New FrmComMsg
+                    com.OpenMsgForm(frm)
 
-            Assert.True(com.Cmd_QueryVers(False))
-            Dim shown As String = Pump(frm)
-            Assert.Contains("TX", shown)
-            Assert.Contains("RX", shown)
+                    Assert.True(com.Cmd_QueryVers(False))
+                    Dim shown As String = Pump(frm)
+                    Assert.Contains("TX", shown)
+                    Assert.Contains("RX", shown)
 
-            ' Closed, the window is disposed: a frame still posted to it would fail the query.
-            frm.Close()
-            Assert.True(frm.IsDisposed)
-            Assert.True(com.Cmd_QueryVers(False))
-            com.ComManager.Disconnect()
+                    ' Closed, the window is disposed: a frame still posted to it would fail the query.
+                    frm.Close()
+                    Assert.True(frm.IsDisposed)
+                    Assert.True(com.Cmd_QueryVers(False))
+                    com.ComManager.Disconnect()
+                    Return True
+                End Function))
         End Using
     End Sub
 

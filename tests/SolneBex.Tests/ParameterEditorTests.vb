@@ -2,6 +2,7 @@
 ''' J08: a curve editor opens on the row the parameter list gives it, and a value edited for that
 ''' row reaches the board.
 ''' </summary>
+<Collection("Windows on the board stand-in")>
 Public Class ParameterEditorTests
 
     <Fact>
@@ -17,11 +18,15 @@ Public Class ParameterEditorTests
 
             ' As CrlParam.ShowEditor does: the row first, since the editor's Load works out its
             ' curve from it.
+            Dim failure As Exception = Nothing
+            Dim onError As Threading.ThreadExceptionEventHandler = Sub(s, e) failure = e.Exception
+            AddHandler Windows.Forms.Application.ThreadException, onError
             Dim editor As New CtrlParam_TpVarGainN
             editor.Ppar = pars.First(Function(r) r.Name = "Gain_NL")
             frm.Controls.Add(editor)
             frm.Show()
-            Windows.Forms.Application.DoEvents()
+            RemoveHandler Windows.Forms.Application.ThreadException, onError
+            Assert.Null(failure)
 
             Dim list As New CrlParam
             Dim level As New Ctlr_Userlevel

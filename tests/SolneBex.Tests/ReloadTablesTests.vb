@@ -2,6 +2,7 @@
 ''' J06: the tables load into the parameter list; loading again reads only the values of a table
 ''' whose signature the connection knows.
 ''' </summary>
+<Collection("Windows on the board stand-in")>
 Public Class ReloadTablesTests
 
     <Fact>
