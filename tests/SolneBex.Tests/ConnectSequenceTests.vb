@@ -27,6 +27,7 @@ Public Class ConnectSequenceTests
             Assert.False(comm.vCom.ComManager.Connected)
             Assert.Equal({"TabPg_Empty"}, names())
             Assert.Equal("Connect", comm.Controls("Btn_Connect").Text)
+            main.Dispose()
         End Using
     End Sub
 
