@@ -8,26 +8,30 @@ Public Class ConnectSequenceTests
     <Fact>
     Public Sub Connect_LoadsTheBoard_NamesTheValveAndShowsItsTabs_DisconnectResetsThem()
         Using board As New BoardStandIn("OBE50_FW_v40.03.02")
-            Dim main As FrmMain = MonitorTests.NewMain()
-            Dim comm As CrlComm = MonitorTests.Child(Of CrlComm)(main, "CrlComm")
-            Dim tabs As Windows.Forms.TabControl = MonitorTests.Child(Of Windows.Forms.TabControl)(main, "TabCtrl_Pages")
-            Dim names = Function() tabs.TabPages.Cast(Of Windows.Forms.TabPage).Select(Function(p) p.Name).ToArray()
-            comm.CommFixComm(board.Port)
+            ' On a thread of its own, which takes the main form's page timers with it when it ends.
+            Assert.True(EdmMPageTests.OwnThread(
+                Function()
+                    Dim main As FrmMain = MonitorTests.NewMain()
+                    Dim comm As CrlComm = MonitorTests.Child(Of CrlComm)(main, "CrlComm")
+                    Dim tabs As Windows.Forms.TabControl = MonitorTests.Child(Of Windows.Forms.TabControl)(main, "TabCtrl_Pages")
+                    Dim names = Function() tabs.TabPages.Cast(Of Windows.Forms.TabPage).Select(Function(p) p.Name).ToArray()
+                    comm.CommFixComm(board.Port)
 
-            comm.CommOpCl(True)
-            Assert.Equal("OBE50_FW_v40.03.02", comm.Controls("Label_fw").Text)
-            Assert.EndsWith("[ DS3-50 = SN-4711 ]", main.Text)
-            Assert.Equal({"TabPg_Param"}, names())
-            ' Parameters (tables 2 and 1), then monitors and traces (table 3, the second time by its values).
-            Assert.Contains("LIN 40 0x0191 [02]" & vbLf & "LIN 40 0x0FF2 [01]" & vbLf & "LIN 40 0x0191 [01]" & vbLf & "LIN 40 0x0FF2 [03]" & vbLf & "LIN 40 0x0191 [03]", board.Log)
-            Assert.Contains("LIN 40 0x0FF1 [03]", board.Log)
-            Assert.NotNull(MonitorTests.Child(Of CrlParam)(main, "CrlParam_All").SearchParam("HW_type"))
+                    comm.CommOpCl(True)
+                    Assert.Equal("OBE50_FW_v40.03.02", comm.Controls("Label_fw").Text)
+                    Assert.EndsWith("[ DS3-50 = SN-4711 ]", main.Text)
+                    Assert.Equal({"TabPg_Param"}, names())
+                    ' Parameters (tables 2 and 1), then monitors and traces (table 3, the second time by its values).
+                    Assert.Contains("LIN 40 0x0191 [02]" & vbLf & "LIN 40 0x0FF2 [01]" & vbLf & "LIN 40 0x0191 [01]" & vbLf & "LIN 40 0x0FF2 [03]" & vbLf & "LIN 40 0x0191 [03]", board.Log)
+                    Assert.Contains("LIN 40 0x0FF1 [03]", board.Log)
+                    Assert.NotNull(MonitorTests.Child(Of CrlParam)(main, "CrlParam_All").SearchParam("HW_type"))
 
-            comm.CommOpCl(False)
-            Assert.False(comm.vCom.ComManager.Connected)
-            Assert.Equal({"TabPg_Empty"}, names())
-            Assert.Equal("Connect", comm.Controls("Btn_Connect").Text)
-            main.Dispose()
+                    comm.CommOpCl(False)
+                    Assert.False(comm.vCom.ComManager.Connected)
+                    Assert.Equal({"TabPg_Empty"}, names())
+                    Assert.Equal("Connect", comm.Controls("Btn_Connect").Text)
+                    Return True
+                End Function))
         End Using
     End Sub
 
