@@ -1,12 +1,5 @@
 Public Class BenchEdmSetupTests
 
-    Private Shared Function Connect(board As BoardStandIn) As ClsHwCom
-        Dim com As New ClsHwCom
-        com.OpenCom(False, board.Port, 19200, IO.Ports.Parity.None, 8, IO.Ports.StopBits.One)
-        Assert.True(com.Cmd_QueryVers(False))
-        Return com
-    End Function
-
     ''' <summary>
     ''' The target set is the board's CFG table saved to an .amt file with one value changed, read
     ''' back as the bench window reads it.
@@ -38,7 +31,7 @@ Public Class BenchEdmSetupTests
     <Fact>
     Public Sub Upload_LeavesTheBoardTableEqualToTheTarget()
         Using board As New BoardStandIn("OBE50_FW_v40.03.02")
-            Dim com As ClsHwCom = Connect(board)
+            Dim com As ClsHwCom = board.Connect()
             Dim before As String() = Bytes(ReadCfg(com))
             Dim target = TargetFile(com, Sub(rows) rows.First(Function(r) r.Name = "Gain").Val = 1500)
             Dim bench As New IxdeDex.Utils.BenchEdmSetup(com.ComManager)
@@ -60,7 +53,7 @@ Public Class BenchEdmSetupTests
     <Fact>
     Public Sub Upload_OfASetForOtherFirmware_IsRefusedAndSendsNothing()
         Using board As New BoardStandIn("OBE50_FW_v40.03.02")
-            Dim com As ClsHwCom = Connect(board)
+            Dim com As ClsHwCom = board.Connect()
             Dim target = TargetFile(com, Sub(rows) rows.First(Function(r) r.Name = "Gain").Name = "LoopGain")
             Dim bench As New IxdeDex.Utils.BenchEdmSetup(com.ComManager)
 

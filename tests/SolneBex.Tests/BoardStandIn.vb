@@ -39,6 +39,16 @@ Public Class BoardStandIn
         Next
     End Sub
 
+    ''' <summary>
+    ''' A ClsHwCom connected to the stand-in as the connection panel opens it, with its version read.
+    ''' </summary>
+    Public Function Connect() As ClsHwCom
+        Dim com As New ClsHwCom
+        com.OpenCom(False, Port, 19200, IO.Ports.Parity.None, 8, IO.Ports.StopBits.One)
+        Assert.True(com.Cmd_QueryVers(False))
+        Return com
+    End Function
+
     Public Sub Dispose() Implements IDisposable.Dispose
         For Each pid In File.ReadAllText(Path.Combine(Dir, "pids")).Split(" "c)
             Try

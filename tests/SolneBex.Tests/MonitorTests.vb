@@ -8,13 +8,6 @@ Imports System.Windows.Forms
 <Collection("Windows on the board stand-in")>
 Public Class MonitorTests
 
-    Friend Shared Function Connect(board As BoardStandIn) As ClsHwCom
-        Dim com As New ClsHwCom
-        com.OpenCom(False, board.Port, 19200, IO.Ports.Parity.None, 8, IO.Ports.StopBits.One)
-        Assert.True(com.Cmd_QueryVers(False))
-        Return com
-    End Function
-
     ''' <summary>
     ''' The main form (FrmMain.Instance) without its message loop; its controls are kept from
     ''' putting the Windows Forms context on the test thread, where the library's awaits would wait
@@ -55,7 +48,7 @@ Public Class MonitorTests
     Public Sub ChosenMonitor_IsSetOnTheBoardAndShowsItsReadValue()
         Using board As New BoardStandIn("OBE50_FW_v40.03.02")
             Dim main As FrmMain = NewMain()
-            Dim com As ClsHwCom = Connect(board)
+            Dim com As ClsHwCom = board.Connect()
             Dim panel As CrlMonitor = Child(Of CrlMonitor)(main, "CrlMonitor")
             Dim diag As New CrlMonitorElm("CrlMonitorElm_Error", CrlMonitorElm.LayoutStyles.DIAGNOSTIC, CrlMonitorElm.DiagnosticFields.ERROR_FLAG)
             panel.update_datasource()

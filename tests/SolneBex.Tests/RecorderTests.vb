@@ -22,7 +22,7 @@ Public Class RecorderTests
     Public Sub MonitorLog_HasTheActiveNamesThenOneLinePerRead_UntilUnticked()
         Using board As New BoardStandIn("OBE50_FW_v40.03.02")
             Dim main As FrmMain = MonitorTests.NewMain()
-            Dim com As ClsHwCom = MonitorTests.Connect(board)
+            Dim com As ClsHwCom = board.Connect()
             Dim panel As CrlMonitor = MonitorTests.Child(Of CrlMonitor)(main, "CrlMonitor")
             panel.update_datasource()
             panel.ListAddMon(com, com.Cmd_QueryMon(False))

@@ -30,7 +30,7 @@ Public Class TraceTests
     Public Sub BufferedRead_SetsTheTraceAndDrawsTheBoardsSamples()
         Using board As New BoardStandIn("OBE50_FW_v40.03.02")
             Dim main As FrmMain = MonitorTests.NewMain()
-            Dim com As ClsHwCom = MonitorTests.Connect(board)
+            Dim com As ClsHwCom = board.Connect()
             Dim graph As CltTraceGph = TraceOn(main, com, "F1_Final")
 
             ' A period under 100 ms reads the board's buffer (below developer level the period
@@ -52,7 +52,7 @@ Public Class TraceTests
     Public Sub PolledTrace_PlotsAndLogsTheMonitorSample()
         Using board As New BoardStandIn("OBE50_FW_v40.03.02")
             Dim main As FrmMain = MonitorTests.NewMain()
-            Dim com As ClsHwCom = MonitorTests.Connect(board)
+            Dim com As ClsHwCom = board.Connect()
             Dim graph As CltTraceGph = TraceOn(main, com, "F1_Final")
             Dim elm As CrlMonitorElm = graph.Controls.OfType(Of CrlMonitorElm)().First()
 

@@ -6,18 +6,11 @@ Imports System.Windows.Forms
 <Collection("Windows on the board stand-in")>
 Public Class ValveCommandTests
 
-    Private Shared Function Connect(board As BoardStandIn) As ClsHwCom
-        Dim com As New ClsHwCom
-        com.OpenCom(False, board.Port, 19200, IO.Ports.Parity.None, 8, IO.Ports.StopBits.One)
-        Assert.True(com.Cmd_QueryVers(False))
-        Return com
-    End Function
-
     <Fact>
     Public Sub DriverCommand_CarriesTheMaskOfTheCtrlBoxes_NoneMeansBoth()
         Using board As New BoardStandIn("OBE4_FW_v40.04.00")
             EdmMPageTests.OwnThread(Function()
-                                        Dim com As ClsHwCom = Connect(board)
+                                        Dim com As ClsHwCom = board.Connect()
                                         com.Cmd_DrvEnable(True, True, False)
                                         com.Cmd_DrvEnable(False, False, False)
                                         com.ComManager.Disconnect()
@@ -33,7 +26,7 @@ Public Class ValveCommandTests
         Using board As New BoardStandIn("OBE4_FW_v40.04.00")
             Dim log As String = EdmMPageTests.OwnThread(
                 Function()
-                    Dim com As ClsHwCom = Connect(board)
+                    Dim com As ClsHwCom = board.Connect()
                     Using form As New Form, force As New Ctr_ForceValue
                         form.Controls.Add(force)
                         form.Show()
