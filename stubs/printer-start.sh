@@ -2,9 +2,10 @@
 # Plain stand-in for a printer (this machine has none): the CUPS queue "StandInPrinter", made the
 # default, whose jobs go nowhere. Mono's PrintDocument wants an installed printer even to print to a
 # file (PrinterSettings.PrintToFile), which it then writes itself as PostScript. Needs root, cupsd and
-# lpadmin (Debian cups-daemon, cups-client); starts cupsd when it is not running.
+# lpadmin (Debian cups-daemon, cups-client); starts cupsd when it is not running (a socket file may
+# be left over from an ended one).
 set -eu
-[ -S /run/cups/cups.sock ] || cupsd
-for _ in $(seq 50); do [ -S /run/cups/cups.sock ] && break; sleep 0.1; done
+pgrep -x cupsd >/dev/null || cupsd
+for _ in $(seq 50); do lpstat -r 2>/dev/null | grep -qx 'scheduler is running' && break; sleep 0.1; done
 lpstat -p StandInPrinter >/dev/null 2>&1 || lpadmin -p StandInPrinter -E -v ipp://127.0.0.1:631/printers/none -m raw 2>/dev/null
 lpadmin -d StandInPrinter
