@@ -5,7 +5,8 @@
 # lpadmin (Debian cups-daemon, cups-client); starts cupsd when it is not running (a socket file may
 # be left over from an ended one).
 set -eu
-pgrep -x cupsd >/dev/null || cupsd
-for _ in $(seq 50); do lpstat -r 2>/dev/null | grep -qx 'scheduler is running' && break; sleep 0.1; done
+running() { LC_ALL=C lpstat -r 2>/dev/null | grep -qx 'scheduler is running'; }
+running || cupsd
+for _ in $(seq 50); do running && break; sleep 0.1; done
 lpstat -p StandInPrinter >/dev/null 2>&1 || lpadmin -p StandInPrinter -E -v ipp://127.0.0.1:631/printers/none -m raw 2>/dev/null
 lpadmin -d StandInPrinter
