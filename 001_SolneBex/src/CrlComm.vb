@@ -70,6 +70,13 @@ Public Class CrlComm
         ComListUpdate()
     End Sub
 
+    ''' <summary>
+    ''' The firmware windows open the board through vCom before any Connect: it takes each chosen port.
+    ''' </summary>
+    Private Sub cboCOM_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cboCOM.SelectedIndexChanged
+        If PortSelected() <> "" Then vCom.SerialPortName = PortSelected()
+    End Sub
+
     Public Sub CommFixComm(ByVal port As String)
         ComSelect(port)
     End Sub
@@ -97,8 +104,13 @@ Public Class CrlComm
             RemoteOpCl(open)
             Return
         End If
+        ' A close that fails (a lost board) still closes the port: the open goes on.
         Try
             If vCom.ComManager.Connected Then vCom.Disconnect()
+        Catch ex As Exception
+            Label_fw.Text = ex.Message
+        End Try
+        Try
             If open Then
                 Label_fw.Text = ""
                 vCom.SetDeviceAddress(CInt("&H" & Txb_BoadAddr.Text))

@@ -100,6 +100,7 @@ Partial Public Class FrmMain
                         Case ClsHwCom.enBoardType_Edm_Type.J
                             If CrlComm.vCom.BoardSupportPPages = True Then
                                 TabCtrl_Pages.TabPages.Add(TabPg_EDMJ)
+                                Ctl_Fnc_EDM_J1.SetUserLevel(Ctlr_Userlevel_Main)
                                 TabCtrl_Pages.SelectTab("TabPg_EDMJ")
                             Else
                                 TabCtrl_Pages.SelectTab(TabPg_Param.Name)
@@ -109,6 +110,7 @@ Partial Public Class FrmMain
                         Case Else
                             If CrlComm.vCom.BoardSupportPPages = True Then
                                 TabCtrl_Pages.TabPages.Add(TabPg_EDM)
+                                Ctl_Fnc_EDM_M1.SetUserLevel(Ctlr_Userlevel_Main)
                                 TabCtrl_Pages.SelectTab("TabPg_EDM")
                             Else
                                 TabCtrl_Pages.SelectTab(TabPg_Param.Name)
@@ -172,12 +174,14 @@ Partial Public Class FrmMain
                                 If Ctlr_Userlevel_Main.UserLevel < 4 Then
                                 End If
                                 TabCtrl_Pages.TabPages.Add(TabPg_HC)
+                                Ctl_Fnc_HC1.SetUserLevel(Ctlr_Userlevel_Main)
                                 TabCtrl_Pages.SelectTab(TabPg_HC.Name)
                             Else
                                 If Ctlr_Userlevel_Main.UserLevel < 4 Then
                                     CrlMonitor.AppSettingElements("R1_Final", "F1_Final", "CA_Final", "CB_Final", "_24VCtrlmean")
                                 End If
                                 TabCtrl_Pages.TabPages.Add(TabPg_Obes)
+                                Ctl_Fnc_DSx1.SetUserLevel(Ctlr_Userlevel_Main)
                                 TabCtrl_Pages.SelectTab(TabPg_Obes.Name)
                             End If
                         End If
@@ -199,12 +203,14 @@ Partial Public Class FrmMain
                                     CrlMonitor.AppSettingElements("R1_Final", "F1_HWCalib", "HC_Reference", "CA_Final", "CB_Final")
                                 End If
                                 TabCtrl_Pages.TabPages.Add(TabPg_HC)
+                                Ctl_Fnc_HC1.SetUserLevel(Ctlr_Userlevel_Main)
                                 TabCtrl_Pages.SelectTab(TabPg_HC.Name)
                             Else
                                 If Ctlr_Userlevel_Main.UserLevel < 4 Then
                                     CrlMonitor.AppSettingElements("R1_Final", "F1_Final", "CA_Final", "CB_Final", "_24VCtrlmean")
                                 End If
                                 TabCtrl_Pages.TabPages.Add(TabPg_Obes)
+                                Ctl_Fnc_DSx1.SetUserLevel(Ctlr_Userlevel_Main)
                                 TabCtrl_Pages.SelectTab(TabPg_Obes)
                             End If
                         End If

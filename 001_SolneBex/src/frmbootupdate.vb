@@ -20,6 +20,8 @@ Public Class FrmBootUpdate
         Flg_abort = False
         Rich_MsgList.Clear()
         vCom.Btl_Init(Rich_MsgList)
+        ' A board without a working application is updated without a Connect: the chosen port opens here.
+        If Not vCom.ComManager.Connected Then vCom.CommSetPicBoot()
 
        
         Tbx_HexFile.Text = FrmMain.Instance.FileMan.LocalStoreApp.LastFullHexName

@@ -149,7 +149,8 @@ namespace BoardStandIn
             {
                 case 0x200: Reply(addr, 0x201, Encoding.ASCII.GetBytes(Version + "\0")); return;
                 case 0xFF2 when rows != null:
-                    var sig = string.Join(";", rows.Select(r => r.Name + ":" + r.Type)).Aggregate(17u, (h, c) => h * 31 + c);
+                    // Over each row as it is sent, but for its value, which 0xFF1 reads on every connect.
+                    var sig = rows.SelectMany((r, i) => { var d = r.Copy(); d.Value = 0; d.Bytes = new byte[0]; return RowBytes(d, i, false); }).Aggregate(17u, (h, c) => h * 31 + c);
                     Reply(addr, 0xFF5, new[] { (byte)tab }.Concat(Encoding.ASCII.GetBytes($"T{tab}-{rows.Count}-{sig:X8}")));
                     return;
                 case 0x51: case 0x151: case 0x191:

@@ -57,4 +57,50 @@ Public Class ConnectSequenceTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub Connect_AfterLogin_GivesTheAddedFunctionPageTheUserLevel()
+        Using board As New BoardStandIn("EDMJI_FW_v40.04.00")
+            Assert.True(EdmMPageTests.OwnThread(
+                Function()
+                    Dim main As FrmMain = MonitorTests.NewMain()
+                    Dim comm As CrlComm = MonitorTests.Child(Of CrlComm)(main, "CrlComm")
+                    Dim level As Ctlr_Userlevel = MonitorTests.Child(Of Ctlr_Userlevel)(main, "Ctlr_Userlevel_Main")
+                    ' As after the program's start, only the empty page is there at the login.
+                    comm.CommOpCl(False)
+                    level.setlevel(Ctlr_Userlevel.enUI_Level.DEVELOPER)
+                    comm.CommFixComm(board.Port)
+
+                    comm.CommOpCl(True)
+                    Dim page As Ctl_Fnc_EDM_J = MonitorTests.Child(Of Ctl_Fnc_EDM_J)(main, "Ctl_Fnc_EDM_J1")
+                    ' As the tab's selection does on the shown form.
+                    page.Ctl_ReLoad()
+                    Assert.True(MonitorTests.Child(Of Windows.Forms.Control)(page, "CtrlParam_Elm_SignalType1").Enabled)
+                    comm.CommOpCl(False)
+                    ' The level is shared by every panel.
+                    level.setlevel(Ctlr_Userlevel.enUI_Level.USER)
+                    Return True
+                End Function))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub LostBoard_FailedCloseLeavesThePortFreeForTheNextConnect()
+        Windows.Forms.WindowsFormsSynchronizationContext.AutoInstall = False
+        Dim comm As New CrlComm
+        Using board As New BoardStandIn("OBE4_FW_v40.04.00")
+            comm.CommFixComm(board.Port)
+            comm.CommOpCl(True)
+        End Using
+        ' The pty is hung up: setting its lines fails as on a pulled adapter.
+        Threading.Thread.Sleep(300)
+        comm.CommOpCl(False)
+        Assert.False(comm.vCom.ComManager.Connected)
+        Using board As New BoardStandIn("OBE4_FW_v40.04.00")
+            comm.CommFixComm(board.Port)
+            comm.CommOpCl(True)
+            Assert.Equal("OBE4_FW_v40.04.00", comm.Controls("Label_fw").Text)
+            comm.CommOpCl(False)
+        End Using
+    End Sub
+
 End Class

@@ -63,4 +63,23 @@ Public Class PicUpdateTests
         End Using
     End Sub
 
+    ' Without a Connect (a board with no working application): the window opens the panel's port.
+    <Fact>
+    Public Sub BootWindow_BeforeAnyConnect_UsesThePortChosenInThePanel()
+        WindowsFormsSynchronizationContext.AutoInstall = False
+        Using board As New BoardStandIn("OBE4_FW_v40.04.00")
+            Dim main As New FrmMain
+            Dim comm As CrlComm = MonitorTests.Child(Of CrlComm)(main, "CrlComm")
+            comm.CommFixComm(board.Port)
+            ' At the user level the window enters boot mode and reads the id as it opens.
+            MonitorTests.Child(Of Ctlr_Userlevel)(main, "Ctlr_Userlevel_Main").setlevel(Ctlr_Userlevel.enUI_Level.USER)
+            Using boot As New FrmBootUpdate With {.vCom = comm.vCom}
+                boot.Show()
+            End Using
+            comm.vCom.ComManager.Disconnect()
+
+            Assert.Equal("0.50.6", comm.vCom._BootVersion)
+        End Using
+    End Sub
+
 End Class

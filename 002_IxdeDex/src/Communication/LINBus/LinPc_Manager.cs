@@ -131,9 +131,9 @@ namespace IxdeDex.Communication.LINBus
         {
 
             // Throws if Connect was never called, since Serial is null.
-            ForwardMonitor();
+            try { ForwardMonitor(); }
             // cerrar el puerto serial
-            Serial.Close();
+            finally { Serial.Close(); }
             return ComResult.SuccessfulResult();
         }
 

@@ -53,8 +53,9 @@ namespace IxdeDex.Communication.SOLVETROProtocol
 
         public ComResult Disconnect()
         {
-            Channel.ForwardMonitor();
-            Channel.Disconnect();
+            // The port is closed even when the lines cannot be set (a lost adapter), so it can be opened again.
+            try { Channel.ForwardMonitor(); }
+            finally { Channel.Disconnect(); }
             return ComResult.SuccessfulResult();
         }
 
