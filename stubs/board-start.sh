@@ -26,4 +26,4 @@ if [ "$n" != none ]; then
 fi
 echo "board stand-in '$version' answers on $pty (requests: $dir/board.log; stop: kill $(cat "$dir/pids"))"
 echo "start the program with:"
-echo "  cd $prog && MONO_IOMAP=all LD_PRELOAD=$shim xvfb-run -a mono SolneBex.exe COM=$n"
+echo "  cd $prog && MONO_IOMAP=all FONTCONFIG_FILE=$stubs/fonts.conf LD_PRELOAD=$shim xvfb-run -a mono SolneBex.exe COM=$n"
