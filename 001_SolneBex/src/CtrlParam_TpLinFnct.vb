@@ -385,19 +385,19 @@ Public Class CtrlParam_TpLinFnct
     Private Function poliCoefNorm(ByVal SinglePoli As stc_poli, ByRef NormPoli As stc_Frm_Var_poli) As Single
         If NormPoli.Array.Length > 0 Then
             ' a0 and a1 are stored unshifted, a2..a4 with a shift of one bit.
-            Me.poliCoefNormS(SinglePoli.a0, NormPoli.a0.Coef, NormPoli.a0.Shf, 0)
+            Me.poliCoefNormS(SinglePoli.a0, NormPoli.Array(0).Coef, NormPoli.Array(0).Shf, 0)
         End If
         If NormPoli.Array.Length > 1 Then
-            Me.poliCoefNormS(SinglePoli.a1, NormPoli.a1.Coef, NormPoli.a1.Shf, 0)
+            Me.poliCoefNormS(SinglePoli.a1, NormPoli.Array(1).Coef, NormPoli.Array(1).Shf, 0)
         End If
         If NormPoli.Array.Length > 2 Then
-            Me.poliCoefNormS(SinglePoli.a2, NormPoli.a2.Coef, NormPoli.a2.Shf, 1)
+            Me.poliCoefNormS(SinglePoli.a2, NormPoli.Array(2).Coef, NormPoli.Array(2).Shf, 1)
         End If
         If NormPoli.Array.Length > 3 Then
-            Me.poliCoefNormS(SinglePoli.a3, NormPoli.a3.Coef, NormPoli.a3.Shf, 1)
+            Me.poliCoefNormS(SinglePoli.a3, NormPoli.Array(3).Coef, NormPoli.Array(3).Shf, 1)
         End If
         If NormPoli.Array.Length > 4 Then
-            Me.poliCoefNormS(SinglePoli.a4, NormPoli.a4.Coef, NormPoli.a4.Shf, 1)
+            Me.poliCoefNormS(SinglePoli.a4, NormPoli.Array(4).Coef, NormPoli.Array(4).Shf, 1)
         End If
     End Function
 

@@ -42,4 +42,25 @@ Public Class ParameterEditorTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub LinearEditor_SendsTheCoefficientsOfItsCurve()
+        ' The editor's Load adds its monitors to the main form's panel, filled as on connecting.
+        Dim main As FrmMain = MonitorTests.NewMain()
+        Using board As New BoardStandIn("OBE4_FW_v40.04.00"), frm As New Windows.Forms.Form
+            Dim com As ClsHwCom = board.Connect()
+            MonitorTests.Child(Of CrlMonitor)(main, "CrlMonitor").ListAddMon(com, com.Cmd_QueryMon(False))
+            Dim editor As New CtrlParam_TpLinFnct
+            editor.Ppar = com.Cmd_QueryPar(com.Extra_ExtededConf_Supported).First(Function(r) r.Name = "F1_Lin")
+            AddHandler editor.ValChange, Sub() com.Cmd_SetPar(editor.Ppar)
+            frm.Controls.Add(editor)
+            frm.Show()
+
+            ' "Active" on the untouched identity curve: the fit's a0 (7, -7) and a1 = 32767 (FF 7F) on
+            ' both sides, after Active and Type.
+            MonitorTests.Child(Of Windows.Forms.ComboBox)(editor, "Cbx_plynomial").SelectedIndex = 1
+            Assert.Contains("0x0064 [12 00 0E 02 01 00 07 00 FF 7F 00 00 00 00 00 00 00 00 00 00 01 00 01 00 01 00 F9 FF FF 7F", board.Log)
+            com.ComManager.Disconnect()
+        End Using
+    End Sub
+
 End Class
