@@ -41,14 +41,14 @@ Public Class ValveCommandTests
                         value.Text = "abc"
                         forceRef.PerformClick()
                         Assert.Equal(afterForce, board.Log)
-                        value.Text = "20"
+                        ' The release needs no value, so text that is not a number does not stop it.
                         CType(force.Controls.Find("Button_Cmd_ForceNo", True).Single(), Button).PerformClick()
                     End Using
                     com.ComManager.Disconnect()
                     Return board.Log
                 End Function)
             Assert.Contains("0x0049 [02 00 00 00 01 00 00 00 00 00 00 00 C0 5D 00 00 64 00 00 00]", log)
-            Assert.Contains("0x0049 [02 00 00 00 00 00 00 00 00 00 00 00 14 00 00 00 FF FF FF FF]", log)
+            Assert.Contains("0x0049 [02 00 00 00 00 00 00 00 00 00 00 00 00 00 00 00 FF FF FF FF]", log)
         End Using
     End Sub
 
