@@ -102,7 +102,7 @@ Public Class Ctr_ForceValue
     End Sub
 
     Private Sub Ctr_ForceValue_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        For Each sel As ClsHwCom.en_CMD_DEVICE_SELECTION In [Enum].GetValues(GetType(ClsHwCom.en_CMD_DEVICE_SELECTION))
+        For Each sel As ClsHwCom.en_CMD_DEVICE_SELECTION In [Enum].GetValues(GetType(ClsHwCom.en_CMD_DEVICE_SELECTION)).Cast(Of ClsHwCom.en_CMD_DEVICE_SELECTION).Distinct()
             Cbx_ForceReftype.Items.Add(sel)
         Next
         Cbx_ForceReftype.SelectedIndex = 0

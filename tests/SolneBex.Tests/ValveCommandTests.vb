@@ -34,6 +34,9 @@ Public Class ValveCommandTests
                         force.Enable = True
                         Dim value As TextBox = CType(force.Controls.Find("Txb_CmdForce", True).Single(), TextBox)
                         Dim forceRef As Button = CType(force.Controls.Find("Button_Cmd_ForceRef", True).Single(), Button)
+                        ' Each selection once, though the enum names some values twice.
+                        Dim sels As ComboBox = CType(force.Controls.Find("Cbx_ForceReftype", True).Single(), ComboBox)
+                        Assert.Equal(sels.Items.Count, sels.Items.Cast(Of Object).Distinct().Count())
                         ' Cmd0 (the reference) is clamped to 100 % = 24000, held 0.100 s.
                         value.Text = "150"
                         forceRef.PerformClick()
