@@ -50,7 +50,7 @@ Public Class FrmServerCon
             Me.Invoke(d, New Object() {TCPservice, MonName})
         Else
             ' Inviare un comando per scegliere il parametro da incapsulare 
-            _MonClt(0).SelMonitor(MonName)
+            _MonClt(0).SelMonitorByName(MonName)
         End If
     End Sub
     Public Function ClientValMonitor(ByRef TCPservice As clsTCPservice, ByVal MonName As String) As Single

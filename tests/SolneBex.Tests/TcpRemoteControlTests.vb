@@ -27,4 +27,21 @@ Public Class TcpRemoteControlTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ClientMonitor_IsChosenByNameWhenAliasesAreShown()
+        Using board As New BoardStandIn("OBE10_FW_v40.01.00")
+            Dim main As FrmMain = MonitorTests.NewMain()
+            Dim com As ClsHwCom = board.Connect()
+            Dim panel As CrlMonitor = MonitorTests.Child(Of CrlMonitor)(main, "CrlMonitor")
+            panel.ListAddMon(com, com.Cmd_QueryMon(False))
+            Dim server As New FrmServerCon
+            server.ClientAdd(Nothing, "client")
+            ' Alias View on: the server's monitor lists CA_Final as CURRENT, the OBE10 alias.
+            panel.AliasMod = True
+            server.ClientSelMonitor(Nothing, "CA_Final")
+            Assert.Equal("CA_Final", server.Controls.OfType(Of CrlMonitorElm).Single().MonRowReq?.Mon.Name)
+            com.ComManager.Disconnect()
+        End Using
+    End Sub
+
 End Class
