@@ -50,6 +50,8 @@ Public Class FrmServerCon
             Me.Invoke(d, New Object() {TCPservice, MonName})
         Else
             ' Inviare un comando per scegliere il parametro da incapsulare 
+            ' Alias view lists only rows with an alias; a client names any row (DigitIn for READ_INPUT).
+            If _MonClt(0).AliasMod Then _MonClt(0).AliasMod = False
             _MonClt(0).SelMonitorByName(MonName)
         End If
     End Sub

@@ -28,7 +28,7 @@ Public Class TcpRemoteControlTests
     End Sub
 
     <Fact>
-    Public Sub ClientMonitor_IsChosenByNameWhenAliasesAreShown()
+    Public Sub ClientMonitor_IsChosenByNameWhenAliasesAreShown_RowsWithoutAliasToo()
         Using board As New BoardStandIn("OBE10_FW_v40.01.00")
             Dim main As FrmMain = MonitorTests.NewMain()
             Dim com As ClsHwCom = board.Connect()
@@ -36,10 +36,10 @@ Public Class TcpRemoteControlTests
             panel.ListAddMon(com, com.Cmd_QueryMon(False))
             Dim server As New FrmServerCon
             server.ClientAdd(Nothing, "client")
-            ' Alias View on: the server's monitor lists CA_Final as CURRENT, the OBE10 alias.
+            ' Alias View on, which lists only rows with an alias (CA_Final as CURRENT); READ_INPUT reads DigitIn, which has none.
             panel.AliasMod = True
-            server.ClientSelMonitor(Nothing, "CA_Final")
-            Assert.Equal("CA_Final", server.Controls.OfType(Of CrlMonitorElm).Single().MonRowReq?.Mon.Name)
+            server.ClientSelMonitor(Nothing, "DigitIn")
+            Assert.Equal("DigitIn", server.Controls.OfType(Of CrlMonitorElm).Single().MonRowReq?.Mon.Name)
             com.ComManager.Disconnect()
         End Using
     End Sub
