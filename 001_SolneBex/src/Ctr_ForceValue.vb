@@ -59,7 +59,7 @@ Public Class Ctr_ForceValue
     Private Sub Button_Cmd_ForceNo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_Cmd_ForceNo.Click
         Try
             ' Errors are swallowed so the button colour is reset even without a communicator.
-            vCom.Cmd_ForceRef(False, Cbx_ForceReftype.SelectedItem, CInt(Txb_CmdForce.Text), -1)
+            vCom.Cmd_ForceRef(False, Cbx_ForceReftype.SelectedItem, Val(Txb_CmdForce.Text), -1)
         Catch ex As Exception
 
         End Try
@@ -102,7 +102,7 @@ Public Class Ctr_ForceValue
     End Sub
 
     Private Sub Ctr_ForceValue_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        For Each sel As ClsHwCom.en_CMD_DEVICE_SELECTION In [Enum].GetValues(GetType(ClsHwCom.en_CMD_DEVICE_SELECTION))
+        For Each sel As ClsHwCom.en_CMD_DEVICE_SELECTION In [Enum].GetValues(GetType(ClsHwCom.en_CMD_DEVICE_SELECTION)).Cast(Of ClsHwCom.en_CMD_DEVICE_SELECTION).Distinct()
             Cbx_ForceReftype.Items.Add(sel)
         Next
         Cbx_ForceReftype.SelectedIndex = 0

@@ -50,7 +50,9 @@ Public Class FrmServerCon
             Me.Invoke(d, New Object() {TCPservice, MonName})
         Else
             ' Inviare un comando per scegliere il parametro da incapsulare 
-            _MonClt(0).SelMonitor(MonName)
+            ' Alias view lists only rows with an alias; a client names any row (DigitIn for READ_INPUT).
+            If _MonClt(0).AliasMod Then _MonClt(0).AliasMod = False
+            _MonClt(0).SelMonitorByName(MonName)
         End If
     End Sub
     Public Function ClientValMonitor(ByRef TCPservice As clsTCPservice, ByVal MonName As String) As Single

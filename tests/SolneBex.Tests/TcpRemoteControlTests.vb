@@ -27,4 +27,21 @@ Public Class TcpRemoteControlTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ClientMonitor_IsChosenByNameWhenAliasesAreShown_RowsWithoutAliasToo()
+        Using board As New BoardStandIn("OBE10_FW_v40.01.00")
+            Dim main As FrmMain = MonitorTests.NewMain()
+            Dim com As ClsHwCom = board.Connect()
+            Dim panel As CrlMonitor = MonitorTests.Child(Of CrlMonitor)(main, "CrlMonitor")
+            panel.ListAddMon(com, com.Cmd_QueryMon(False))
+            Dim server As New FrmServerCon
+            server.ClientAdd(Nothing, "client")
+            ' Alias View on, which lists only rows with an alias (CA_Final as CURRENT); READ_INPUT reads DigitIn, which has none.
+            panel.AliasMod = True
+            server.ClientSelMonitor(Nothing, "DigitIn")
+            Assert.Equal("DigitIn", server.Controls.OfType(Of CrlMonitorElm).Single().MonRowReq?.Mon.Name)
+            com.ComManager.Disconnect()
+        End Using
+    End Sub
+
 End Class

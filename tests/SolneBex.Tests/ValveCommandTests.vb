@@ -34,6 +34,9 @@ Public Class ValveCommandTests
                         force.Enable = True
                         Dim value As TextBox = CType(force.Controls.Find("Txb_CmdForce", True).Single(), TextBox)
                         Dim forceRef As Button = CType(force.Controls.Find("Button_Cmd_ForceRef", True).Single(), Button)
+                        ' Each selection once, though the enum names some values twice.
+                        Dim sels As ComboBox = CType(force.Controls.Find("Cbx_ForceReftype", True).Single(), ComboBox)
+                        Assert.Equal(sels.Items.Count, sels.Items.Cast(Of Object).Distinct().Count())
                         ' Cmd0 (the reference) is clamped to 100 % = 24000, held 0.100 s.
                         value.Text = "150"
                         forceRef.PerformClick()
@@ -41,14 +44,14 @@ Public Class ValveCommandTests
                         value.Text = "abc"
                         forceRef.PerformClick()
                         Assert.Equal(afterForce, board.Log)
-                        value.Text = "20"
+                        ' The release needs no value, so text that is not a number does not stop it.
                         CType(force.Controls.Find("Button_Cmd_ForceNo", True).Single(), Button).PerformClick()
                     End Using
                     com.ComManager.Disconnect()
                     Return board.Log
                 End Function)
             Assert.Contains("0x0049 [02 00 00 00 01 00 00 00 00 00 00 00 C0 5D 00 00 64 00 00 00]", log)
-            Assert.Contains("0x0049 [02 00 00 00 00 00 00 00 00 00 00 00 14 00 00 00 FF FF FF FF]", log)
+            Assert.Contains("0x0049 [02 00 00 00 00 00 00 00 00 00 00 00 00 00 00 00 FF FF FF FF]", log)
         End Using
     End Sub
 
