@@ -53,9 +53,9 @@ namespace IxdeDex.Communication.SOLVETROProtocol
 
         public ComResult Disconnect()
         {
-            // The port is closed even when the lines cannot be set (a lost adapter), so it can be opened again.
-            try { Channel.ForwardMonitor(); }
-            finally { Channel.Disconnect(); }
+            // The channel switches the lines to the monitor and closes the port, even when the lines
+            // cannot be set (a lost adapter), so it can be opened again.
+            Channel.Disconnect();
             return ComResult.SuccessfulResult();
         }
 
