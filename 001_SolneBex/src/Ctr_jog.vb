@@ -59,7 +59,7 @@ Public Class Ctr_jog
     Private Sub Button_Cmd_ForceNo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_Cmd_ForceNo.Click
         Try
             ' Errors are swallowed so the button colour is reset even without a communicator.
-            vCom.Cmd_ForceRef(False, Cbx_ForceReftype.SelectedIndex, CInt(Txb_CmdForce.Text), -1)
+            vCom.Cmd_ForceRef(False, Cbx_ForceReftype.SelectedIndex, Val(Txb_CmdForce.Text), -1)
         Catch ex As Exception
 
         End Try

@@ -1163,11 +1163,11 @@ Public Class CtrlParam_TpVarGainN
     ''' </summary>
     Private Function poliCoefNorm(SinglePoli As stc_poli, ByRef NormPoli As stc_Frm_Var_poli, Span As Single) As Single
 
-        poliCoefNormS(SinglePoli.a0, NormPoli.a0.Coef, NormPoli.a0.Shf, 0, 1)
-        poliCoefNormS(SinglePoli.a1, NormPoli.a1.Coef, NormPoli.a1.Shf, -7, 1)
-        poliCoefNormS(SinglePoli.a2, NormPoli.a2.Coef, NormPoli.a2.Shf, -6, 1)
-        poliCoefNormS(SinglePoli.a3, NormPoli.a3.Coef, NormPoli.a3.Shf, -6, 1)
-        poliCoefNormS(SinglePoli.a4, NormPoli.a4.Coef, NormPoli.a4.Shf, -6, 1)
+        poliCoefNormS(SinglePoli.a0, NormPoli.Array(0).Coef, NormPoli.Array(0).Shf, 0, 1)
+        poliCoefNormS(SinglePoli.a1, NormPoli.Array(1).Coef, NormPoli.Array(1).Shf, -7, 1)
+        poliCoefNormS(SinglePoli.a2, NormPoli.Array(2).Coef, NormPoli.Array(2).Shf, -6, 1)
+        poliCoefNormS(SinglePoli.a3, NormPoli.Array(3).Coef, NormPoli.Array(3).Shf, -6, 1)
+        poliCoefNormS(SinglePoli.a4, NormPoli.Array(4).Coef, NormPoli.Array(4).Shf, -6, 1)
         poliCoefNormS(SinglePoli.a5, NormPoli.a5.Coef, NormPoli.a5.Shf, -7, 1)
     End Function
 

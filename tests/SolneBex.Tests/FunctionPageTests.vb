@@ -60,6 +60,26 @@ Public Class FunctionPageTests
     End Sub
 
     <Fact>
+    Public Sub PositionJog_TurnedOffAfterLettersInItsBox_StillReleases()
+        Using board As New BoardStandIn("OBE10_FW_v40.01.00")
+            Dim log As String = EdmMPageTests.OwnThread(
+                Function()
+                    Using form As New Form
+                        Dim page As Ctl_Fnc_HC = HcPage(board, form)
+                        ' Turned on, the jog starts from the cylinder monitor's value.
+                        Find(Of TextBox)(Find(Of CrlMonitorElm)(page, "CrlMonitorElmCil"), "Txb_Mon").Text = "40"
+                        Dim jog As Ctr_jog = Find(Of Ctr_jog)(page, "Ctr_jog1")
+                        Find(Of CheckBox)(jog, "Chb_Jog_Pos").Checked = True
+                        Find(Of TextBox)(jog, "Txb_CmdForce").Text = "abc"
+                        Find(Of CheckBox)(jog, "Chb_Jog_Pos").Checked = False
+                        Return board.Log
+                    End Using
+                End Function)
+            Assert.Contains("0x0049 [02 00 00 00 00 00 00 00 00 00 00 00 00 00 00 00 FF FF FF FF]", log)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub HcPage_ShowsBoardValues_TransducerCalculatorWritesTheScale()
         Using board As New BoardStandIn("OBE10_FW_v40.01.00")
             Dim log As String = EdmMPageTests.OwnThread(

@@ -43,6 +43,28 @@ Public Class ParameterEditorTests
     End Sub
 
     <Fact>
+    Public Sub GainCurveEditor_SendsTheCoefficientsOfItsCurve()
+        Windows.Forms.WindowsFormsSynchronizationContext.AutoInstall = False
+        Using board As New BoardStandIn("OBE4_FW_v40.04.00"), frm As New Windows.Forms.Form
+            Dim com As ClsHwCom = board.Connect()
+            Dim editor As New CtrlParam_TpVarGainN
+            editor.Ppar = com.Cmd_QueryPar(com.Extra_ExtededConf_Supported).First(Function(r) r.Name = "Gain_NL")
+            AddHandler editor.ValChange, Sub() com.Cmd_SetPar(editor.Ppar)
+            frm.Controls.Add(editor)
+            frm.Show()
+
+            ' GainUpper 150 and Enter, both sides Costant: a0 is GainLower 100 on the N side and
+            ' 150 on the P side, with shifts 0, -7, -6, -6, -6 on each side.
+            Dim upper = MonitorTests.Child(Of Windows.Forms.TextBox)(editor, "Txb_GainPmin")
+            upper.Text = "150"
+            GetType(Windows.Forms.Control).GetMethod("OnKeyUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(upper, {New Windows.Forms.KeyEventArgs(Windows.Forms.Keys.Enter)})
+            Dim shifts As String = "00 00 F9 FF FA FF FA FF FA FF"
+            Assert.Contains("64 00 00 00 00 00 00 00 00 00 " & shifts & " 00 00 00 00 00 00 00 00 32 00 00 00 96 00 00 00 00 00 00 00 00 00 " & shifts & "]", board.Log)
+            com.ComManager.Disconnect()
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub LinearEditor_SendsTheCoefficientsOfItsCurve()
         ' The editor's Load adds its monitors to the main form's panel, filled as on connecting.
         Dim main As FrmMain = MonitorTests.NewMain()
