@@ -6,9 +6,7 @@ Public Class DownloadAllTests
     <Fact>
     Public Sub DownloadAll_WritesEveryRowThenUpdatesAll()
         Using board As New BoardStandIn("OBE50_FW_v40.03.02")
-            Dim com As New ClsHwCom
-            com.OpenCom(False, board.Port, 19200, IO.Ports.Parity.None, 8, IO.Ports.StopBits.One)
-            Assert.True(com.Cmd_QueryVers(False))
+            Dim com As ClsHwCom = board.Connect()
             Dim pars As Stc_ParRow() = com.Cmd_QueryPar(com.Extra_ExtededConf_Supported)
 
             ' As FrmMain.Btn_Cmd_DownLoadPar_Click does with the complete sequence.

@@ -22,9 +22,7 @@ Public Class EdmMPageTests
     <Fact>
     Public Sub EdmMPage_ShowsBoardValues_ModeComboWritesTheMode_ChannelBoxesLockChannel2()
         Using board As New BoardStandIn("EDMM_FW_v40.04.00"), form As New Form
-            Dim com As New ClsHwCom
-            com.OpenCom(False, board.Port, 19200, IO.Ports.Parity.None, 8, IO.Ports.StopBits.One)
-            Assert.True(com.Cmd_QueryVers(False))
+            Dim com As ClsHwCom = board.Connect()
             ' The program calls the board from its own UI thread; from xunit's pool thread the
             ' blocking calls stall, so they run on a thread of their own here.
             Dim rows As Stc_ParRow() = OwnThread(Function() com.Cmd_QueryPar(False))

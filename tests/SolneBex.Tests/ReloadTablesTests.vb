@@ -11,9 +11,7 @@ Public Class ReloadTablesTests
         ' unpumped thread would hold, so controls made here install none.
         Windows.Forms.WindowsFormsSynchronizationContext.AutoInstall = False
         Using board As New BoardStandIn("OBE4_FW_v40.04.00")
-            Dim com As New ClsHwCom
-            com.OpenCom(False, board.Port, 19200, IO.Ports.Parity.None, 8, IO.Ports.StopBits.One)
-            Assert.True(com.Cmd_QueryVers(False))
+            Dim com As ClsHwCom = board.Connect()
             Dim first As Stc_ParRow() = com.Cmd_QueryPar(com.Extra_ExtededConf_Supported)
 
             Dim again As Stc_ParRow() = com.Cmd_QueryPar(com.Extra_ExtededConf_Supported)
