@@ -681,11 +681,11 @@ namespace IxdeDex.Communication.SOLVETROProtocol
         {
             await Channel.ClearBuffers(5);
 
-            await Channel.SendBytes(txData, TimeSpan.FromMilliseconds(200), true);
+            var sendResult = await Channel.SendBytes(txData, TimeSpan.FromMilliseconds(200), true);
 
             await Channel.ClearBuffers(5);
 
-            return ComResult.SuccessfulOp;
+            return sendResult;
         });
         /// <summary>
         /// An empty txData skips sending. A maxReceiveBytes of 0 or less skips receiving and
