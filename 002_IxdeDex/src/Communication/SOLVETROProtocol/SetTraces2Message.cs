@@ -30,7 +30,7 @@ namespace IxdeDex.Communication.SOLVETROProtocol
             }
 
             /// <summary>
-            /// Always 4 bytes. For a custom entry: byte 0 is zero, byte 1 the size, then the low
+            /// Always 4 bytes. For a custom entry: byte 0 is the size, then the low
             /// three address bytes in little-endian order; bits above 24 are dropped.
             /// </summary>
             public byte[] ToBytes()
@@ -39,7 +39,7 @@ namespace IxdeDex.Communication.SOLVETROProtocol
 
                 if (IsCustom)
                 {
-                    int os = 1;
+                    int os = 0;
                     bytes[os++] = VariableSize;
                     bytes[os++] = (byte)(VariableAddress & 0xff);
                     bytes[os++] = (byte)((VariableAddress >> 0x8) & 0xff);
