@@ -96,8 +96,9 @@ namespace IxdeDex
             var startIn = startAddress >= BootloaderAddress && startAddress <= BootloaderLastAddress;
             var lastIn = lastAddress >= BootloaderAddress && lastAddress <= BootloaderLastAddress;
 
-            // Only the first and last byte of the range are tested against the area.
-            return startIn || lastIn;
+            // The range overlaps when it starts at or before the last byte of the area and ends
+            // at or after its first byte.
+            return startIn || lastIn || (startAddress < BootloaderAddress && lastAddress > BootloaderLastAddress);
         }
 
         public bool IsFileValid(string hexfilepath)
@@ -134,6 +135,7 @@ namespace IxdeDex
             }
             catch (Exception ex)
             {
+                result = false;
                 Logger.Error($"Error while reading hex file {hexfilepath}: {ex.Message}");
             }
 
@@ -497,7 +499,7 @@ namespace IxdeDex
             {
                 var lastAddress = startAddress + length - 1;
                 Logger.Error($"Erasing pages containing range: 0x{startAddress:X} - 0x{lastAddress:X}.");
-                // The request is refused if its first or last byte lies in the bootloader area.
+                // The request is refused if any byte of it lies in the bootloader area.
                 if (IsRangeOverlappingBootloaderArea(startAddress, length))
                 {
                     Logger.Error("  Error: the operation would overwrite bootloader area, terminating...");

@@ -26,7 +26,11 @@ Public Class StmUpdateTests
 
             Assert.False(boot.IsFileValid(PicUpdateTests.HexFile("stm-boot.Hex")))
             boot.UploadHexFileAsync(PicUpdateTests.HexFile("stm-boot.Hex")).Wait()
+            ' A range that holds the whole bootloader area is refused as well, and a file that can't
+            ' be read is not valid.
+            boot.EraseRange(&H7FFF800, &H10000).Wait()
             Assert.DoesNotContain("STM 0x43", board.Log)
+            Assert.False(boot.IsFileValid(PicUpdateTests.HexFile("missing.Hex")))
 
             Assert.True(boot.IsFileValid(PicUpdateTests.HexFile("stm-ok.Hex")))
             boot.UploadHexFileAsync(PicUpdateTests.HexFile("stm-ok.Hex")).Wait()
