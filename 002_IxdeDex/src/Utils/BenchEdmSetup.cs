@@ -251,10 +251,16 @@ namespace IxdeDex.Utils
                 return;
 
             IsBusy = true;
-            // No try/finally here, so an exception from UploadInternal, such as a null TargetSet,
-            // leaves IsBusy set and blocks all later calls.
-            await UploadInternal();
-            IsBusy = false;
+            // An exception from UploadInternal, such as a null TargetSet, still reaches the
+            // caller, and IsBusy is reset by the finally block.
+            try
+            {
+                await UploadInternal();
+            }
+            finally
+            {
+                IsBusy = false;
+            }
         }
 
         
