@@ -1,5 +1,5 @@
 ''' <summary>
-''' J04: the connection panel opens the board's port, reads its version, and then the tables load
+''' The connection panel opens the board's port, reads its version, and then the tables load
 ''' through the connection it owns; a board that does not answer leaves the panel usable.
 ''' </summary>
 <Collection("Windows on the board stand-in")>

@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports System.Windows.Forms
 
 ''' <summary>
-''' J18: ConvertView (CrlParMergeComparevb) copies the calibration values of an OBE10 reference set
+''' ConvertView (CrlParMergeComparevb) copies the calibration values of an OBE10 reference set
 ''' to the names the destination firmware uses, scaled as its table says for the boot type.
 ''' </summary>
 <Collection("Windows on the board stand-in")>

@@ -1,5 +1,5 @@
 ''' <summary>
-''' J09: every row of the set is written to the board, then applied with one update-all request.
+''' Every row of the set is written to the board, then applied with one update-all request.
 ''' </summary>
 Public Class DownloadAllTests
 

@@ -1,5 +1,5 @@
 ''' <summary>
-''' J10: the three stores send their own request; a refused one returns False and raises the
+''' The three stores send their own request; a refused one returns False and raises the
 ''' communication error the main form shows under "Command Result".
 ''' </summary>
 Public Class EEStoreTests

@@ -1,7 +1,7 @@
 Imports System.Windows.Forms
 
 ''' <summary>
-''' J26 EDM-M: the "EDM Func" page on an EDMM board, joined as FrmMain joins it (parameter list from
+''' EDM-M: the "EDM Func" page on an EDMM board, joined as FrmMain joins it (parameter list from
 ''' the board, its ParmSend sent with Cmd_SetPar).
 ''' </summary>
 <Collection("Windows on the board stand-in")>

@@ -1,5 +1,5 @@
 ''' <summary>
-''' J13: a set saved by one firmware converted for the board's firmware through ClsFileMng.Convert,
+''' A set saved by one firmware converted for the board's firmware through ClsFileMng.Convert,
 ''' as the "Convert" button of the load report does.
 ''' </summary>
 Public Class FirmwareConversionTests

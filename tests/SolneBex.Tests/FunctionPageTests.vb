@@ -1,7 +1,7 @@
 Imports System.Windows.Forms
 
 ''' <summary>
-''' J25 jog and J26 HC page with its transducer calculator, on an OBE10 board of type HC, joined as
+''' Jog and HC page with its transducer calculator, on an OBE10 board of type HC, joined as
 ''' FrmMain joins the page.
 ''' </summary>
 <Collection("Windows on the board stand-in")>

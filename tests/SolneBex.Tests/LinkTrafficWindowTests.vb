@@ -1,5 +1,5 @@
 ''' <summary>
-''' J05: the traffic window shows the frames of the link while it is open, and nothing after.
+''' The traffic window shows the frames of the link while it is open, and nothing after.
 ''' </summary>
 <Collection("Windows on the board stand-in")>
 Public Class LinkTrafficWindowTests

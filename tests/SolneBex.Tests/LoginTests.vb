@@ -1,7 +1,7 @@
 Imports System.Windows.Forms
 
 ''' <summary>
-''' J03: a user and password of the login form give their level and rights, and the main form's
+''' A user and password of the login form give their level and rights, and the main form's
 ''' toolbar follows; a wrong password gives the basic level.
 ''' </summary>
 <Collection("Windows on the board stand-in")>

@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports System.Windows.Forms
 
 ''' <summary>
-''' J20: the monitor panel and the diagnostic flags, on the main form's own controls. Like the other
+''' The monitor panel and the diagnostic flags, on the main form's own controls. Like the other
 ''' form tests they run one at a time (Mono's drawing library fails when several threads build forms).
 ''' </summary>
 <Collection("Windows on the board stand-in")>

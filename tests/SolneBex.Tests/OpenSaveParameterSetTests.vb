@@ -1,7 +1,7 @@
 Imports System.Runtime.Serialization.Formatters.Binary
 
 ''' <summary>
-''' J12/J14: a parameter set saved to .amt (legacy layout) and .amty (current layout) and opened
+''' A parameter set saved to .amt (legacy layout) and .amty (current layout) and opened
 ''' again through ClsFileMng, files that are not parameter sets, and the forced copy of the
 ''' compatible rows.
 ''' </summary>

@@ -1,5 +1,5 @@
 ''' <summary>
-''' J07: a value set in the parameter list is checked, kept in its row and passed on through
+''' A value set in the parameter list is checked, kept in its row and passed on through
 ''' ParmSend, which the main form sends to the board; rows above the user's level stay read-only.
 ''' </summary>
 <Collection("Windows on the board stand-in")>

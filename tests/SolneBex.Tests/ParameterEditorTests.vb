@@ -1,5 +1,5 @@
 ''' <summary>
-''' J08: a curve editor opens on the row the parameter list gives it, and a value edited for that
+''' A curve editor opens on the row the parameter list gives it, and a value edited for that
 ''' row reaches the board.
 ''' </summary>
 <Collection("Windows on the board stand-in")>

@@ -1,7 +1,7 @@
 Imports System.Windows.Forms
 
 ''' <summary>
-''' J27: firmware update of PIC boards (FrmBootUpdate over ClsHwCom's Btl_*), against the board
+''' Firmware update of PIC boards (FrmBootUpdate over ClsHwCom's Btl_*), against the board
 ''' stand-in's PIC bootloader. The hex files are in Hex/: pic-ok.Hex passes the file check of the
 ''' stand-in's boot (EE.24K22), pic-16k.Hex is refused by it.
 ''' </summary>

@@ -3,7 +3,7 @@ Imports System.Reflection
 Imports System.Windows.Forms
 
 ''' <summary>
-''' J17 "91 : Save Data Valve/Prod" on the main form, after "00 : Load Parameters" from the board.
+''' "91 : Save Data Valve/Prod" on the main form, after "00 : Load Parameters" from the board.
 ''' </summary>
 Public Class ProductionSaveTests
 

@@ -1,7 +1,7 @@
 Imports System.Windows.Forms
 
 ''' <summary>
-''' J15: "Save setting" (ClsFileMng.StoreConfig) and the next start (LoadConfig) with the program's
+''' "Save setting" (ClsFileMng.StoreConfig) and the next start (LoadConfig) with the program's
 ''' main form: the connection panel, the monitor pool that pages add elements to, the trace
 ''' period, and the table cache that lets the next connection read values only.
 ''' </summary>

@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports System.Windows.Forms
 
 ''' <summary>
-''' J22: the log files of the monitor panel and of the parameter changes.
+''' The log files of the monitor panel and of the parameter changes.
 ''' </summary>
 <Collection("Windows on the board stand-in")>
 Public Class RecorderTests

@@ -1,5 +1,5 @@
 ''' <summary>
-''' J11: each reload, the factory restore and the format send the request of their own kind.
+''' Each reload, the factory restore and the format send the request of their own kind.
 ''' </summary>
 Public Class ReloadFormatTests
 

@@ -1,5 +1,5 @@
 ''' <summary>
-''' J06: the tables load into the parameter list; loading again reads only the values of a table
+''' The tables load into the parameter list; loading again reads only the values of a table
 ''' whose signature the connection knows.
 ''' </summary>
 <Collection("Windows on the board stand-in")>

@@ -1,5 +1,5 @@
 ''' <summary>
-''' J02: MODE=USE_REMOTE starts a REMOTE_USED copy, which connects to the board, loads the file and
+''' MODE=USE_REMOTE starts a REMOTE_USED copy, which connects to the board, loads the file and
 ''' downloads it; the pair's client (ClsServerConnection) then talks to the copy over TCP.
 ''' </summary>
 <Collection("Windows on the board stand-in")>

@@ -11,7 +11,7 @@ Imports PdfSharp.Pdf.IO
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
-''' J16 PDF report (PdfPrint) and the parameter print of FrmMain (PrintParameters, TCP PARAM_PRINT).
+''' PDF report (PdfPrint) and the parameter print of FrmMain (PrintParameters, TCP PARAM_PRINT).
 ''' </summary>
 Public Class ReportTests
 

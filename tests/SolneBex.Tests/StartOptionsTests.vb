@@ -1,5 +1,5 @@
 ''' <summary>
-''' J01: the start options the program reads.
+''' The start options the program reads.
 ''' </summary>
 <Collection("Windows on the board stand-in")>
 Public Class StartOptionsTests

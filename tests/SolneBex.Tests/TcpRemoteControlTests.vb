@@ -1,5 +1,5 @@
 ''' <summary>
-''' J30: the program's TCP service, driven by a local client; the commands that reach the board go
+''' The program's TCP service, driven by a local client; the commands that reach the board go
 ''' to the board stand-in.
 ''' </summary>
 <Collection("Windows on the board stand-in")>

@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports System.Windows.Forms
 
 ''' <summary>
-''' J21: the trace graph of the main form, buffered on the board and polled from the monitors.
+''' The trace graph of the main form, buffered on the board and polled from the monitors.
 ''' </summary>
 <Collection("Windows on the board stand-in")>
 Public Class TraceTests

@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports System.Windows.Forms
 
 ''' <summary>
-''' J28: the automatic board update sequence of FrmBootUpdate. Its step "erase EE" unticks Preserve
+''' The automatic board update sequence of FrmBootUpdate. Its step "erase EE" unticks Preserve
 ''' Data and calls Btl_EraseEEData, which reads the EE window that Read Id set on the form the
 ''' program shows (the default instance).
 ''' </summary>

@@ -1,7 +1,7 @@
 Imports System.Windows.Forms
 
 ''' <summary>
-''' J23 valve enable/disable and J24 force value, as the "Valve Commands" group sends them.
+''' Valve enable/disable and force value, as the "Valve Commands" group sends them.
 ''' </summary>
 <Collection("Windows on the board stand-in")>
 Public Class ValveCommandTests

@@ -1,7 +1,7 @@
 Imports System.Windows.Forms
 
 ''' <summary>
-''' J19: the valve merge form (CrlParMergeValvevb) copies only the valve rows of its list from the
+''' The valve merge form (CrlParMergeValvevb) copies only the valve rows of its list from the
 ''' reference set to the destination.
 ''' </summary>
 <Collection("Windows on the board stand-in")>
