@@ -506,8 +506,7 @@ Public Class ClsFileMng
     Public Function Convert(paramsToConvert As IxdeDex.FirmwareConfig.ParametersSet, fwVersion As IxdeDex.FirmwareConfig.FirmwareVersion) As IxdeDex.FirmwareConfig.ParametersSet
         For Each conversion In IxdeDex.FirmwareConfig.FwParametersConverter.Conversions
             If conversion.CanConvert(paramsToConvert.VersionFW, fwVersion) Then
-                Dim convertedSet = conversion.Convert(paramsToConvert, fwVersion)
-                Return convertedSet
+                Return conversion.Convert(paramsToConvert, fwVersion)
             End If
         Next
 

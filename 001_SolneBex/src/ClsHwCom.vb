@@ -303,9 +303,9 @@ Public Class ClsHwCom
     Public SerialPortName As String = "COM1"
 
     ''' <summary>
-    ''' Also used as the Pause argument of MsgTxRx, where it means 100 ms.
+    ''' Pause argument of MsgTxRx, in ms.
     ''' </summary>
-    Private Const NUM_MAX_RETRY As Integer = 100  'Numer of max Retry
+    Private Const TXRX_PAUSE_MS As Integer = 100  'MsgTxRx pause (ms)
 
     'Active Board to EVP program Module
     Private _BoardType As enBoardType = enBoardType.Unknow
@@ -999,27 +999,25 @@ Public Class ClsHwCom
                 Dim matchVersion As Match = VersionRegex.Match(_VersFw)
                 version = matchVersion.Groups("board").Value
                 ' The two-digit groups are converted implicitly to Integer. The hex literals below
-                ' compare these decimal values: &H28 is 40, &H1E is 30, COMMAND_READ_ID_24K is 10,
-                ' and PM30F_ROW_SIZE is 32.
+                ' compare these decimal values: &H28 is 40 and &H1E is 30.
                 Me.VersFw_Maj = matchVersion.Groups("v1").Value
                 _VersFw_Min = matchVersion.Groups("v2").Value
                 _VersFw_Var = matchVersion.Groups("v3").Value
                 BoardTypeSet(version)
 
             Else
-                ' Without a match, the version fields become 12 (the value of
-                ' COMMAND_READ_ID_UPD). BoardTypeSet is not called, so BoardType keeps its
-                ' previous value.
-                Me.VersFw_Maj = COMMAND_READ_ID_UPD
-                _VersFw_Min = COMMAND_READ_ID_UPD
-                _VersFw_Var = COMMAND_READ_ID_UPD
+                ' Without a match, the version fields become 12. BoardTypeSet is not called, so
+                ' BoardType keeps its previous value.
+                Me.VersFw_Maj = 12
+                _VersFw_Min = 12
+                _VersFw_Var = 12
             End If
 
 
             Select Case BoardType
                 Case enBoardType.Obe10
                     If Me.VersFw_Maj <= 1 Then
-                        _HeaderNameLen = COMMAND_READ_ID_24K
+                        _HeaderNameLen = 10
                     Else
                         _HeaderNameLen = 20
                     End If
@@ -1041,10 +1039,10 @@ Public Class ClsHwCom
                     End If
                     ' Major above 10, or the X8J/X7J variants, use the OBExx monitors. Exactly 10
                     ' needs minor 32 or more: 10.32 gives OBExx and 10.31 gives OBE10_6.
-                    If _VersFw_Maj > COMMAND_READ_ID_24K Or _VersMonitor_ObeXX Then
+                    If _VersFw_Maj > 10 Or _VersMonitor_ObeXX Then
                         _FWmode_Monitor_Vers = en_FWHWMonitorNames.OBExx
-                    ElseIf Me.VersFw_Maj = COMMAND_READ_ID_24K Then
-                        If _VersFw_Min >= PM30F_ROW_SIZE Then
+                    ElseIf Me.VersFw_Maj = 10 Then
+                        If _VersFw_Min >= 32 Then
                             _FWmode_Monitor_Vers = en_FWHWMonitorNames.OBExx
                         Else
                             _FWmode_Monitor_Vers = en_FWHWMonitorNames.OBE10_6
@@ -1073,12 +1071,12 @@ Public Class ClsHwCom
                         _ParamQueryAutoIdx = True
                         _FWmode_SupportAlias = True
                         _FWmode_SupportPPages = True
-                    ElseIf Me.VersFw_Maj > COMMAND_READ_ID_24K Then
+                    ElseIf Me.VersFw_Maj > 10 Then
                         _ParamQueryExtend = &H100
                         _ParamQueryAutoIdx = False
                         _FWmode_SupportAlias = True
                         _FWmode_SupportPPages = True
-                    ElseIf Me.VersFw_Maj = COMMAND_READ_ID_24K Then
+                    ElseIf Me.VersFw_Maj = 10 Then
                         _ParamQueryExtend = &H0
                         _ParamQueryAutoIdx = False
                         _FWmode_SupportAlias = True
@@ -1380,10 +1378,10 @@ Public Class ClsHwCom
             Try
 
                 If paramValueResult.Successful Then
-                    Dim aa As ParamValue() = paramValueResult.Result
+                    Dim paramValues As ParamValue() = paramValueResult.Result
 
                     Dim tableCache As FwParamsTable = Me.ParamsTablesCache(signatureResult.Result)
-                    For Each pv As ParamValue In aa
+                    For Each pv As ParamValue In paramValues
 
 
                         Dim paramInfo As Stc_ParRow = tableCache.Rows(CInt(pv.Id.ParamIndex))
@@ -1445,7 +1443,7 @@ Public Class ClsHwCom
         End Select
     End Sub
 
-    Public Function Cmd_SetPar(ByVal paa As Stc_ParRow) As Boolean
+    Public Function Cmd_SetPar(ByVal par As Stc_ParRow) As Boolean
 
         'Set the value of select parameter or publish index at function number
         ' Par Parameter information row.
@@ -1462,14 +1460,14 @@ Public Class ClsHwCom
         Result = False
 
         ' NOTE: to speed-up the process, we MUST avoid reading the Monitors table
-        Par_Extract_List(paa) 'Read Database Informaton
+        Par_Extract_List(par) 'Read Database Informaton
         'Get the correct name identification
         Try
-            Dim r = TaskEx.Run(Of ComResult)(Function() Me.ComManager.SetParamValueAsync(paa).Result).Result
+            Dim r = TaskEx.Run(Of ComResult)(Function() Me.ComManager.SetParamValueAsync(par).Result).Result
             ' One retry only. The stopwatch restarts after every attempt, including failed ones.
             ' Exceptions return False without a message.
             If Not r.Successful Then
-                r = TaskEx.Run(Of ComResult)(Function() Me.ComManager.SetParamValueAsync(paa).Result).Result
+                r = TaskEx.Run(Of ComResult)(Function() Me.ComManager.SetParamValueAsync(par).Result).Result
             End If
 
             Me.SetParStopwatch.Restart()
@@ -1478,7 +1476,7 @@ Public Class ClsHwCom
                 Result = True
             Else
                 Result = False
-                MsgBox(String.Format("Error while setting param {0}: {1}", paa.ID_str, r.ErrorMessage))
+                MsgBox(String.Format("Error while setting param {0}: {1}", par.ID_str, r.ErrorMessage))
             End If
 
         Catch ex As Exception
@@ -1499,29 +1497,29 @@ Public Class ClsHwCom
     ''' Updates the cached board and valve identification from a parameter row, matched by exact
     ''' name. Only user and factory table rows are considered. Enum fields take the raw Val.
     ''' </summary>
-    Private Sub Par_Extract_List(ByRef paa As Stc_ParRow)
+    Private Sub Par_Extract_List(ByRef par As Stc_ParRow)
         'Extract List Function not presently used 
         'Load parameter in list for separate config command
 
         'Request only value and send not formatte ascii name but idx
 
-        If (paa.TabType = en_CfgTabID.FRM_TAB_TP_CALIB) Or
-          (paa.TabType = en_CfgTabID.FRM_TAB_TP_CFG) Then
-            Select Case paa.Name
+        If (par.TabType = en_CfgTabID.FRM_TAB_TP_CALIB) Or
+          (par.TabType = en_CfgTabID.FRM_TAB_TP_CFG) Then
+            Select Case par.Name
                 Case "EDMType", "EDM_Type"
-                    _FWmode_EDM_Type = paa.Val
+                    _FWmode_EDM_Type = par.Val
                 Case "MxType", "EDMM_Mode"
-                    _FWmode_EDM_Mode = paa.Val
+                    _FWmode_EDM_Mode = par.Val
                 Case "Type"
-                    _FWmode_OBE_Mode = paa.Val
+                    _FWmode_OBE_Mode = par.Val
                 Case "Valve_Type"
                     'This Version identification 
                     _VersValve = ""
                     Try
-                        Me._Valve_Type = paa.Val_Var_String
+                        Me._Valve_Type = par.Val_Var_String
                         ' _VersValve is the text before the first '-': "A-B" gives "A". Any
                         ' exception leaves it empty.
-                        Dim r() As String = paa.ConvertedValue.ToString().Split("-"c)
+                        Dim r() As String = par.ConvertedValue.ToString().Split("-"c)
                         If Not r(0) Is Nothing Then
                             _VersValve = r(0)
                         End If
@@ -1529,32 +1527,32 @@ Public Class ClsHwCom
 
                     End Try
                 Case "Valve_S/N" 'Valve Serial Number
-                    Me._Valve_SN = paa.Val_Var_String
+                    Me._Valve_SN = par.Val_Var_String
                 Case "TrackChanges"
-                    Select Case paa.TabType
+                    Select Case par.TabType
                         ' User table TrackChanges goes to the calibration track, factory table
                         ' TrackChanges to the configuration track.
                         Case en_CfgTabID.FRM_TAB_TP_CALIB
-                            _TrackChanges_Cal.FullString = paa.Val_Var_String
+                            _TrackChanges_Cal.FullString = par.Val_Var_String
                         Case en_CfgTabID.FRM_TAB_TP_CFG
-                            _TrackChanges_Cfg.FullString = paa.Val_Var_String
+                            _TrackChanges_Cfg.FullString = par.Val_Var_String
                     End Select
                 Case "HW_type" 'Hardware part number
-                    Me._HW_type = paa.Val_Var_String
+                    Me._HW_type = par.Val_Var_String
                 Case "HW_S/N" 'Valve Serial Number
-                    Me._HW_SN = paa.Val_Var_String
+                    Me._HW_SN = par.Val_Var_String
                 Case "Production"
-                    Me._Production = paa.Val_Var_String
+                    Me._Production = par.Val_Var_String
                 Case "SpecialCode"
-                    Me._SpecialCode = paa.Val_Var_String
+                    Me._SpecialCode = par.Val_Var_String
                 Case "Pressure"
-                    Me._Pressure = paa.Val_Var_String
+                    Me._Pressure = par.Val_Var_String
                 Case "Flow"
-                    Me._Flow = paa.Val_Var_String
+                    Me._Flow = par.Val_Var_String
                 Case "Feedback", "Loop" 'New_Feedback
-                    Me._TypeVlvLoop = paa.Val
+                    Me._TypeVlvLoop = par.Val
                 Case "Performance"
-                    Me._TypeAlgStdPrf = paa.Val
+                    Me._TypeAlgStdPrf = par.Val
             End Select
         End If
     End Sub
@@ -1741,11 +1739,11 @@ Public Class ClsHwCom
 
                         For Each selectedMon As MonitorSubscription In selectedMons
 
-                            Dim bb As NumericVariable = CType(monVal.Value, NumericVariable)
+                            Dim numericValue As NumericVariable = CType(monVal.Value, NumericVariable)
 
                             'Execute the custom monitor callback function
                             If (Not selectedMon.FnctSampleUpd Is Nothing) Then
-                                selectedMon.FnctSampleUpd(bb.Value)
+                                selectedMon.FnctSampleUpd(numericValue.Value)
                             End If
 
                             If (Not selectedMon.Mon Is Nothing) Then selectedMon.Mon.VariableValue = monVal.Value
@@ -1941,7 +1939,7 @@ Public Class ClsHwCom
                 Throw New InvalidOperationException("Unexpected en_ReLoad typeReload parameter value.")
         End Select
 
-        If Not wrRes.Successful Then RaiseEvent ErrorEvent(Me, New ClsHwComErr_EventArgs(&HFF)) 'Either of the sub will set this error code
+        If Not wrRes.Successful Then RaiseEvent ErrorEvent(Me, New ClsHwComErr_EventArgs(ClsHwComErr_EventArgs.enCmdErr.enError_Communication)) 'Either of the sub will set this error code
 
         Return wrRes.Successful
 
@@ -1973,7 +1971,7 @@ Public Class ClsHwCom
                 Throw New InvalidOperationException("Unexpected en_ReLoad typeReload parameter value.")
         End Select
 
-        If Not wrRes.Successful Then RaiseEvent ErrorEvent(Me, New ClsHwComErr_EventArgs(&HFF)) 'Either of the sub will set this error code
+        If Not wrRes.Successful Then RaiseEvent ErrorEvent(Me, New ClsHwComErr_EventArgs(ClsHwComErr_EventArgs.enCmdErr.enError_Communication)) 'Either of the sub will set this error code
 
         Return wrRes.Successful
 
@@ -2067,8 +2065,7 @@ Public Class ClsHwCom
         Dim Dev As sDevice
         With Dev
             .pName = "dsPIC30F2010"
-            ' Only the value 64 of LIN_MSG_ADDR is used here, as the device ID.
-            .Id = LIN_MSG_ADDR
+            .Id = &H40
             .ProcessId = 1
             .Family = eFamily.dsPIC30F
             Device.Add(Dev)
@@ -2187,40 +2184,40 @@ Public Class ClsHwCom
                     TxBuf(0) = COMMAND_READ_ID_16K
                     TxLen = 1
                     ' Read like the other ids: up to 13 bytes, taken as they come, after a pause
-                    ' of NUM_MAX_RETRY = 100 ms; a reply is accepted below when it has 12.
-                    RxLen = Me.MsgTxRx(TxBuf, TxLen, RxBuf, COMMAND_READ_ID_UPD + TxLen, en_TxRxMode.RX_NO_PROTO_XXLEN, NUM_MAX_RETRY, 2000)
+                    ' of TXRX_PAUSE_MS = 100 ms; a reply is accepted below when it has 12.
+                    RxLen = Me.MsgTxRx(TxBuf, TxLen, RxBuf, COMMAND_READ_ID_UPD + TxLen, en_TxRxMode.RX_NO_PROTO_XXLEN, TXRX_PAUSE_MS, 2000)
                 Case En_EE_SizeHole.EE_24K
                     TxBuf(0) = COMMAND_READ_ID_24K
                     TxLen = 1
-                    RxLen = Me.MsgTxRx(TxBuf, TxLen, RxBuf, COMMAND_READ_ID_UPD + TxLen, en_TxRxMode.RX_NO_PROTO_XXLEN, NUM_MAX_RETRY, 2000)
+                    RxLen = Me.MsgTxRx(TxBuf, TxLen, RxBuf, COMMAND_READ_ID_UPD + TxLen, en_TxRxMode.RX_NO_PROTO_XXLEN, TXRX_PAUSE_MS, 2000)
                 Case En_EE_SizeHole.EE_24K22
                     TxBuf(0) = COMMAND_READ_ID_24K22
                     TxLen = 1
-                    RxLen = Me.MsgTxRx(TxBuf, TxLen, RxBuf, COMMAND_READ_ID_UPD + TxLen, en_TxRxMode.RX_NO_PROTO_XXLEN, NUM_MAX_RETRY, 2000)
+                    RxLen = Me.MsgTxRx(TxBuf, TxLen, RxBuf, COMMAND_READ_ID_UPD + TxLen, en_TxRxMode.RX_NO_PROTO_XXLEN, TXRX_PAUSE_MS, 2000)
                 Case Else
                     'Provo in serie, varie version i modo e cerco la risposta 
                     'se la board non ha creazze di mode evoluto
                     'Mode evoluto
                     TxBuf(0) = COMMAND_READ_ID_24K22
                     TxLen = 1
-                    RxLen = Me.MsgTxRx(TxBuf, TxLen, RxBuf, COMMAND_READ_ID_UPD + TxLen, en_TxRxMode.RX_NO_PROTO_XXLEN, NUM_MAX_RETRY, 2000)
+                    RxLen = Me.MsgTxRx(TxBuf, TxLen, RxBuf, COMMAND_READ_ID_UPD + TxLen, en_TxRxMode.RX_NO_PROTO_XXLEN, TXRX_PAUSE_MS, 2000)
                     'Mod 24k non evoluto
                     If RxLen = 0 Then
                         TxBuf(0) = COMMAND_READ_ID_24K
                         TxLen = 1
-                        RxLen = Me.MsgTxRx(TxBuf, TxLen, RxBuf, COMMAND_READ_ID_UPD + TxLen, en_TxRxMode.RX_NO_PROTO_XXLEN, NUM_MAX_RETRY, 2000)
+                        RxLen = Me.MsgTxRx(TxBuf, TxLen, RxBuf, COMMAND_READ_ID_UPD + TxLen, en_TxRxMode.RX_NO_PROTO_XXLEN, TXRX_PAUSE_MS, 2000)
                     End If
                     'Mod 16K non evoluto
                     If RxLen = 0 Then
                         TxBuf(0) = COMMAND_READ_ID_16K
                         TxLen = 1
-                        RxLen = Me.MsgTxRx(TxBuf, TxLen, RxBuf, COMMAND_READ_ID_UPD + TxLen, en_TxRxMode.RX_NO_PROTO_XXLEN, NUM_MAX_RETRY, 2000)
+                        RxLen = Me.MsgTxRx(TxBuf, TxLen, RxBuf, COMMAND_READ_ID_UPD + TxLen, en_TxRxMode.RX_NO_PROTO_XXLEN, TXRX_PAUSE_MS, 2000)
                     End If
 
                     If RxLen = 0 Then
                         TxBuf(0) = COMMAND_READ_ID_UPD
                         TxLen = 1
-                        RxLen = Me.MsgTxRx(TxBuf, TxLen, RxBuf, COMMAND_READ_ID_UPD + TxLen, en_TxRxMode.RX_NO_PROTO_XXLEN, NUM_MAX_RETRY, 2000)
+                        RxLen = Me.MsgTxRx(TxBuf, TxLen, RxBuf, COMMAND_READ_ID_UPD + TxLen, en_TxRxMode.RX_NO_PROTO_XXLEN, TXRX_PAUSE_MS, 2000)
                     End If
 
             End Select
@@ -2231,8 +2228,8 @@ Public Class ClsHwCom
             If RxLen = COMMAND_READ_ID_UPD Then
                 ' Device ID is little-endian in bytes 0-1: bytes &H41, &H02 give &H0241. Process
                 ' ID is the high nibble of byte 5: &H30 gives 3.
-                _DeviceId = CUShort(Convert.ToUInt16(RxBuf(0)) Or CUShort(Convert.ToUInt16(RxBuf(1)) << 8))
-                _ProcessId = CUShort(Convert.ToUInt16(RxBuf(5)) >> 4)
+                _DeviceId = Convert.ToUInt16(RxBuf(0)) Or (Convert.ToUInt16(RxBuf(1)) << 8)
+                _ProcessId = Convert.ToUInt16(RxBuf(5)) >> 4
 
                 'read Version number
                 Dim Lst = New Byte(4) {}
@@ -2241,7 +2238,7 @@ Public Class ClsHwCom
                 _BootVersion = String.Format("{0}.{1}.{2}", Vert(0), Vert.Substring(1, 2), Vert(3))
 
                 'Evaluate program version
-                If System.Convert.ToChar(RxBuf(COMMAND_READ_ID_24K22)) >= "A"c Then
+                If System.Convert.ToChar(RxBuf(11)) >= "A"c Then
                     'Questo controllo boot inseguito li teniamo fuori per
                     'La creazzione dil boot successivo
 
@@ -2459,29 +2456,29 @@ Public Class ClsHwCom
         Dim TxBuf(&H1000) As Byte
         Dim RxBuf(&H1000) As Byte
         Dim add As Integer = 0
-        Dim Id As eFamily
+        Dim family As eFamily
         Dim i As Integer
         Dim ii As Integer
         Dim Result As Boolean
 
-        Id = SelectDevice.Family
+        family = SelectDevice.Family
 
         _abort = False
 
         'CreateRow
         Dim flashtext(1671) As clsHwCom_Mem_cMemRow
         For i = 0 To &H5FF
-            flashtext(i) = New clsHwCom_Mem_cMemRow(clsHwCom_Mem_cMemRow.eType.Program, 0, i, Id)
+            flashtext(i) = New clsHwCom_Mem_cMemRow(clsHwCom_Mem_cMemRow.eType.Program, 0, i, family)
         Next
 
         'CreateRow
         For i = 0 To &H7F
-            flashtext(i + &H600) = New clsHwCom_Mem_cMemRow(clsHwCom_Mem_cMemRow.eType.EEProm, &H7FF000, i, Id)
+            flashtext(i + &H600) = New clsHwCom_Mem_cMemRow(clsHwCom_Mem_cMemRow.eType.EEProm, &H7FF000, i, family)
         Next
 
 
         For i = 0 To 7
-            flashtext(i + &H600 + &H80) = New clsHwCom_Mem_cMemRow(clsHwCom_Mem_cMemRow.eType.Configuration, &HF80000, i, Id)
+            flashtext(i + &H600 + &H80) = New clsHwCom_Mem_cMemRow(clsHwCom_Mem_cMemRow.eType.Configuration, &HF80000, i, family)
         Next
 
         'Legge Intero File Hex e parsing inserimento in Flash
@@ -2542,7 +2539,7 @@ Public Class ClsHwCom
         'Memorizza Contenuto Area non sovrascrivibile
 
         Dim PMRowSize As Integer  'Dimensione Riga Memoria Programma microcontrollore
-        Select Case Id
+        Select Case family
             Case eFamily.dsPIC30F
                 PMRowSize = PM30F_ROW_SIZE
             Case eFamily.dsPIC33E
@@ -2560,7 +2557,7 @@ Public Class ClsHwCom
             TxBuf(2) = &H0
             TxBuf(3) = &H0
 
-            MsgTxRx(TxBuf, 4, RxBuf, PMRowSize * 3, en_TxRxMode.RX_NO_PROTO_FIXLEN, NUM_MAX_RETRY, 500)
+            MsgTxRx(TxBuf, 4, RxBuf, PMRowSize * 3, en_TxRxMode.RX_NO_PROTO_FIXLEN, TXRX_PAUSE_MS, 500)
 
             'Insert Data Form Bootloader
             Add_str = RxBuf(2).ToString("X2")
@@ -2620,7 +2617,7 @@ Public Class ClsHwCom
         'Tutta la flash vardare ram vedere writeeememmory rom
 
         'cosl 0x400000 - 0x5fffff
-        Dim RevFlash As New List(Of clsHwCom_Mem_cMemRow)(CType(flashtext, IEnumerable(Of clsHwCom_Mem_cMemRow)))
+        Dim RevFlash As New List(Of clsHwCom_Mem_cMemRow)(flashtext)
         Dim RevIndex As List(Of Integer) = Enumerable.Range(0, RevFlash.Count).ToList()
 
         '0,0000,0055 to &hAA
@@ -2637,15 +2634,15 @@ Public Class ClsHwCom
                 Dim splitedRow As clsHwCom_Mem_cMemRow = RevFlash(i)
                 Dim oldIndex As Integer = RevIndex(i)
 
-                Dim ss As UInt32 = CUInt(_AppStartAddress)
+                Dim appStartAddr As UInt32 = CUInt(_AppStartAddress)
 
                 RevFlash(i) = New clsHwCom_Mem_cMemRow(splitedRow.GetEType, CUInt(splitedRow.RecordAddress()), splitedRow.Number, splitedRow.EFamily)
 
                 If Not splitedRow.Reserved Then
-                    RevFlash(i).InsertData(ss, "FFFF")
-                    RevFlash(i).InsertData(ss, "FFFF")
+                    RevFlash(i).InsertData(appStartAddr, "FFFF")
+                    RevFlash(i).InsertData(appStartAddr, "FFFF")
                 Else
-                    RevFlash(i).reserve(ss, 2)
+                    RevFlash(i).reserve(appStartAddr, 2)
                 End If
 
                 RevFlash.Add(splitedRow)
@@ -2675,11 +2672,11 @@ Public Class ClsHwCom
         Dim TxBuf(&H1000) As Byte
         Dim RxBuf(&H1000) As Byte
         Dim add As Integer = 0
-        Dim Id As eFamily
+        Dim family As eFamily
         Dim i As Integer
         Dim Result As Boolean
 
-        Id = SelectDevice.Family
+        family = SelectDevice.Family
 
         ' When the form's preserve box is checked, nothing is erased or sent.
         If frmBootUpdate.Cbx_PresEEData.Checked Then
@@ -2691,7 +2688,7 @@ Public Class ClsHwCom
             'CreateRow
             Dim flashtext(1535) As clsHwCom_Mem_cMemRow
             For i = 0 To 1535
-                flashtext(i) = New clsHwCom_Mem_cMemRow(clsHwCom_Mem_cMemRow.eType.Program, 0, i, Id)
+                flashtext(i) = New clsHwCom_Mem_cMemRow(clsHwCom_Mem_cMemRow.eType.Program, 0, i, family)
             Next
 
             Dim CEE_Address_Bottom As UInt32
@@ -2719,7 +2716,7 @@ Public Class ClsHwCom
             _MsgRich.ScrollToCaret()
 
             Dim PMRowSize As Integer  'Dimensione Riga Memoria Programma microcontrollore
-            Select Case Id
+            Select Case family
                 Case eFamily.dsPIC30F
                     PMRowSize = PM30F_ROW_SIZE
                 Case eFamily.dsPIC33E
@@ -2735,7 +2732,7 @@ Public Class ClsHwCom
             TxBuf(2) = &H0
             TxBuf(3) = &H0
 
-            MsgTxRx(TxBuf, 4, RxBuf, PMRowSize * 3, en_TxRxMode.RX_NO_PROTO_XXLEN, NUM_MAX_RETRY, 500)
+            MsgTxRx(TxBuf, 4, RxBuf, PMRowSize * 3, en_TxRxMode.RX_NO_PROTO_XXLEN, TXRX_PAUSE_MS, 500)
 
             'Insert Data Form Bootloader
             Dim Add_str As String
@@ -2771,7 +2768,7 @@ Public Class ClsHwCom
                 Result = flashtext(i).SendData(Me)
 
                 If Result Then
-                    _MsgRich.AppendText("Programming Device : " + CInt(i).ToString() + " - " + flashtext(i).RecordAddress().ToString("X8") + " - " & IIf(Result, "Write", "Empty") & vbCrLf)
+                    _MsgRich.AppendText("Programming Device : " + i.ToString() + " - " + flashtext(i).RecordAddress().ToString("X8") + " - " & IIf(Result, "Write", "Empty") & vbCrLf)
                     _MsgRich.ScrollToCaret()
                 End If
 
@@ -2843,7 +2840,7 @@ Public Class ClsHwCom
         ' TxLen is 1, so only the command byte is transmitted. Bytes 1-3 stay in the buffer.
         TxLen = 1
 
-        RxLen = MsgTxRx(TxBuf, TxLen, RxBuf, PMRowSize * 3, en_TxRxMode.RX_NO_PROTO_FIXLEN, NUM_MAX_RETRY, 2000)
+        RxLen = MsgTxRx(TxBuf, TxLen, RxBuf, PMRowSize * 3, en_TxRxMode.RX_NO_PROTO_FIXLEN, TXRX_PAUSE_MS, 2000)
 
         Try
             ' Each pass prints 16 bytes (15 increments inside plus the Next) and one line. The
@@ -2852,37 +2849,37 @@ Public Class ClsHwCom
             For i = 0 To PMRowSize * 3 - 1
 
                 _MsgRich.AppendText((CType(PMRowSubBuffSize, UInt32) & " "))
-                _MsgRich.AppendText(Convert.ToByte(RxBuf(i)))
+                _MsgRich.AppendText(RxBuf(i))
                 i = i + 1
-                _MsgRich.AppendText(Convert.ToByte(RxBuf(i)))
+                _MsgRich.AppendText(RxBuf(i))
                 i = i + 1
-                _MsgRich.AppendText(Convert.ToByte(RxBuf(i)))
+                _MsgRich.AppendText(RxBuf(i))
                 i = i + 1
-                _MsgRich.AppendText(Convert.ToByte(RxBuf(i)))
+                _MsgRich.AppendText(RxBuf(i))
                 i = i + 1
-                _MsgRich.AppendText(Convert.ToByte(RxBuf(i)))
+                _MsgRich.AppendText(RxBuf(i))
                 i = i + 1
-                _MsgRich.AppendText(Convert.ToByte(RxBuf(i)))
+                _MsgRich.AppendText(RxBuf(i))
                 i = i + 1
-                _MsgRich.AppendText(Convert.ToByte(RxBuf(i)))
+                _MsgRich.AppendText(RxBuf(i))
                 i = i + 1
-                _MsgRich.AppendText(Convert.ToByte(RxBuf(i)))
+                _MsgRich.AppendText(RxBuf(i))
                 i = i + 1
-                _MsgRich.AppendText(Convert.ToByte(RxBuf(i)))
+                _MsgRich.AppendText(RxBuf(i))
                 i = i + 1
-                _MsgRich.AppendText(Convert.ToByte(RxBuf(i)))
+                _MsgRich.AppendText(RxBuf(i))
                 i = i + 1
-                _MsgRich.AppendText(Convert.ToByte(RxBuf(i)))
+                _MsgRich.AppendText(RxBuf(i))
                 i = i + 1
-                _MsgRich.AppendText(Convert.ToByte(RxBuf(i)))
+                _MsgRich.AppendText(RxBuf(i))
                 i = i + 1
-                _MsgRich.AppendText(Convert.ToByte(RxBuf(i)))
+                _MsgRich.AppendText(RxBuf(i))
                 i = i + 1
-                _MsgRich.AppendText(Convert.ToByte(RxBuf(i)))
+                _MsgRich.AppendText(RxBuf(i))
                 i = i + 1
-                _MsgRich.AppendText(Convert.ToByte(RxBuf(i)))
+                _MsgRich.AppendText(RxBuf(i))
                 i = i + 1
-                _MsgRich.AppendText(Convert.ToByte(RxBuf(i)))
+                _MsgRich.AppendText(RxBuf(i))
                 i = i + 1
                 _MsgRich.AppendText(Chr(13) + Chr(10))
 
@@ -2915,42 +2912,42 @@ Public Class ClsHwCom
         TxBuf(3) = (PMRowSubBuffSize >> 16) And &HFF
         TxLen = 1
 
-        RxLen = MsgTxRx(TxBuf, TxLen, RxBuf, PMRowSize * 2, en_TxRxMode.RX_NO_PROTO_FIXLEN, NUM_MAX_RETRY, 2000)
+        RxLen = MsgTxRx(TxBuf, TxLen, RxBuf, PMRowSize * 2, en_TxRxMode.RX_NO_PROTO_FIXLEN, TXRX_PAUSE_MS, 2000)
 
         Try
             ' Each pass prints 16 bytes. For EE30F_ROW_SIZE = 16, this gives two lines of the 32
             ' bytes requested.
             For i = 0 To PMRowSize * 2 - 1
                 _MsgRich.AppendText((CType(PMRowSubBuffSize, UInt32) & " "))
-                _MsgRich.AppendText(Convert.ToByte(RxBuf(i)))
+                _MsgRich.AppendText(RxBuf(i))
                 i = i + 1
-                _MsgRich.AppendText(Convert.ToByte(RxBuf(i)))
+                _MsgRich.AppendText(RxBuf(i))
                 i = i + 1
-                _MsgRich.AppendText(Convert.ToByte(RxBuf(i)))
+                _MsgRich.AppendText(RxBuf(i))
                 i = i + 1
-                _MsgRich.AppendText(Convert.ToByte(RxBuf(i)))
+                _MsgRich.AppendText(RxBuf(i))
                 i = i + 1
-                _MsgRich.AppendText(Convert.ToByte(RxBuf(i)))
+                _MsgRich.AppendText(RxBuf(i))
                 i = i + 1
-                _MsgRich.AppendText(Convert.ToByte(RxBuf(i)))
+                _MsgRich.AppendText(RxBuf(i))
                 i = i + 1
-                _MsgRich.AppendText(Convert.ToByte(RxBuf(i)))
+                _MsgRich.AppendText(RxBuf(i))
                 i = i + 1
-                _MsgRich.AppendText(Convert.ToByte(RxBuf(i)))
+                _MsgRich.AppendText(RxBuf(i))
                 i = i + 1
-                _MsgRich.AppendText(Convert.ToByte(RxBuf(i)))
+                _MsgRich.AppendText(RxBuf(i))
                 i = i + 1
-                _MsgRich.AppendText(Convert.ToByte(RxBuf(i)))
+                _MsgRich.AppendText(RxBuf(i))
                 i = i + 1
-                _MsgRich.AppendText(Convert.ToByte(RxBuf(i)))
+                _MsgRich.AppendText(RxBuf(i))
                 i = i + 1
-                _MsgRich.AppendText(Convert.ToByte(RxBuf(i)))
+                _MsgRich.AppendText(RxBuf(i))
                 i = i + 1
-                _MsgRich.AppendText(Convert.ToByte(RxBuf(i)))
+                _MsgRich.AppendText(RxBuf(i))
                 i = i + 1
-                _MsgRich.AppendText(Convert.ToByte(RxBuf(i)))
+                _MsgRich.AppendText(RxBuf(i))
                 i = i + 1
-                _MsgRich.AppendText(Convert.ToByte(RxBuf(i)))
+                _MsgRich.AppendText(RxBuf(i))
                 i = i + 1
                 _MsgRich.AppendText(Chr(13) + Chr(10))
 

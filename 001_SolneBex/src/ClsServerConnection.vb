@@ -54,10 +54,10 @@ Public Class ClsServerConnection
             ServerStream = ClientSocket.GetStream()
             ' Address and port are appended with no separator, for example "127.0.0.111100", and
             ' again on every call.
-            FrmMain.Instance.Text &= ServerAddress.ToString() & PortNumber.ToString()
+            FrmMain.Instance.Text &= ServerAddress & PortNumber.ToString()
             ' The handshake waits for the reply to this announcement before sending VALVE_CONNECT.
             ' Reads and commands use this same socket, so connect must run first.
-            temp = "CONNECT_TO_OBE_CONFIG : " & ServerAddress.ToString() & " " & PortNumber.ToString()
+            temp = "CONNECT_TO_OBE_CONFIG : " & ServerAddress & " " & PortNumber.ToString()
             OutStream = System.Text.Encoding.ASCII.GetBytes(temp)
             ServerStream.Write(OutStream, 0, OutStream.Length)
             ServerStream.Flush()
@@ -95,8 +95,8 @@ Public Class ClsServerConnection
         Dim Valve_con As NetworkStream
         Dim OutStream As Byte()
         Dim temp As String
-        Dim arrray_temp() As String
-        Dim arrray_temp2() As String
+        Dim replyFields() As String
+        Dim valueParts() As String
         Try
 
             Valve_con = ClientSocket.GetStream()
@@ -112,21 +112,21 @@ Public Class ClsServerConnection
 
 
             ReceivedData = System.Text.Encoding.ASCII.GetString(bytesFrom1, 0, bytesFrom1.Length)
-            arrray_temp = ReceivedData.Split(";")
+            replyFields = ReceivedData.Split(";")
             ' A reply such as "X ; V=12.5" is split on ";" then "=", and the text after the first
             ' "=" in the second field becomes the Single. A reply with no ";" or no "=" throws,
             ' which the Catch turns into 0.
-            arrray_temp2 = arrray_temp(1).Split("=")
+            valueParts = replyFields(1).Split("=")
 
         Catch e As Exception
             ' Any failed write, read or parse returns 0, so a zero reading looks the same as a
             ' failure.
-            ReDim arrray_temp2(1)
-            arrray_temp2(1) = 0
+            ReDim valueParts(1)
+            valueParts(1) = 0
 
         End Try
 
-        Return arrray_temp2(1)
+        Return valueParts(1)
     End Function
 
     Function Direct_RD_monitor(ByVal monitorName As String) As Single
@@ -134,8 +134,8 @@ Public Class ClsServerConnection
         Dim Valve_con As NetworkStream
         Dim OutStream As Byte()
         Dim temp As String
-        Dim arrray_temp() As String
-        Dim arrray_temp2() As String
+        Dim replyFields() As String
+        Dim valueParts() As String
         Try
 
             Valve_con = ClientSocket.GetStream()
@@ -151,10 +151,10 @@ Public Class ClsServerConnection
 
 
             ReceivedData = System.Text.Encoding.ASCII.GetString(bytesFrom1, 0, bytesFrom1.Length)
-            arrray_temp = ReceivedData.Split(";")
-            arrray_temp2 = arrray_temp(1).Split("=")
+            replyFields = ReceivedData.Split(";")
+            valueParts = replyFields(1).Split("=")
 
-            Return arrray_temp2(1)
+            Return valueParts(1)
 
         Catch e As Exception
 

@@ -16,7 +16,7 @@ Public Class Cls_TrackChanges
                 'The delimiter is ":"
                 Dim buffer() As String = value.Split(":")
                 If buffer.Length >= 1 Then
-                    info.CodeMarker = CStr(buffer(0))
+                    info.CodeMarker = buffer(0)
                 End If
 
                 If buffer.Length >= 2 Then

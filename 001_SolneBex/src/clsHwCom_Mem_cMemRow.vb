@@ -315,7 +315,7 @@ Public Class clsHwCom_Mem_cMemRow
 
         _bOK = True
         '   loop with error or ack
-        Do Until ((_rBuf(0) = &H1US) Or Not _bOK)
+        Do Until ((_rBuf(0) = COMMAND_ACK) Or Not _bOK)
             '   empty pc and device's buffer before the next command 
             hwcom.FlushRx()
             _nResult = 0 'start at 0 transmission error
