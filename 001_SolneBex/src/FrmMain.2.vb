@@ -106,8 +106,7 @@ Partial Public Class FrmMain
                     e.Res = SendEventArgsClsSrv.enResult.OK
                     CrlParam_All.ListClear()
                     CrlParam_All.ListAddPar(CrlComm.vCom, Me.RecParAR.Param.ParmList)
-                    Dim args As New EventArgs
-                    Btn_Cmd_DownLoadPar_Click(Me, args)
+                    Btn_Cmd_DownLoadPar_Click(Me, New EventArgs)
                 Case ClsFileMng.eFileResult.FILENOTCOMPATIBLE
                     e.Res = SendEventArgsClsSrv.enResult.FILENOTCOMPATIBLE
                 Case Else
@@ -328,7 +327,7 @@ Partial Public Class FrmMain
         FileMan.ShowErrMessage()
         FileMan.LoadConfig()
 
-        xx = CrlComm.vCom
+        vComEvents = CrlComm.vCom
         Ctr_ForceValue1.SetCommunicator(CrlComm.vCom)
         If My.Application.Run_ACode = "<DEVELOPER_ACCESS_CODE>" Then
             Ctlr_Userlevel_Main.setlevel(Ctlr_Userlevel.enUI_Level.DEVELOPER)
@@ -379,8 +378,8 @@ Partial Public Class FrmMain
                 End Select
                 ConnectAndDownloadAtStartup = False
 
-            Catch pp As Exception
-                MsgBox("Warning! Autoconnect and download failed. " & vbCrLf & "Try to connect manually, save configuration and restart SOLVETRO." & vbCrLf & "Error: " & pp.Message)
+            Catch ex As Exception
+                MsgBox("Warning! Autoconnect and download failed. " & vbCrLf & "Try to connect manually, save configuration and restart SOLVETRO." & vbCrLf & "Error: " & ex.Message)
             End Try
         End If
 

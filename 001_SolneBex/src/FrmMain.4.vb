@@ -365,15 +365,15 @@ Partial Public Class FrmMain
                     PictureBox_Main.Left = GroupBox_ValvCmd_Internal.Left
                     PictureBox_Main.Height = GroupBox_ValvCmd_Internal.Height
                     PictureBox_Main.Width = GroupBox_ValvCmd_Internal.Width
-                    ' IIf returns Object. Both lines just copy SpecialRigth_PARM_RD_WR.
-                    Grp_SaveReload.Visible = IIf(Ctlr_Userlevel_Main.SpecialRigth_PARM_RD_WR = True, True, False)
-                    OpenToolStripButton.Enabled = IIf(Ctlr_Userlevel_Main.SpecialRigth_PARM_RD_WR = True, True, False)
+                    ' Both lines just copy SpecialRigth_PARM_RD_WR.
+                    Grp_SaveReload.Visible = (Ctlr_Userlevel_Main.SpecialRigth_PARM_RD_WR = True)
+                    OpenToolStripButton.Enabled = (Ctlr_Userlevel_Main.SpecialRigth_PARM_RD_WR = True)
                 End If
                 Dim Enable As Boolean
                 ' This runs after every branch above. Whether the command controls and forced
                 ' values are usable always follows SpecialRigth_PARM_RD_WR, even when the firmware
                 ' branch made them visible.
-                Enable = IIf(Ctlr_Userlevel_Main.SpecialRigth_PARM_RD_WR = True, True, False)
+                Enable = (Ctlr_Userlevel_Main.SpecialRigth_PARM_RD_WR = True)
                 Ctr_ForceValue1.Enable = Enable
                 For Each Dis As Control In GroupBox_ValvCmd_Internal.Controls
                     Dis.Enabled = Enable

@@ -77,18 +77,18 @@ Partial Public Class clsTCPservice
                             ' -----------------------------------------
                             '	leggo eeprom
                             ' -----------------------------------------
-                            Dim eee As ClsHwCom.En_EE_SizeHole
+                            Dim eeSize As ClsHwCom.En_EE_SizeHole
                             Select Case Sub_Cmd(1)
                                 Case "FW_BOOT", "16K"
-                                    eee = ClsHwCom.En_EE_SizeHole.FW_BOOT
+                                    eeSize = ClsHwCom.En_EE_SizeHole.FW_BOOT
                                 Case "24K"
-                                    eee = ClsHwCom.En_EE_SizeHole.EE_24K
+                                    eeSize = ClsHwCom.En_EE_SizeHole.EE_24K
                                 Case "24K22"
-                                    eee = ClsHwCom.En_EE_SizeHole.EE_24K22
+                                    eeSize = ClsHwCom.En_EE_SizeHole.EE_24K22
                                 Case Else
-                                    eee = ClsHwCom.En_EE_SizeHole.EE_UNKWON
+                                    eeSize = ClsHwCom.En_EE_SizeHole.EE_UNKWON
                             End Select
-                            SEACSC = New SendEventArgsClsSrvCmd(True, etyp, eee)
+                            SEACSC = New SendEventArgsClsSrvCmd(True, etyp, eeSize)
                             ' -----------------------------------------
                             '	leggo comm
                             ' -----------------------------------------
@@ -406,31 +406,31 @@ Partial Public Class clsTCPservice
                     ReDim Var(-1)
                     Cmd_ParserVar(Sub_Cmd(0), Var)
 
-                    Dim dvv As Integer
+                    Dim outBit As Integer
                     Select Case Var(0)
                         Case "FaultCMD", "1"
-                            dvv = CType(IIf(Var(1) = 0, 0, 1), Integer)
-                            RaiseEvent ClientsCmd_ForceRef(Me, New SendEventArgsClsSrvCmd(True, ClsHwCom.en_CMD_DEVICE_SELECTION.OUT, dvv, -1))
+                            outBit = CType(IIf(Var(1) = 0, 0, 1), Integer)
+                            RaiseEvent ClientsCmd_ForceRef(Me, New SendEventArgsClsSrvCmd(True, ClsHwCom.en_CMD_DEVICE_SELECTION.OUT, outBit, -1))
                             Cmd_Parser = "OK; " & "Output " & Var(0) & " = " & Var(1)
                         Case "DO_1_CMD", "2"
-                            dvv = CType(IIf(Var(1) = 0, 0, 2), Integer)
-                            RaiseEvent ClientsCmd_ForceRef(Me, New SendEventArgsClsSrvCmd(True, ClsHwCom.en_CMD_DEVICE_SELECTION.OUT, dvv, -1))
+                            outBit = CType(IIf(Var(1) = 0, 0, 2), Integer)
+                            RaiseEvent ClientsCmd_ForceRef(Me, New SendEventArgsClsSrvCmd(True, ClsHwCom.en_CMD_DEVICE_SELECTION.OUT, outBit, -1))
                             Cmd_Parser = "OK; " & "Output " & Var(0) & " = " & Var(1)
                         Case "GenOutput_1", "4"
-                            dvv = CType(IIf(Var(1) = 0, 0, 4), Integer)
-                            RaiseEvent ClientsCmd_ForceRef(Me, New SendEventArgsClsSrvCmd(True, ClsHwCom.en_CMD_DEVICE_SELECTION.OUT, dvv, -1))
+                            outBit = CType(IIf(Var(1) = 0, 0, 4), Integer)
+                            RaiseEvent ClientsCmd_ForceRef(Me, New SendEventArgsClsSrvCmd(True, ClsHwCom.en_CMD_DEVICE_SELECTION.OUT, outBit, -1))
                             Cmd_Parser = "OK; " & "Output " & Var(0) & " = " & Var(1)
                         Case "GenOutput_2", "8"
-                            dvv = CType(IIf(Var(1) = 0, 0, 8), Integer)
-                            RaiseEvent ClientsCmd_ForceRef(Me, New SendEventArgsClsSrvCmd(True, ClsHwCom.en_CMD_DEVICE_SELECTION.OUT, dvv, -1))
+                            outBit = CType(IIf(Var(1) = 0, 0, 8), Integer)
+                            RaiseEvent ClientsCmd_ForceRef(Me, New SendEventArgsClsSrvCmd(True, ClsHwCom.en_CMD_DEVICE_SELECTION.OUT, outBit, -1))
                             Cmd_Parser = "OK; " & "Output " & Var(0) & " = " & Var(1)
                         Case "DO_1"
-                            dvv = CType(IIf(Var(1) = 0, 0, 1), Integer)
-                            RaiseEvent ClientsCmd_ForceRef(Me, New SendEventArgsClsSrvCmd(True, ClsHwCom.en_CMD_DEVICE_SELECTION.[IN], dvv, -1))
+                            outBit = CType(IIf(Var(1) = 0, 0, 1), Integer)
+                            RaiseEvent ClientsCmd_ForceRef(Me, New SendEventArgsClsSrvCmd(True, ClsHwCom.en_CMD_DEVICE_SELECTION.[IN], outBit, -1))
                             Cmd_Parser = "OK; " & "Output " & Var(0) & " = " & Var(1)
                         Case "DO_2"
-                            dvv = CType(IIf(Var(1) = 0, 0, 1), Integer)
-                            RaiseEvent ClientsCmd_ForceRef(Me, New SendEventArgsClsSrvCmd(True, ClsHwCom.en_CMD_DEVICE_SELECTION.DO2, dvv, -1))
+                            outBit = CType(IIf(Var(1) = 0, 0, 1), Integer)
+                            RaiseEvent ClientsCmd_ForceRef(Me, New SendEventArgsClsSrvCmd(True, ClsHwCom.en_CMD_DEVICE_SELECTION.DO2, outBit, -1))
                             Cmd_Parser = "OK; " & "Output " & Var(0) & " = " & Var(1)
                         Case Else
                             Cmd_Parser = "NO; " & "Output x" & Var(0) & " = X"
@@ -449,9 +449,9 @@ Partial Public Class clsTCPservice
                     Select Case Var(0)
                         Case "Enable"
 
-                            Dim tof As Boolean = IIf(Vabr(0) = "1", True, False)
-                            RaiseEvent ClientsCmd_DrvEnable(Me, New SendEventArgsClsSrvCmd(tof))
-                            Cmd_Parser = "OK; " & "Cmd " & Var(0) & " = " & CStr(tof)
+                            Dim enable As Boolean = (Vabr(0) = "1")
+                            RaiseEvent ClientsCmd_DrvEnable(Me, New SendEventArgsClsSrvCmd(enable))
+                            Cmd_Parser = "OK; " & "Cmd " & Var(0) & " = " & CStr(enable)
 
                         Case "Enable.Type"
 
@@ -515,7 +515,7 @@ Partial Public Class clsTCPservice
 
                             Dim x As Single
 
-                            x = Convert.ToSingle(Vabr(0).ToString, New CultureInfo("en-US"))
+                            x = Convert.ToSingle(Vabr(0), New CultureInfo("en-US"))
                             x = Min(x, 100)
                             x = Max(x, -100)
                             x = 24000 * x / 100
@@ -535,7 +535,7 @@ Partial Public Class clsTCPservice
                                             Dim SEACSP1 As New SendEventArgsClsSrvPrm(_ctlPar, strReference)
                                             RaiseEvent ValueParam(Me, SEACSP1)
                                             md = SEACSP1.Obj
-                                            md.InType = CType(7, en_Frm_var_type)
+                                            md.InType = en_Frm_var_type.SEL_TYPE_USER_I
                                             SEACSP1.Obj = md
                                             RaiseEvent ValueParamSet(Me, SEACSP1)
                                             If SEACSP1.Res Then
@@ -563,7 +563,7 @@ Partial Public Class clsTCPservice
                                             Dim SEACPP As New SendEventArgsClsSrvPrm(_ctlPar, strReference)
                                             RaiseEvent ValueParam(Me, SEACPP)
                                             md = SEACPP.Obj
-                                            md.InType = CType(6, en_Frm_var_type)
+                                            md.InType = en_Frm_var_type.SEL_TYPE_USER_V
                                             SEACPP.Obj = md
                                             RaiseEvent ValueParamSet(Me, SEACPP)
                                             If SEACPP.Res Then
@@ -590,7 +590,7 @@ Partial Public Class clsTCPservice
                                             strReference = "R1_Scale"
                                             Dim SEACPP As New SendEventArgsClsSrvPrm(_ctlPar, strReference)
                                             md = SEACPP.Obj
-                                            md.InType = CType(2, en_Frm_var_type)
+                                            md.InType = en_Frm_var_type.SEL_TYPE_10_10V
                                             SEACPP.Obj = md
                                             RaiseEvent ValueParamSet(Me, SEACPP)
                                             If SEACPP.Res Then
@@ -621,7 +621,7 @@ Partial Public Class clsTCPservice
 
                             Dim x As Single
 
-                            x = Convert.ToSingle(Vabr(0).ToString, New CultureInfo("en-US"))
+                            x = Convert.ToSingle(Vabr(0), New CultureInfo("en-US"))
                             x = Min(x, 100)
                             x = Max(x, -100)
                             x = 24000 * x / 100
@@ -649,7 +649,7 @@ Partial Public Class clsTCPservice
                                             SEACSP1 = New SendEventArgsClsSrvPrm(_ctlPar, strReference)
                                             RaiseEvent ValueParam(Me, SEACSP1)
                                             md = SEACSP1.Obj
-                                            md.InType = CType(7, en_Frm_var_type)
+                                            md.InType = en_Frm_var_type.SEL_TYPE_USER_I
                                             SEACSP1.Obj = md
                                             RaiseEvent ValueParamSet(Me, SEACSP1)
                                         Case ClsHwCom.enBoardType.Obe10
@@ -657,7 +657,7 @@ Partial Public Class clsTCPservice
                                             SEACSP1 = New SendEventArgsClsSrvPrm(_ctlPar, strReference)
                                             RaiseEvent ValueParam(Me, SEACSP1)
                                             md = SEACSP1.Obj
-                                            md.InType = CType(7, en_Frm_var_type)
+                                            md.InType = en_Frm_var_type.SEL_TYPE_USER_I
                                             SEACSP1.Obj = md
                                             RaiseEvent ValueParamSet(Me, SEACSP1)
                                         Case Else
@@ -687,7 +687,7 @@ Partial Public Class clsTCPservice
                                             SEACPP = New SendEventArgsClsSrvPrm(_ctlPar, strReference)
                                             RaiseEvent ValueParam(Me, SEACPP)
                                             md = SEACPP.Obj
-                                            md.InType = CType(6, en_Frm_var_type)
+                                            md.InType = en_Frm_var_type.SEL_TYPE_USER_V
                                             SEACPP.Obj = md
                                             RaiseEvent ValueParamSet(Me, SEACPP)
                                         Case ClsHwCom.enBoardType.Obe10
@@ -695,7 +695,7 @@ Partial Public Class clsTCPservice
                                             SEACPP = New SendEventArgsClsSrvPrm(_ctlPar, strReference)
                                             RaiseEvent ValueParam(Me, SEACPP)
                                             md = SEACPP.Obj
-                                            md.InType = CType(6, en_Frm_var_type)
+                                            md.InType = en_Frm_var_type.SEL_TYPE_USER_V
                                             SEACPP.Obj = md
                                             RaiseEvent ValueParamSet(Me, SEACPP)
                                         Case Else
@@ -724,14 +724,14 @@ Partial Public Class clsTCPservice
                                             End If
                                             SEACPP = New SendEventArgsClsSrvPrm(_ctlPar, strReference)
                                             md = SEACPP.Obj
-                                            md.InType = CType(2, en_Frm_var_type)
+                                            md.InType = en_Frm_var_type.SEL_TYPE_10_10V
                                             SEACPP.Obj = md
                                             RaiseEvent ValueParamSet(Me, SEACPP)
                                         Case ClsHwCom.enBoardType.Obe10
                                             strReference = "R2_Scale"
                                             SEACPP = New SendEventArgsClsSrvPrm(_ctlPar, strReference)
                                             md = SEACPP.Obj
-                                            md.InType = CType(2, en_Frm_var_type)
+                                            md.InType = en_Frm_var_type.SEL_TYPE_10_10V
                                             SEACPP.Obj = md
                                             RaiseEvent ValueParamSet(Me, SEACPP)
                                         Case Else
@@ -756,7 +756,7 @@ Partial Public Class clsTCPservice
 
                             Dim xx As Single
 
-                            xx = Convert.ToSingle(Vabr(0).ToString, New CultureInfo("en-US"))
+                            xx = Convert.ToSingle(Vabr(0), New CultureInfo("en-US"))
                             xx = Min(xx, 120)
                             xx = Max(xx, -120)
                             xx = 24000 * xx / 100
@@ -789,7 +789,7 @@ Partial Public Class clsTCPservice
                                     Dim SEACSP1 As New SendEventArgsClsSrvPrm(_ctlPar, "Reference")
                                     SEACSP1.Obj = 1    ''' PAR_Reference = 1 (corrente)
                                     RaiseEvent ValueParamSet(Me, SEACSP1)
-                                    _F1Scal.InType = CType(3, en_Frm_var_type)
+                                    _F1Scal.InType = en_Frm_var_type.SEL_TYPE_4_20MA
                                     SEACSP.Obj = _F1Scal
                                     RaiseEvent ValueParamSet(Me, SEACSP)
                                     If SEACSP.Res Then
@@ -802,7 +802,7 @@ Partial Public Class clsTCPservice
                                     Dim SEACSP1 As New SendEventArgsClsSrvPrm(_ctlPar, "Reference")
                                     SEACSP1.Obj = 0  ''' PAR_Reference = 0 (Tensione DAC di riferimento)
                                     RaiseEvent ValueParamSet(Me, SEACSP1)
-                                    _F1Scal.InType = CType(2, en_Frm_var_type)
+                                    _F1Scal.InType = en_Frm_var_type.SEL_TYPE_10_10V
                                     SEACSP.Obj = _F1Scal
                                     RaiseEvent ValueParamSet(Me, SEACSP)
                                     If SEACSP.Res Then
@@ -816,7 +816,7 @@ Partial Public Class clsTCPservice
                                     Dim SEACSP1 As New SendEventArgsClsSrvPrm(_ctlPar, "Reference")
                                     SEACSP1.Obj = 2  ''' PAR_Reference = 2 (REF_INPUT_AS_FEEDBACK)
                                     RaiseEvent ValueParamSet(Me, SEACSP1)
-                                    _F1Scal.InType = CType(0, en_Frm_var_type)
+                                    _F1Scal.InType = en_Frm_var_type.SEL_TYPE_0_10V
                                     SEACSP.Obj = _F1Scal
                                     RaiseEvent ValueParamSet(Me, SEACSP)
                                     If SEACSP.Res Then
@@ -845,7 +845,7 @@ Partial Public Class clsTCPservice
 
                             Dim x1 As Single
 
-                            x1 = Convert.ToSingle(Vabr(0).ToString, New CultureInfo("en-US"))
+                            x1 = Convert.ToSingle(Vabr(0), New CultureInfo("en-US"))
                             x1 = Min(x1, 120)
                             x1 = Max(x1, -120)
                             x1 = 24000 * x1 / 100
@@ -880,7 +880,7 @@ Partial Public Class clsTCPservice
                                     Dim SEACSP1 As New SendEventArgsClsSrvPrm(_ctlPar, "Reference")
                                     SEACSP1.Obj = 1    ''' PAR_Reference = 1 (corrente)
                                     RaiseEvent ValueParamSet(Me, SEACSP1)
-                                    _F1Scal.InType = CType(3, en_Frm_var_type)
+                                    _F1Scal.InType = en_Frm_var_type.SEL_TYPE_4_20MA
                                     SEACSP.Obj = _F1Scal
                                     RaiseEvent ValueParamSet(Me, SEACSP)
                                     If SEACSP.Res Then
@@ -893,7 +893,7 @@ Partial Public Class clsTCPservice
                                     Dim SEACSP1 As New SendEventArgsClsSrvPrm(_ctlPar, "Reference")
                                     SEACSP1.Obj = 0  ''' PAR_Reference = 0 (Tensione DAC di riferimento)
                                     RaiseEvent ValueParamSet(Me, SEACSP1)
-                                    _F1Scal.InType = CType(2, en_Frm_var_type)
+                                    _F1Scal.InType = en_Frm_var_type.SEL_TYPE_10_10V
                                     SEACSP.Obj = _F1Scal
                                     RaiseEvent ValueParamSet(Me, SEACSP)
                                     If SEACSP.Res Then
@@ -907,7 +907,7 @@ Partial Public Class clsTCPservice
                                     Dim SEACSP1 As New SendEventArgsClsSrvPrm(_ctlPar, "Reference")
                                     SEACSP1.Obj = 2  ''' PAR_Reference = 2 (REF_INPUT_AS_FEEDBACK)
                                     RaiseEvent ValueParamSet(Me, SEACSP1)
-                                    _F1Scal.InType = CType(0, en_Frm_var_type)
+                                    _F1Scal.InType = en_Frm_var_type.SEL_TYPE_0_10V
                                     SEACSP.Obj = _F1Scal
                                     RaiseEvent ValueParamSet(Me, SEACSP)
                                     If SEACSP.Res Then
@@ -936,7 +936,7 @@ Partial Public Class clsTCPservice
 
                             Dim x1 As Single
 
-                            x1 = Convert.ToSingle(Vabr(0).ToString, New CultureInfo("en-US"))
+                            x1 = Convert.ToSingle(Vabr(0), New CultureInfo("en-US"))
                             x1 = Min(x1, 120)
                             x1 = Max(x1, -120)
                             x1 = 24000 * x1 / 100
@@ -949,23 +949,23 @@ Partial Public Class clsTCPservice
 
                             Dim strLvdt As String
                             Dim _F1Scal As stc_Frm_Var_Scal
-                            Dim _asFeedback10, _asFeedbackCurr, _asFeedbackDig As en_Frm_var_type
+                            Dim inTypeForI, inTypeForV, inTypeForX As en_Frm_var_type
                             Select Case _vCom.BoardType
                                 Case ClsHwCom.enBoardType.Obe10
                                     strLvdt = "F1_Scale"
-                                    _asFeedback10 = CType(7, en_Frm_var_type)
-                                    _asFeedbackCurr = CType(6, en_Frm_var_type)
-                                    _asFeedbackDig = CType(0, en_Frm_var_type)
+                                    inTypeForI = en_Frm_var_type.SEL_TYPE_USER_I
+                                    inTypeForV = en_Frm_var_type.SEL_TYPE_USER_V
+                                    inTypeForX = en_Frm_var_type.SEL_TYPE_0_10V
                                 Case ClsHwCom.enBoardType.Obe5, ClsHwCom.enBoardType.Edm, ClsHwCom.enBoardType.Obe50
                                     strLvdt = "F1_Scale"
-                                    _asFeedback10 = CType(7, en_Frm_var_type)
-                                    _asFeedbackCurr = CType(6, en_Frm_var_type)
-                                    _asFeedbackDig = CType(0, en_Frm_var_type)
+                                    inTypeForI = en_Frm_var_type.SEL_TYPE_USER_I
+                                    inTypeForV = en_Frm_var_type.SEL_TYPE_USER_V
+                                    inTypeForX = en_Frm_var_type.SEL_TYPE_0_10V
                                 Case Else
                                     strLvdt = "_"
-                                    _asFeedback10 = CType(7, en_Frm_var_type)
-                                    _asFeedbackCurr = CType(6, en_Frm_var_type)
-                                    _asFeedbackDig = CType(0, en_Frm_var_type)
+                                    inTypeForI = en_Frm_var_type.SEL_TYPE_USER_I
+                                    inTypeForV = en_Frm_var_type.SEL_TYPE_USER_V
+                                    inTypeForX = en_Frm_var_type.SEL_TYPE_0_10V
                             End Select
 
                             Dim SEACSP As New SendEventArgsClsSrvPrm(_ctlPar, strLvdt)
@@ -973,7 +973,7 @@ Partial Public Class clsTCPservice
                             _F1Scal = SEACSP.Obj
                             Select Case Vabr(0)
                                 Case "I"
-                                    _F1Scal.InType = _asFeedback10
+                                    _F1Scal.InType = inTypeForI
                                     SEACSP.Obj = _F1Scal
                                     RaiseEvent ValueParamSet(Me, SEACSP)
 
@@ -984,7 +984,7 @@ Partial Public Class clsTCPservice
                                     End If
 
                                 Case "V"
-                                    _F1Scal.InType = _asFeedbackCurr
+                                    _F1Scal.InType = inTypeForV
                                     SEACSP.Obj = _F1Scal
                                     RaiseEvent ValueParamSet(Me, SEACSP)
 
@@ -997,7 +997,7 @@ Partial Public Class clsTCPservice
 
                                 Case "X"
                                     '' invia il trigger di ingresso come feedback
-                                    _F1Scal.InType = _asFeedbackDig
+                                    _F1Scal.InType = inTypeForX
                                     SEACSP.Obj = _F1Scal
                                     RaiseEvent ValueParamSet(Me, SEACSP)
 
@@ -1017,7 +1017,7 @@ Partial Public Class clsTCPservice
 
                             Dim x1 As Single
 
-                            x1 = Convert.ToSingle(Vabr(0).ToString, New CultureInfo("en-US"))
+                            x1 = Convert.ToSingle(Vabr(0), New CultureInfo("en-US"))
                             x1 = Min(x1, 120)
                             x1 = Max(x1, -120)
                             x1 = 24000 * x1 / 100
@@ -1036,23 +1036,23 @@ Partial Public Class clsTCPservice
 
                             Dim strLvdt As String
                             Dim _F1Scal As stc_Frm_Var_Scal
-                            Dim _asFeedback10, _asFeedbackCurr, _asFeedbackDig As en_Frm_var_type
+                            Dim inTypeForI, inTypeForV, inTypeForX As en_Frm_var_type
                             Select Case _vCom.BoardType
                                 Case ClsHwCom.enBoardType.Obe10
                                     strLvdt = "F2_Scale"
-                                    _asFeedback10 = CType(7, en_Frm_var_type)
-                                    _asFeedbackCurr = CType(6, en_Frm_var_type)
-                                    _asFeedbackDig = CType(0, en_Frm_var_type)
+                                    inTypeForI = en_Frm_var_type.SEL_TYPE_USER_I
+                                    inTypeForV = en_Frm_var_type.SEL_TYPE_USER_V
+                                    inTypeForX = en_Frm_var_type.SEL_TYPE_0_10V
                                 Case ClsHwCom.enBoardType.Obe5, ClsHwCom.enBoardType.Edm, ClsHwCom.enBoardType.Obe50
                                     strLvdt = "F2_Scale"
-                                    _asFeedback10 = CType(7, en_Frm_var_type)
-                                    _asFeedbackCurr = CType(6, en_Frm_var_type)
-                                    _asFeedbackDig = CType(0, en_Frm_var_type)
+                                    inTypeForI = en_Frm_var_type.SEL_TYPE_USER_I
+                                    inTypeForV = en_Frm_var_type.SEL_TYPE_USER_V
+                                    inTypeForX = en_Frm_var_type.SEL_TYPE_0_10V
                                 Case Else
                                     strLvdt = "_"
-                                    _asFeedback10 = CType(7, en_Frm_var_type)
-                                    _asFeedbackCurr = CType(6, en_Frm_var_type)
-                                    _asFeedbackDig = CType(0, en_Frm_var_type)
+                                    inTypeForI = en_Frm_var_type.SEL_TYPE_USER_I
+                                    inTypeForV = en_Frm_var_type.SEL_TYPE_USER_V
+                                    inTypeForX = en_Frm_var_type.SEL_TYPE_0_10V
                             End Select
 
                             Dim SEACSP As New SendEventArgsClsSrvPrm(_ctlPar, strLvdt)
@@ -1060,7 +1060,7 @@ Partial Public Class clsTCPservice
                             _F1Scal = SEACSP.Obj
                             Select Case Vabr(0)
                                 Case "I"
-                                    _F1Scal.InType = _asFeedback10
+                                    _F1Scal.InType = inTypeForI
                                     SEACSP.Obj = _F1Scal
                                     RaiseEvent ValueParamSet(Me, SEACSP)
 
@@ -1071,7 +1071,7 @@ Partial Public Class clsTCPservice
                                     End If
 
                                 Case "V"
-                                    _F1Scal.InType = _asFeedbackCurr
+                                    _F1Scal.InType = inTypeForV
                                     SEACSP.Obj = _F1Scal
                                     RaiseEvent ValueParamSet(Me, SEACSP)
 
@@ -1083,7 +1083,7 @@ Partial Public Class clsTCPservice
 
                                 Case "X"
                                     '' invia il trigger (DO_1) di ingresso come feedback
-                                    _F1Scal.InType = _asFeedbackDig
+                                    _F1Scal.InType = inTypeForX
                                     SEACSP.Obj = _F1Scal
                                     RaiseEvent ValueParamSet(Me, SEACSP)
 
@@ -1103,7 +1103,7 @@ Partial Public Class clsTCPservice
 
                             Dim x1 As Single
 
-                            x1 = Convert.ToSingle(Vabr(0).ToString, New CultureInfo("en-US"))
+                            x1 = Convert.ToSingle(Vabr(0), New CultureInfo("en-US"))
 
                             x1 = Min(x1, 120)
                             x1 = Max(x1, -120)
@@ -1133,8 +1133,7 @@ Partial Public Class clsTCPservice
 
                         Case "Reference.SolA.Mode"
 
-                            Dim strLoop As String = "Loop"
-                            Dim SEACSP As New SendEventArgsClsSrvPrm(_ctlPar, strLoop)
+                            Dim SEACSP As New SendEventArgsClsSrvPrm(_ctlPar, "Loop")
                             RaiseEvent ValueParam(Me, SEACSP)
                             Dim ii As Long = SEACSP.Obj
 
@@ -1181,7 +1180,7 @@ Partial Public Class clsTCPservice
 
                             Dim x1 As Single
 
-                            x1 = Convert.ToSingle(Vabr(0).ToString, New CultureInfo("en-US"))
+                            x1 = Convert.ToSingle(Vabr(0), New CultureInfo("en-US"))
 
                             x1 = Min(x1, 120)
                             x1 = Max(x1, -120)
@@ -1210,8 +1209,7 @@ Partial Public Class clsTCPservice
 
                         Case "Reference.SolB.Mode"
 
-                            Dim strLoop As String = "Loop"
-                            Dim SEACSP As New SendEventArgsClsSrvPrm(_ctlPar, strLoop)
+                            Dim SEACSP As New SendEventArgsClsSrvPrm(_ctlPar, "Loop")
                             RaiseEvent ValueParam(Me, SEACSP)
                             Dim ii As Long = SEACSP.Obj
                             Select Case Vabr(0)
@@ -1302,12 +1300,12 @@ Partial Public Class clsTCPservice
                             Try
                                 Dim cfit As New CultureInfo("en-US")
                                 Dim ar(5) As Single
-                                ar(0) = Convert.ToSingle(Vals(0).ToString, cfit)
-                                ar(1) = Convert.ToSingle(Vals(1).ToString, cfit)
-                                ar(2) = Convert.ToSingle(Vals(2).ToString, cfit)
-                                ar(3) = Convert.ToSingle(Vals(3).ToString, cfit)
-                                ar(4) = Convert.ToSingle(Vals(4).ToString, cfit)
-                                ar(5) = Convert.ToSingle(Vals(5).ToString, cfit)
+                                ar(0) = Convert.ToSingle(Vals(0), cfit)
+                                ar(1) = Convert.ToSingle(Vals(1), cfit)
+                                ar(2) = Convert.ToSingle(Vals(2), cfit)
+                                ar(3) = Convert.ToSingle(Vals(3), cfit)
+                                ar(4) = Convert.ToSingle(Vals(4), cfit)
+                                ar(5) = Convert.ToSingle(Vals(5), cfit)
                                 dVal = ar(3) - ar(5)
                                 If enOff Then
                                     Moff = (ar(5) * ar(2) - ar(4) * ar(3)) / (ar(2) - ar(4))
@@ -1366,12 +1364,12 @@ Partial Public Class clsTCPservice
                             Try
                                 Dim cfit As New CultureInfo("en-US")
                                 Dim ar(5) As Single
-                                ar(0) = Convert.ToSingle(Vals(0).ToString, cfit)
-                                ar(1) = Convert.ToSingle(Vals(1).ToString, cfit)
-                                ar(2) = Convert.ToSingle(Vals(2).ToString, cfit)
-                                ar(3) = Convert.ToSingle(Vals(3).ToString, cfit)
-                                ar(4) = Convert.ToSingle(Vals(4).ToString, cfit)
-                                ar(5) = Convert.ToSingle(Vals(5).ToString, cfit)
+                                ar(0) = Convert.ToSingle(Vals(0), cfit)
+                                ar(1) = Convert.ToSingle(Vals(1), cfit)
+                                ar(2) = Convert.ToSingle(Vals(2), cfit)
+                                ar(3) = Convert.ToSingle(Vals(3), cfit)
+                                ar(4) = Convert.ToSingle(Vals(4), cfit)
+                                ar(5) = Convert.ToSingle(Vals(5), cfit)
                                 dVal = ar(3) - ar(5)
                                 If enOff Then
                                     Moff = (ar(5) * ar(2) - ar(4) * ar(3)) / (ar(2) - ar(4))
@@ -1732,12 +1730,12 @@ Partial Public Class clsTCPservice
 
                                 Dim cfit As New CultureInfo("en-US")
                                 Dim ar(5) As Single
-                                ar(0) = Convert.ToSingle(Vals(0).ToString, cfit)
-                                ar(1) = Convert.ToSingle(Vals(1).ToString, cfit)
-                                ar(2) = Convert.ToSingle(Vals(2).ToString, cfit)
-                                ar(3) = Convert.ToSingle(Vals(3).ToString, cfit)
-                                ar(4) = Convert.ToSingle(Vals(4).ToString, cfit)
-                                ar(5) = Convert.ToSingle(Vals(5).ToString, cfit)
+                                ar(0) = Convert.ToSingle(Vals(0), cfit)
+                                ar(1) = Convert.ToSingle(Vals(1), cfit)
+                                ar(2) = Convert.ToSingle(Vals(2), cfit)
+                                ar(3) = Convert.ToSingle(Vals(3), cfit)
+                                ar(4) = Convert.ToSingle(Vals(4), cfit)
+                                ar(5) = Convert.ToSingle(Vals(5), cfit)
 
                                 dVal = ar(5) - ar(1)
 
@@ -1777,12 +1775,12 @@ Partial Public Class clsTCPservice
 
                                 Dim cfit As New CultureInfo("en-US")
                                 Dim ar(5) As Single
-                                ar(0) = Convert.ToSingle(Vals(0).ToString, cfit)
-                                ar(1) = Convert.ToSingle(Vals(1).ToString, cfit)
-                                ar(2) = Convert.ToSingle(Vals(2).ToString, cfit)
-                                ar(3) = Convert.ToSingle(Vals(3).ToString, cfit)
-                                ar(4) = Convert.ToSingle(Vals(4).ToString, cfit)
-                                ar(5) = Convert.ToSingle(Vals(5).ToString, cfit)
+                                ar(0) = Convert.ToSingle(Vals(0), cfit)
+                                ar(1) = Convert.ToSingle(Vals(1), cfit)
+                                ar(2) = Convert.ToSingle(Vals(2), cfit)
+                                ar(3) = Convert.ToSingle(Vals(3), cfit)
+                                ar(4) = Convert.ToSingle(Vals(4), cfit)
+                                ar(5) = Convert.ToSingle(Vals(5), cfit)
 
                                 dVal = ar(5) - ar(1)
                                 Moff = Offset + (ar(0) - ar(1)) * 2730.5833333333335 * ((ar(4) - ar(0)) * 1.0 / (ar(5) - ar(1)) * 1.0)
@@ -1989,7 +1987,7 @@ Partial Public Class clsTCPservice
                             Try
                                 Dim cfit As New CultureInfo("en-US")
                                 Dim ar(0) As Single
-                                ar(0) = Convert.ToSingle(Vals(0).ToString, cfit)
+                                ar(0) = Convert.ToSingle(Vals(0), cfit)
 
                                 Dim p As Single = ar(0)
                                 Dim p1 As String = Var(0) & "_Scale"
@@ -2015,7 +2013,7 @@ Partial Public Class clsTCPservice
                             Try
                                 Dim cfit As New CultureInfo("en-US")
                                 Dim ar(0) As Single
-                                ar(0) = Convert.ToSingle(Vals(0).ToString, cfit)
+                                ar(0) = Convert.ToSingle(Vals(0), cfit)
 
                                 Dim p As Single = ar(0)
                                 Dim p1 As String = Var(0) & "Scal"

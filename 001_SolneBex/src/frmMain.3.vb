@@ -53,7 +53,7 @@ Partial Public Class FrmMain
         Ctr_ForceValue1.SetCommunicator(CrlComm.vCom)
         ' This is true only with the special parameter read/write right. It gates the force-value
         ' control and every valve command button.
-        value = IIf(Ctlr_Userlevel_Main.SpecialRigth_PARM_RD_WR = True, True, False)
+        value = (Ctlr_Userlevel_Main.SpecialRigth_PARM_RD_WR = True)
         Ctr_ForceValue1.Enable = value
 
         For Each ctrl As Control In GroupBox_ValvCmd_Internal.Controls
@@ -75,7 +75,7 @@ Partial Public Class FrmMain
         End Try
 
         ' Level 32 and above get the empty page added first, so it becomes the first tab.
-        If Not Ctlr_Userlevel_Main.UserLevel < 32 Then 'Tester Exclusive
+        If Not Ctlr_Userlevel_Main.UserLevel < Ctlr_Userlevel.enUI_Level.DEVELOPER Then 'Tester Exclusive
             TabCtrl_Pages.TabPages.Add(TabPg_Empty)
         End If
 
@@ -127,7 +127,7 @@ Partial Public Class FrmMain
                                     Chb_Ctrl2.Enabled = True
                                     If CrlComm.vCom.VersFwHwParameterNames = ClsHwCom.en_FWHWParameterNames.EDM_40 Then
                                     Else
-                                        If Ctlr_Userlevel_Main.UserLevel < 4 Then
+                                        If Ctlr_Userlevel_Main.UserLevel < Ctlr_Userlevel.enUI_Level.PROD Then
                                             CrlMonitor.AppSettingElements("R1_Final", "C1_LF_Scaled", "", "", "_24VCtrlmean")
                                         End If
                                     End If
@@ -139,7 +139,7 @@ Partial Public Class FrmMain
                                     Chb_Ctrl2.Enabled = True
                                     If CrlComm.vCom.VersFwHwParameterNames = ClsHwCom.en_FWHWParameterNames.EDM_40 Then
                                     Else
-                                        If Ctlr_Userlevel_Main.UserLevel < 4 Then
+                                        If Ctlr_Userlevel_Main.UserLevel < Ctlr_Userlevel.enUI_Level.PROD Then
                                             CrlMonitor.AppSettingElements("R1_Final", "C1_LF_Scaled", "C2_LF_Scaled", "", "_24VCtrlmean")
                                         End If
                                     End If
@@ -151,7 +151,7 @@ Partial Public Class FrmMain
                                     Chb_Ctrl2.Enabled = True
                                     If CrlComm.vCom.VersFwHwParameterNames = ClsHwCom.en_FWHWParameterNames.EDM_40 Then
                                     Else
-                                        If Ctlr_Userlevel_Main.UserLevel < 4 Then
+                                        If Ctlr_Userlevel_Main.UserLevel < Ctlr_Userlevel.enUI_Level.PROD Then
                                             CrlMonitor.AppSettingElements("R1_Final", "C1_LF_Scaled", "R2_Final", "C2_LF_Scaled", "_24VCtrlmean")
                                         End If
                                     End If
@@ -171,13 +171,13 @@ Partial Public Class FrmMain
                             If CrlComm.vCom.FWmode_OBE_Mode = ClsHwCom.enBoardType_Obe_Mode._HC Then
                                 ' This is empty, so HC mode on Obe4/Obe5 gets no monitor defaults,
                                 ' unlike Obe10.
-                                If Ctlr_Userlevel_Main.UserLevel < 4 Then
+                                If Ctlr_Userlevel_Main.UserLevel < Ctlr_Userlevel.enUI_Level.PROD Then
                                 End If
                                 TabCtrl_Pages.TabPages.Add(TabPg_HC)
                                 Ctl_Fnc_HC1.SetUserLevel(Ctlr_Userlevel_Main)
                                 TabCtrl_Pages.SelectTab(TabPg_HC.Name)
                             Else
-                                If Ctlr_Userlevel_Main.UserLevel < 4 Then
+                                If Ctlr_Userlevel_Main.UserLevel < Ctlr_Userlevel.enUI_Level.PROD Then
                                     CrlMonitor.AppSettingElements("R1_Final", "F1_Final", "CA_Final", "CB_Final", "_24VCtrlmean")
                                 End If
                                 TabCtrl_Pages.TabPages.Add(TabPg_Obes)
@@ -199,14 +199,14 @@ Partial Public Class FrmMain
                     If CrlComm.vCom.BoardSupportPPages = True Then
                         If CrlComm.vCom.BoardSupportAlias = True Then
                             If CrlComm.vCom.FWmode_OBE_Mode = ClsHwCom.enBoardType_Obe_Mode._HC Then
-                                If Ctlr_Userlevel_Main.UserLevel < 4 Then
+                                If Ctlr_Userlevel_Main.UserLevel < Ctlr_Userlevel.enUI_Level.PROD Then
                                     CrlMonitor.AppSettingElements("R1_Final", "F1_HWCalib", "HC_Reference", "CA_Final", "CB_Final")
                                 End If
                                 TabCtrl_Pages.TabPages.Add(TabPg_HC)
                                 Ctl_Fnc_HC1.SetUserLevel(Ctlr_Userlevel_Main)
                                 TabCtrl_Pages.SelectTab(TabPg_HC.Name)
                             Else
-                                If Ctlr_Userlevel_Main.UserLevel < 4 Then
+                                If Ctlr_Userlevel_Main.UserLevel < Ctlr_Userlevel.enUI_Level.PROD Then
                                     CrlMonitor.AppSettingElements("R1_Final", "F1_Final", "CA_Final", "CB_Final", "_24VCtrlmean")
                                 End If
                                 TabCtrl_Pages.TabPages.Add(TabPg_Obes)
@@ -304,10 +304,10 @@ Partial Public Class FrmMain
     ''' Form Handling Variable
     ''' ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
 
-    'zz program variable
-    Private WithEvents xx As ClsHwCom
+    'board link whose error events reach Cmd_ErroEvent
+    Private WithEvents vComEvents As ClsHwCom
 
-    Private Sub Cmd_ErroEvent(ByVal sender As Object, ByVal e As ClsHwComErr_EventArgs) Handles xx.ErrorEvent
+    Private Sub Cmd_ErroEvent(ByVal sender As Object, ByVal e As ClsHwComErr_EventArgs) Handles vComEvents.ErrorEvent
 
         ' The error text shows the code in hex, then the value itself, then a short description.
         Txt_CmdReportErr.Text = e.err.ToString("X") + " - " & e.err

@@ -51,11 +51,11 @@ Public Class FrmBootUpdate
         ' Keys "0" to "4" equal the combo index that the checks below set. Boot_2nd_Fw and
         ' Boot_16k both send EE_Type 1 to the bootloader.
         Dim SouceItem As New Dictionary(Of String, ItemsEEhole)
-        SouceItem.Add("0", New ItemsEEhole() With {.Text = "AutoDetect", .EE_Type = 0})
-        SouceItem.Add("1", New ItemsEEhole() With {.Text = "Boot_2nd_Fw", .EE_Type = 1})
-        SouceItem.Add("2", New ItemsEEhole() With {.Text = "Boot_16k", .EE_Type = 1})
-        SouceItem.Add("3", New ItemsEEhole() With {.Text = "Boot_24k", .EE_Type = 2})
-        SouceItem.Add("4", New ItemsEEhole() With {.Text = "Boot_2422k", .EE_Type = 3})
+        SouceItem.Add("0", New ItemsEEhole() With {.Text = "AutoDetect", .EE_Type = ClsHwCom.En_EE_SizeHole.EE_UNKWON})
+        SouceItem.Add("1", New ItemsEEhole() With {.Text = "Boot_2nd_Fw", .EE_Type = ClsHwCom.En_EE_SizeHole.FW_BOOT})
+        SouceItem.Add("2", New ItemsEEhole() With {.Text = "Boot_16k", .EE_Type = ClsHwCom.En_EE_SizeHole.EE_16K})
+        SouceItem.Add("3", New ItemsEEhole() With {.Text = "Boot_24k", .EE_Type = ClsHwCom.En_EE_SizeHole.EE_24K})
+        SouceItem.Add("4", New ItemsEEhole() With {.Text = "Boot_2422k", .EE_Type = ClsHwCom.En_EE_SizeHole.EE_24K22})
 
         ' Bound to a Dictionary, so SelectedItem is a KeyValuePair. DisplayMember "Value" shows
         ' ItemsEEhole.ToString, which is its Text.
