@@ -130,8 +130,8 @@ Public Class CtrlParam_TpNum : Inherits CtrlParam_Tp
   End Sub
 
   Private Sub Txt_Value_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Txt_Value.KeyDown
-    ' Enter (key code 13) commits the entry just as leaving the box does.
-    If e.KeyValue = 13 Then
+    ' Enter commits the entry just as leaving the box does.
+    If e.KeyValue = Keys.Enter Then
       txb_Value_Leave(sender, e)
     End If
   End Sub

@@ -65,7 +65,7 @@ Public Class CtrlParam_TpSelect
 
     Private _Val As Integer
     Public Function PVal(Val As Long) As Long
-        Dim fl As Boolean = False
+        Dim found As Boolean = False
         Dim si As clsSelItem
         ' CInt throws OverflowException for values outside the Integer range.
         _Val = CInt(Val)
@@ -73,12 +73,12 @@ Public Class CtrlParam_TpSelect
             si = TryCast(CbxSel.Items(iter), clsSelItem)
             If si.SelValue = _Val Then
                 CbxSel.SelectedIndex = si.SelIdx
-                fl = True
+                found = True
                 Exit For
             End If
         Next
         ' Values with no listed option, for example masked out, leave the box empty.
-        If (Not fl) Then
+        If (Not found) Then
             CbxSel.SelectedIndex = -1
             CbxSel.ResetText()
         End If

@@ -280,8 +280,8 @@ Public Class CtrlParam_TpVarGainN
     Private Sub Txb_GainMax_KeyuP(sender As Object, e As KeyEventArgs) _
         Handles Txb_GainMax.KeyUp
         modrunGainMax = True
-        ' 13 is Enter: the value is applied at once instead of waiting for focus to leave.
-        If e.KeyValue = 13 Then
+        ' Enter: the value is applied at once instead of waiting for focus to leave.
+        If e.KeyValue = Keys.Enter Then
             Txb_GainMax_ModifyValue(sender, e)
         End If
     End Sub
@@ -316,7 +316,7 @@ Public Class CtrlParam_TpVarGainN
     Private Sub Txb_GainNmin_KeyuP(sender As Object, e As KeyEventArgs) _
         Handles Txb_GainNmin.KeyUp
         modrunGainNmin = True
-        If e.KeyValue = 13 Then
+        If e.KeyValue = Keys.Enter Then
             Txb_GainNmin_ModifyValue(sender, e)
         End If
     End Sub
@@ -351,7 +351,7 @@ Public Class CtrlParam_TpVarGainN
     Private Sub Txb_GainPmin_KeyUp(sender As Object, e As KeyEventArgs) _
         Handles Txb_GainPmin.KeyUp
         modrunGainPmin = True
-        If e.KeyValue = 13 Then
+        If e.KeyValue = Keys.Enter Then
             Txb_GainPmin_ModifyValue(sender, e)
         End If
     End Sub
@@ -388,7 +388,7 @@ Public Class CtrlParam_TpVarGainN
     Private Sub Txb_RefMax_KeyuP(sender As Object, e As KeyEventArgs) _
         Handles Txb_RefMax.KeyUp
         modrunRefMax = True
-        If e.KeyValue = 13 Then
+        If e.KeyValue = Keys.Enter Then
             Txb_RefMax_ModifyValue(sender, e)
         End If
     End Sub
@@ -423,7 +423,7 @@ Public Class CtrlParam_TpVarGainN
     Private Sub Txb_RefNmin_KeyuP(sender As Object, e As KeyEventArgs) _
         Handles Txb_RefNmin.KeyUp
         modrunRefNmin = True
-        If e.KeyValue = 13 Then
+        If e.KeyValue = Keys.Enter Then
             Txb_RefNmin_ModifyValue(sender, e)
         End If
     End Sub
@@ -458,7 +458,7 @@ Public Class CtrlParam_TpVarGainN
     Private Sub Txb_RefPmin_KeyUp(sender As Object, e As KeyEventArgs) _
         Handles Txb_RefPmin.KeyUp
         modrunRefPmin = True
-        If e.KeyValue = 13 Then
+        If e.KeyValue = Keys.Enter Then
             Txb_RefPmin_ModifyValue(sender, e)
         End If
     End Sub
@@ -497,7 +497,7 @@ Public Class CtrlParam_TpVarGainN
     Private Sub Txb_PVpoint_KeyUp(sender As Object, e As KeyEventArgs) _
         Handles Txb_PVpoint.KeyUp
         modrunPVpoint = True
-        If e.KeyValue = 13 Then
+        If e.KeyValue = Keys.Enter Then
             Txb_PVpoint_ModifyValue(sender, e)
         End If
     End Sub
@@ -533,7 +533,7 @@ Public Class CtrlParam_TpVarGainN
     Private Sub Txb_NVpoint_KeyUp(sender As Object, e As KeyEventArgs) _
         Handles Txb_NVpoint.KeyUp
         modrunNVpoint = True
-        If e.KeyValue = 13 Then
+        If e.KeyValue = Keys.Enter Then
             Txb_NVpoint_ModifyValue(sender, e)
         End If
     End Sub
@@ -757,11 +757,11 @@ Public Class CtrlParam_TpVarGainN
         Lbl_Overflow.Visible = False
         ''calc register value from x points
         With Me
-            ' Case numbers follow the combo item order: 0 Costant, 1 Linear, 2 ExpP, 3 ExpN, 4 S,
+            ' Cases follow the combo item order: 0 Costant, 1 Linear, 2 ExpP, 3 ExpN, 4 S,
             ' 5 SS.
             Select Case Me.Cbx_NCurveType.SelectedIndex
 
-                Case 0
+                Case en_Frm_var_NoGainType.CONSTANT
                     ccN.a0 = Gain_NMin
                     ccN.a1 = 0
                     ccN.a2 = 0
@@ -775,7 +775,7 @@ Public Class CtrlParam_TpVarGainN
                     ReDim RefPointN_X(-1)
                     ReDim RefPointN_Y(-1)
 
-                Case 1
+                Case en_Frm_var_NoGainType.LINEAR
                     ' Straight line through (Ref_NMin, Gain_NMin) and (Ref_Max, Gain_Max). For
                     ' -4000/4000 and 0/10000: a1 = 6000 / 4000 = 1.5 and a0 = 4000 + 4000 × 1.5 =
                     ' 10000.
@@ -790,11 +790,11 @@ Public Class CtrlParam_TpVarGainN
                     ReDim RefPointN_X(-1)
                     ReDim RefPointN_Y(-1)
 
-                Case 2
+                Case en_Frm_var_NoGainType.EXPP
 
-                Case 3
+                Case en_Frm_var_NoGainType.EXPN
 
-                Case 4
+                Case en_Frm_var_NoGainType.S
 
                     ' S curve: a degree-2 least-squares fit through seven points. X positions are
                     ' fractions of SpanN left of centre, and Y positions are fractions of the way
@@ -874,7 +874,7 @@ Public Class CtrlParam_TpVarGainN
                     End If
 
 
-                Case 5
+                Case en_Frm_var_NoGainType.SS
 
                     ' SS curve: same point layout as S, with flatter ends (±1% and 5%/95%) and a
                     ' degree-4 fit.
@@ -962,7 +962,7 @@ Public Class CtrlParam_TpVarGainN
             '' CURVA POSITIVA
 
             Select Case Me.Cbx_PCurveType.SelectedIndex
-                Case 0
+                Case en_Frm_var_NoGainType.CONSTANT
                     ccP.a0 = Gain_PMin
                     ccP.a1 = 0
                     ccP.a2 = 0
@@ -974,7 +974,7 @@ Public Class CtrlParam_TpVarGainN
                     ReDim RefPointP_X(-1)
                     ReDim RefPointP_Y(-1)
 
-                Case 1
+                Case en_Frm_var_NoGainType.LINEAR
                     ' Straight line through (Ref_Max, Gain_Max) and (Ref_PMin, Gain_PMin). For
                     ' 0/10000 and 5000/3000: a1 = -7000 / 5000 = -1.4 and a0 = 10000.
                     ccP.a0 = Gain_Max - (Ref_Max * ((Gain_PMin - Gain_Max) / Error_SpanP))
@@ -988,14 +988,14 @@ Public Class CtrlParam_TpVarGainN
                     ReDim RefPointP_X(-1)
                     ReDim RefPointP_Y(-1)
 
-                Case 2
+                Case en_Frm_var_NoGainType.EXPP
 
-                Case 3
+                Case en_Frm_var_NoGainType.EXPN
 
                 ' Mirror of the N-side S fit. X positions are fractions of SpanP right of centre,
                 ' the half-gain point is at +VPpoint %, and the curve runs from Gain_Max at centre
                 ' to Gain_PMin at Ref_PMin.
-                Case 4
+                Case en_Frm_var_NoGainType.S
                     Dim PolyOrder As Integer = 2
                     Dim CoefPoli(PolyOrder) As Double
                     Dim Vpp As Single = VPpoint / 100
@@ -1066,7 +1066,7 @@ Public Class CtrlParam_TpVarGainN
                     End If
 
 
-                Case 5
+                Case en_Frm_var_NoGainType.SS
 
                     Dim PolyOrder As Integer = 4
                     Dim CoefPoli(PolyOrder) As Double
@@ -1250,7 +1250,7 @@ Public Class CtrlParam_TpVarGainN
 
 #Region "Textbox generic"
     ''' <summary>
-    ''' Steps the value on numpad +/-, Up/Down, or the main keyboard +/- keys (187, 189), clamping
+    ''' Steps the value on numpad +/-, Up/Down, or the main keyboard +/- keys, clamping
     ''' only at the bound in the step direction. SuppressKeyPress keeps the sign character out of
     ''' the box. The stepped text is applied only on Enter or when focus leaves. Non-numeric text
     ''' lets the key through and returns False.
@@ -1258,7 +1258,7 @@ Public Class CtrlParam_TpVarGainN
     Private Function Txb_KeyChangeValue(sender As Object, e As KeyEventArgs, max As Integer, min As Integer,
                                         step_val As Integer) As Boolean
 
-        If e.KeyValue = Keys.Add Or e.KeyValue = Keys.Up Or e.KeyValue = 187 Then
+        If e.KeyValue = Keys.Add Or e.KeyValue = Keys.Up Or e.KeyValue = Keys.Oemplus Then
             If IsNumeric(CType(sender, TextBox).Text) Then
                 Dim val_ok As Single = Convert.ToSingle(CType(sender, TextBox).Text)
                 val_ok = val_ok + step_val
@@ -1271,7 +1271,7 @@ Public Class CtrlParam_TpVarGainN
                 Return True
             Else 'not numeric
             End If
-        ElseIf e.KeyValue = Keys.Subtract Or e.KeyValue = Keys.Down Or e.KeyValue = 189 Then
+        ElseIf e.KeyValue = Keys.Subtract Or e.KeyValue = Keys.Down Or e.KeyValue = Keys.OemMinus Then
             If IsNumeric(CType(sender, TextBox).Text) Then
                 Dim val_ok As Single = Convert.ToSingle(CType(sender, TextBox).Text)
                 val_ok = val_ok - step_val

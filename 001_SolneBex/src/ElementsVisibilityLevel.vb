@@ -3,16 +3,16 @@ Public Class ElementsVisibilityLevel
     ''' <summary>
     ''' Exclude some elements according to NAme of comObj
     ''' </summary>
-    ''' <param name="name_StartWith">Elements to exclude (srtarting string)</param>
-    ''' <param name="array">List of elements to exclude</param>
+    ''' <param name="name">Name to check</param>
+    ''' <param name="prefixes">Name prefixes to exclude</param>
     ''' <returns>false if elements needs to be excluded</returns>
     ''' <remarks></remarks>
-    Private Shared Function CheckString(ByRef name_StartWith As String, ByRef array As String()) As Boolean
+    Private Shared Function CheckString(ByRef name As String, ByRef prefixes As String()) As Boolean
 
-        For Each prefix As String In array
+        For Each prefix As String In prefixes
             ' Case-sensitive prefix match; an empty prefix matches any name, and an empty array
             ' keeps every name.
-            If (String.Compare(name_StartWith, 0, prefix, 0, prefix.Length) = 0) Then Return False
+            If (String.Compare(name, 0, prefix, 0, prefix.Length) = 0) Then Return False
         Next
 
         Return True

@@ -29,7 +29,7 @@ Public Class FrmBootUpdateST
         Me.Close()
     End Sub
 
-    Private Sub Btn_BootModeExit_ClickAsync(sender As Object, e As EventArgs) Handles Btn_BootModeExit.Click
+    Private Sub Btn_BootModeExit_Click(sender As Object, e As EventArgs) Handles Btn_BootModeExit.Click
 
         ' The async call runs inside TaskEx.Run, so its awaits do not resume on the UI thread that
         ' is blocked on Result here.
@@ -46,7 +46,7 @@ Public Class FrmBootUpdateST
 
     Private Sub Btn_SeletFile_Click(sender As Object, e As EventArgs) Handles Btn_SeletFile.Click
 
-        Dim fotaappIsValid As Boolean = False
+        Dim fileIsValid As Boolean = False
 
         ofd_load.AddExtension = True
 
@@ -67,14 +67,14 @@ Public Class FrmBootUpdateST
 
             ' If the validity check throws, the file counts as invalid.
             Try
-                fotaappIsValid = Bootloader.IsFileValid(FrmMain.Instance.FileMan.LocalStoreApp.LastFullHexName)
+                fileIsValid = Bootloader.IsFileValid(FrmMain.Instance.FileMan.LocalStoreApp.LastFullHexName)
             Catch
             End Try
 
             ' Ordinary users may flash only a file the bootloader accepts. Service users may flash
             ' any selected file.
             If FrmMain.Instance.Ctlr_Userlevel_Main.ChkUserLevel(Ctlr_Userlevel.enUI_Level.SERVICE) = False Then
-                If fotaappIsValid Then
+                If fileIsValid Then
                     Btn_UpdateFw.Enabled = True
                 Else
                     Btn_UpdateFw.Enabled = False
@@ -140,7 +140,7 @@ Public Class FrmBootUpdateST
     ''' Every close returns the board to its application and the port to LIN at the application's
     ''' address 64 (boot start used 65), whatever mode the board was left in.
     ''' </summary>
-    Private Sub FrmBootUpdateT_FormClosingAsync(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
+    Private Sub FrmBootUpdateST_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
         Dim result As Boolean
         result = TaskEx.Run(Function() Bootloader.StartApplicationAsync().Result).Result
         vCom.CommSetLinbus()
@@ -149,7 +149,7 @@ Public Class FrmBootUpdateST
 
     Private Async Sub Btn_UpdateFw_ClickAsync(sender As Object, e As EventArgs) Handles Btn_UpdateFw.Click
 
-        Dim erroro As Exception = Nothing
+        Dim updateError As Exception = Nothing
 
         If FrmMain.Instance.FileMan.LocalStoreApp.LastFullHexName = "" Then
             Return
@@ -170,7 +170,7 @@ Public Class FrmBootUpdateST
             End If
 
         Catch ex As Exception
-            erroro = ex
+            updateError = ex
         End Try
 
     End Sub

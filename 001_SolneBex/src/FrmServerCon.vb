@@ -1,6 +1,6 @@
 Public Class FrmServerCon
     Dim _info As String
-    Dim FirstTimeCall As Boolean = False
+    Dim FirstCallDone As Boolean = False
 
 
     ''' <summary>
@@ -116,9 +116,9 @@ Public Class FrmServerCon
     ''' Returns True on the first call only; every later call returns False.
     ''' </summary>
     Public Function IsFirstCall() As Boolean
-        Dim _ret As Boolean = Not (FirstTimeCall)
-        FirstTimeCall = True
-        Return _ret
+        Dim isFirst As Boolean = Not (FirstCallDone)
+        FirstCallDone = True
+        Return isFirst
     End Function
 
     Private Sub FrmServerCon_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing

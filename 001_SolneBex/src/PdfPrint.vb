@@ -3,7 +3,7 @@ Imports PdfSharp.Pdf
 Imports PdfSharp.Drawing
 
 ''' <summary>
-''' Lays out parameter rows in millimetres, then draws them in points through mm2px. Row layouts
+''' Lays out parameter rows in millimetres, then draws them in points through MmToPt. Row layouts
 ''' assume a 180 mm body width, which matches marginRight minus marginLeft (195 − 15).
 ''' </summary>
 Public Class PdfPrint
@@ -43,7 +43,7 @@ Public Class PdfPrint
         item.X = 0
         item.Y = 0
         item.Width = 60
-        item.Height = px2mm(xGraph.MeasureString(item.Value, item.Font).Height)
+        item.Height = PtToMm(xGraph.MeasureString(item.Value, item.Font).Height)
         row.Items.Add(item)
 
         ' Description
@@ -52,7 +52,7 @@ Public Class PdfPrint
         item.X = 60
         item.Y = 0
         item.Width = 70
-        item.Height = px2mm(xGraph.MeasureString(item.Value, item.Font).Height)
+        item.Height = PtToMm(xGraph.MeasureString(item.Value, item.Font).Height)
         row.Items.Add(item)
 
         ' Value(s)
@@ -61,11 +61,11 @@ Public Class PdfPrint
         item.Font = New XFont("Courier New", 8, XFontStyleEx.Regular)
         ' The value stays inline only when it begins with "Value = " and fits its 50 mm column;
         ' anything else goes to the lines below.
-        If val.StartsWith("Value = ") And px2mm(xGraph.MeasureString(val, item.Font).Width) <= 50 Then
+        If val.StartsWith("Value = ") And PtToMm(xGraph.MeasureString(val, item.Font).Width) <= 50 Then
             item.X = 130
             item.Y = 0
             item.Width = 50
-            item.Height = px2mm(xGraph.MeasureString(item.Value, item.Font).Height)
+            item.Height = PtToMm(xGraph.MeasureString(item.Value, item.Font).Height)
             row.Items.Add(item)
 
             ' Row height is the lowest bottom edge among the string items; other item types count
@@ -110,9 +110,9 @@ Public Class PdfPrint
                     ' Each sub-line sits one measured line height below the previous one, which
                     ' holds while all sub-lines share this font. E.g. temp 3.5 mm and line height
                     ' 3.5 mm put the third line (subid 2) at 10.5 mm.
-                    subItem.Y = temp + (subid * px2mm(xGraph.MeasureString(subItem.Value, subItem.Font).Height))
+                    subItem.Y = temp + (subid * PtToMm(xGraph.MeasureString(subItem.Value, subItem.Font).Height))
                     subItem.Width = 160
-                    subItem.Height = px2mm(xGraph.MeasureString(subItem.Value, subItem.Font).Height)
+                    subItem.Height = PtToMm(xGraph.MeasureString(subItem.Value, subItem.Font).Height)
                     row.Items.Add(subItem)
                     subid += 1
                     row.Height += subItem.Height
@@ -149,7 +149,7 @@ Public Class PdfPrint
         item.X = 0
         item.Y = 0
         item.Width = 90
-        item.Height = px2mm(xGraph.MeasureString(item.Value, item.Font).Height)
+        item.Height = PtToMm(xGraph.MeasureString(item.Value, item.Font).Height)
         row.Items.Add(item)
         row.Height += item.Height
 
@@ -159,7 +159,7 @@ Public Class PdfPrint
         item.X = 5
         item.Y = row.Height
         item.Width = 90
-        item.Height = px2mm(xGraph.MeasureString(item.Value, item.Font).Height)
+        item.Height = PtToMm(xGraph.MeasureString(item.Value, item.Font).Height)
         row.Items.Add(item)
 
         ' -Parameter Name-
@@ -170,7 +170,7 @@ Public Class PdfPrint
         ' makes the name end at 180 mm.
         item.Y = row.Height
         item.Width = 90
-        item.Height = px2mm(xGraph.MeasureString(item.Value, item.Font).Height)
+        item.Height = PtToMm(xGraph.MeasureString(item.Value, item.Font).Height)
         item.StringFormat.Alignment = XStringAlignment.Far
         row.Items.Add(item)
         row.Height += item.Height
@@ -185,7 +185,7 @@ Public Class PdfPrint
         item.X = 0
         item.Y = row.Height
         item.Width = 90
-        item.Height = px2mm(xGraph.MeasureString(item.Value, item.Font).Height)
+        item.Height = PtToMm(xGraph.MeasureString(item.Value, item.Font).Height)
         row.Items.Add(item)
         row.Height += item.Height
 
@@ -195,7 +195,7 @@ Public Class PdfPrint
         item.X = 5
         item.Y = row.Height
         item.Width = 90
-        item.Height = px2mm(xGraph.MeasureString(item.Value, item.Font).Height)
+        item.Height = PtToMm(xGraph.MeasureString(item.Value, item.Font).Height)
         row.Items.Add(item)
         row.Height += item.Height
 
@@ -205,7 +205,7 @@ Public Class PdfPrint
         item.X = 5
         item.Y = row.Height
         item.Width = 90
-        item.Height = px2mm(xGraph.MeasureString(item.Value, item.Font).Height)
+        item.Height = PtToMm(xGraph.MeasureString(item.Value, item.Font).Height)
         row.Items.Add(item)
         row.Height += item.Height
 
@@ -215,7 +215,7 @@ Public Class PdfPrint
         item.X = 5
         item.Y = row.Height
         item.Width = 90
-        item.Height = px2mm(xGraph.MeasureString(item.Value, item.Font).Height)
+        item.Height = PtToMm(xGraph.MeasureString(item.Value, item.Font).Height)
         row.Items.Add(item)
         row.Height += item.Height
 
@@ -240,7 +240,7 @@ Public Class PdfPrint
                 item.X = 5
                 item.Y = row.Height
                 item.Width = 160
-                item.Height = px2mm(xGraph.MeasureString(item.Value, item.Font).Height)
+                item.Height = PtToMm(xGraph.MeasureString(item.Value, item.Font).Height)
                 row.Items.Add(item)
                 StartItemsID += 1
                 row.Height += item.Height
@@ -300,8 +300,8 @@ Public Class PdfPrint
         Dim xGraph As XGraphics = Nothing
         ' Margins in points: 15 mm → 42.47, 20 mm → 56.63, 195 mm → 552.17, 282 mm → 798.53,
         ' leaving a body of 180 × 262 mm.
-        Dim marginLeft As Double = mm2px(15), marginTop As Double = mm2px(20)
-        Dim marginRight As Double = mm2px(195), marginBottom As Double = mm2px(282)
+        Dim marginLeft As Double = MmToPt(15), marginTop As Double = MmToPt(20)
+        Dim marginRight As Double = MmToPt(195), marginBottom As Double = MmToPt(282)
 
         Dim bodyWidth As Double = marginRight - marginLeft
         Dim bodyHeight As Double = marginBottom - marginTop
@@ -329,7 +329,7 @@ Public Class PdfPrint
                     xGraph.DrawString(title(ind), f, XBrushes.Black, New XRect(marginLeft, row_Y, bodyWidth, txtSize.Height), stringFormat)
                     row_Y += txtSize.Height + 1
                 Next
-                row_Y += mm2px(10)
+                row_Y += MmToPt(10)
             End If
             If advancePage Then
                 page += 1
@@ -339,19 +339,19 @@ Public Class PdfPrint
                 If Not String.IsNullOrEmpty(HeaderText) Then
                     ' Header and top date sit in the 20 mm top margin strip starting 7.5 mm from
                     ' the left edge; the date is right-aligned to end at 202.5 mm.
-                    xGraph.DrawString(HeaderText, New XFont(settings.HeaderFooterFontInfo.FontFamily, settings.HeaderFooterFontInfo.FontSize, settings.HeaderFooterFontInfo.FontStyle), XBrushes.Black, New XRect(mm2px(7.5), 0, mm2px(105), mm2px(20)), New XStringFormat() With {.Alignment = XStringAlignment.Near, .LineAlignment = XLineAlignment.Center})
+                    xGraph.DrawString(HeaderText, New XFont(settings.HeaderFooterFontInfo.FontFamily, settings.HeaderFooterFontInfo.FontSize, settings.HeaderFooterFontInfo.FontStyle), XBrushes.Black, New XRect(MmToPt(7.5), 0, MmToPt(105), MmToPt(20)), New XStringFormat() With {.Alignment = XStringAlignment.Near, .LineAlignment = XLineAlignment.Center})
                 End If
 
                 ' Date - Top Right
                 If mnDateTime = PdfDateTime.DateTopRight Or mnDateTime = PdfDateTime.DateTimeTopRight Then
-                    xGraph.DrawString(IIf(mnDateTime = PdfDateTime.DateTopRight, DateTime.Now.Date.ToString, DateTime.Now.ToString), New XFont(settings.HeaderFooterFontInfo.FontFamily, settings.HeaderFooterFontInfo.FontSize, settings.HeaderFooterFontInfo.FontStyle), XBrushes.Black, New XRect(mm2px(7.5), 0, mm2px(195), mm2px(20)), New XStringFormat() With {.Alignment = XStringAlignment.Far, .LineAlignment = XLineAlignment.Center})
+                    xGraph.DrawString(IIf(mnDateTime = PdfDateTime.DateTopRight, DateTime.Now.Date.ToString, DateTime.Now.ToString), New XFont(settings.HeaderFooterFontInfo.FontFamily, settings.HeaderFooterFontInfo.FontSize, settings.HeaderFooterFontInfo.FontStyle), XBrushes.Black, New XRect(MmToPt(7.5), 0, MmToPt(195), MmToPt(20)), New XStringFormat() With {.Alignment = XStringAlignment.Far, .LineAlignment = XLineAlignment.Center})
                 End If
             End If
 
             advancePage = False
             ' Body
             Dim state As XGraphicsState = xGraph.Save()
-            If row_Y + mm2px(DocBodyPrint.Item(rowID).Height) > marginBottom Then
+            If row_Y + MmToPt(DocBodyPrint.Item(rowID).Height) > marginBottom Then
                 row_Y = marginTop
                 xGraph.Restore(state)
                 advancePage = True
@@ -361,22 +361,22 @@ Public Class PdfPrint
                     Select Case item.Type
                         Case "String"
                             Dim it As String_PrintItem = item
-                            Dim space As Double = IIf(it.StringFormat.LineAlignment = XLineAlignment.BaseLine, 0, mm2px(it.Height))
-                            xGraph.DrawString(it.Value, it.Font, XBrushes.Black, New XRect(marginLeft + mm2px(it.X), row_Y + mm2px(it.Y), mm2px(it.Width), mm2px(it.Height)), it.StringFormat)
+                            Dim space As Double = IIf(it.StringFormat.LineAlignment = XLineAlignment.BaseLine, 0, MmToPt(it.Height))
+                            xGraph.DrawString(it.Value, it.Font, XBrushes.Black, New XRect(marginLeft + MmToPt(it.X), row_Y + MmToPt(it.Y), MmToPt(it.Width), MmToPt(it.Height)), it.StringFormat)
                         Case "Line"
                             Dim line As Line_PrintItem = item
-                            xGraph.DrawLine(line.Pen, marginLeft + mm2px(line.Point1.X), row_Y + mm2px(line.Point1.Y), marginLeft + mm2px(line.Point2.X), row_Y + mm2px(line.Point2.Y))
+                            xGraph.DrawLine(line.Pen, marginLeft + MmToPt(line.Point1.X), row_Y + MmToPt(line.Point1.Y), marginLeft + MmToPt(line.Point2.X), row_Y + MmToPt(line.Point2.Y))
                         Case "AlternateBackground"
                             Dim abg As AlternateBackground_PrintItem = item
                             ' Fills the full body width and the whole row height, whatever the
                             ' item positions.
-                            xGraph.DrawRectangle(New XSolidBrush(abg.GetColor(rowID)), New XRect(marginLeft, row_Y, bodyWidth, mm2px(DocBodyPrint.Item(rowID).Height)))
+                            xGraph.DrawRectangle(New XSolidBrush(abg.GetColor(rowID)), New XRect(marginLeft, row_Y, bodyWidth, MmToPt(DocBodyPrint.Item(rowID).Height)))
                         Case "Background"
                             Dim bg As Background_PrintItem = item
-                            xGraph.DrawRectangle(New XSolidBrush(bg.Color), New XRect(marginLeft + mm2px(bg.Rectangle.X), row_Y + mm2px(bg.Rectangle.Y), mm2px(bg.Rectangle.Width), mm2px(bg.Rectangle.Height)))
+                            xGraph.DrawRectangle(New XSolidBrush(bg.Color), New XRect(marginLeft + MmToPt(bg.Rectangle.X), row_Y + MmToPt(bg.Rectangle.Y), MmToPt(bg.Rectangle.Width), MmToPt(bg.Rectangle.Height)))
                     End Select
                 Next
-                row_Y += mm2px(DocBodyPrint.Item(rowID).Height)
+                row_Y += MmToPt(DocBodyPrint.Item(rowID).Height)
             End If
 
             ' The footer is drawn when a page is left, either because the row did not fit or
@@ -384,7 +384,7 @@ Public Class PdfPrint
             If advancePage Or rowID = DocBodyPrint.Count - 1 Then
                 ' Date - Bottom Left
                 If mnDateTime = PdfDateTime.DateBottomLeft Or mnDateTime = PdfDateTime.DateTimeBottomLeft Then
-                    xGraph.DrawString(IIf(mnDateTime = PdfDateTime.DateBottomLeft, DateTime.Now.Date.ToString, DateTime.Now.ToString), New XFont(settings.HeaderFooterFontInfo.FontFamily, settings.HeaderFooterFontInfo.FontSize, settings.HeaderFooterFontInfo.FontStyle), XBrushes.Black, New XRect(mm2px(7.5), marginBottom, mm2px(100), mm2px(15)), New XStringFormat() With {.Alignment = XStringAlignment.Near, .LineAlignment = XLineAlignment.Center})
+                    xGraph.DrawString(IIf(mnDateTime = PdfDateTime.DateBottomLeft, DateTime.Now.Date.ToString, DateTime.Now.ToString), New XFont(settings.HeaderFooterFontInfo.FontFamily, settings.HeaderFooterFontInfo.FontSize, settings.HeaderFooterFontInfo.FontStyle), XBrushes.Black, New XRect(MmToPt(7.5), marginBottom, MmToPt(100), MmToPt(15)), New XStringFormat() With {.Alignment = XStringAlignment.Near, .LineAlignment = XLineAlignment.Center})
                 End If
 
                 ' Page 
@@ -392,7 +392,7 @@ Public Class PdfPrint
                     ' OnlyPageNumber prints just the number and ShortNotation prefixes "Page ".
                     ' Both are right-aligned in the 15 mm strip under the bottom margin, ending at
                     ' 202.5 mm.
-                    xGraph.DrawString(IIf(mnPageNumber = PdfPageNumber.OnlyPageNumber, "", "Page ") + page.ToString, New XFont(settings.HeaderFooterFontInfo.FontFamily, settings.HeaderFooterFontInfo.FontSize, settings.HeaderFooterFontInfo.FontStyle), XBrushes.Black, New XRect(marginLeft, marginBottom, bodyWidth + mm2px(7.5), mm2px(15)), New XStringFormat() With {.Alignment = XStringAlignment.Far, .LineAlignment = XLineAlignment.Center})
+                    xGraph.DrawString(IIf(mnPageNumber = PdfPageNumber.OnlyPageNumber, "", "Page ") + page.ToString, New XFont(settings.HeaderFooterFontInfo.FontFamily, settings.HeaderFooterFontInfo.FontSize, settings.HeaderFooterFontInfo.FontStyle), XBrushes.Black, New XRect(marginLeft, marginBottom, bodyWidth + MmToPt(7.5), MmToPt(15)), New XStringFormat() With {.Alignment = XStringAlignment.Far, .LineAlignment = XLineAlignment.Center})
                 End If
                 xGraph.Dispose()
 
@@ -410,7 +410,7 @@ Public Class PdfPrint
             Dim pageNumber = 1
             For Each docPage As PdfPage In pdfDoc.Pages
                 xGraph = XGraphics.FromPdfPage(docPage)
-                xGraph.DrawString("Page " & pageNumber.ToString & " of " & pdfDoc.Pages.Count.ToString, New XFont(settings.HeaderFooterFontInfo.FontFamily, settings.HeaderFooterFontInfo.FontSize, settings.HeaderFooterFontInfo.FontStyle), XBrushes.Black, New XRect(marginLeft, marginBottom, bodyWidth + mm2px(7.5), mm2px(15)), New XStringFormat() With {.Alignment = XStringAlignment.Far, .LineAlignment = XLineAlignment.Center})
+                xGraph.DrawString("Page " & pageNumber.ToString & " of " & pdfDoc.Pages.Count.ToString, New XFont(settings.HeaderFooterFontInfo.FontFamily, settings.HeaderFooterFontInfo.FontSize, settings.HeaderFooterFontInfo.FontStyle), XBrushes.Black, New XRect(marginLeft, marginBottom, bodyWidth + MmToPt(7.5), MmToPt(15)), New XStringFormat() With {.Alignment = XStringAlignment.Far, .LineAlignment = XLineAlignment.Center})
                 pageNumber += 1
             Next
         End If
@@ -423,14 +423,14 @@ Public Class PdfPrint
 
     End Function
 
-    Private Function mm2px(ByVal millimeters As Double) As Double
+    Private Function MmToPt(ByVal millimeters As Double) As Double
         ' Scale is 297 mm → 841 points; e.g. 180 mm → 509.70. The arithmetic runs in Decimal
         ' before returning Double.
         Return CDec(millimeters) * 841D / 297D
     End Function
 
-    Private Function px2mm(ByVal pixels As Double) As Double
-        ' Inverse of mm2px: 28.32 points → 10 mm.
+    Private Function PtToMm(ByVal pixels As Double) As Double
+        ' Inverse of MmToPt: 28.32 points → 10 mm.
         Return CDec(pixels) * 297D / 841D
     End Function
 
@@ -439,14 +439,14 @@ Public Class PdfPrint
     ''' first pass.
     ''' </summary>
     Private Function SavePdfDocument(ByRef doc As PdfDocument) As Boolean
-        Dim ofd As New SaveFileDialog
-        ofd.InitialDirectory = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments)
-        ofd.Filter = "PDF File | *.pdf"
-        ofd.DefaultExt = "pdf"
+        Dim saveDialog As New SaveFileDialog
+        saveDialog.InitialDirectory = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments)
+        saveDialog.Filter = "PDF File | *.pdf"
+        saveDialog.DefaultExt = "pdf"
         Dim isFound As Boolean = False
         While isFound = False
-            If ofd.ShowDialog(owner) = DialogResult.OK Then
-                Return SavePdfDocument(doc, ofd.FileName)
+            If saveDialog.ShowDialog(owner) = DialogResult.OK Then
+                Return SavePdfDocument(doc, saveDialog.FileName)
             Else
                 Return False
             End If
