@@ -83,7 +83,7 @@ Public Class CrlMonitorElm
     Public Sub ListAddMon(ByRef comm As ClsHwCom, rows As MonitorSubscription())
         Dim ii As Integer
         Dim iii As Integer
-        Dim vm As Object
+        Dim hasAlias As Object
 
         vCom = comm
         ' The board type and firmware modes are read here once per rebuild. ListAddTrace later
@@ -139,12 +139,12 @@ Public Class CrlMonitorElm
             ii = ii + 1
             ' Bit 0x80 of Atrib is the "alias found" mark set by the Alias_Compile routines. A row
             ' carrying it is listed whatever the user level and visibility checks below say.
-            vm = IIf((mrow.Mon.Atrib And 128) <> 0, True, False)
+            hasAlias = IIf((mrow.Mon.Atrib And 128) <> 0, True, False)
 
-            If (FrmMain.Instance.Ctlr_Userlevel_Main.GetParEnabled(mrow.Mon.Atrib) Or vm) Then
+            If (FrmMain.Instance.Ctlr_Userlevel_Main.GetParEnabled(mrow.Mon.Atrib) Or hasAlias) Then
                 ' Rows are hidden by the visibility rules only when they carry no alias mark.
                 ' Aliased rows skip this filter.
-                If (Not ElementsVisibilityLevel.VerifyVisibility(mrow) And Not vm) Then
+                If (Not ElementsVisibilityLevel.VerifyVisibility(mrow) And Not hasAlias) Then
                     Continue For
                 End If
                 If _show_Alias Then
@@ -662,12 +662,10 @@ Public Class CrlMonitorElm
     ''' by alias. Only the first row with that name is tried.
     ''' </summary>
     Public Function SelMonitorByName(mName As String) As Integer
-        Dim tMonName As String
         Dim acc As Boolean = False
         If mName <> "" Then
             For Each itm In MonRow
-                tMonName = itm.Mon.Name
-                If tMonName = mName Then
+                If itm.Mon.Name = mName Then
                     acc = SelMonitor(itm.Mon.Name)
                     ' In alias mode the combo text starts with the alias rather than the firmware
                     ' name, so the alias is tried when the name finds nothing.
@@ -919,11 +917,11 @@ Public Class CrlMonitorElm
         Try
             If mLayout = LayoutStyles.DIAGNOSTIC Then
 
-                Dim m_Mod As enBoardType
+                Dim boardType As enBoardType
                 Dim m_Mode As enBoardType_Obe_Mode
-                m_Mod = vCom.BoardType
+                boardType = vCom.BoardType
 
-                Select Case (m_Mod)
+                Select Case (boardType)
                     Case enBoardType.Obe10 '******* OBE10 *******
                         ' IIf evaluates both arguments, so FWmode_OBE_Mode is read either way. The
                         ' next line then overwrites m_Mode, so on this board the branch taken
@@ -990,13 +988,13 @@ Public Class CrlMonitorElm
                                         ' Lines wrapped in a UserLevel >= 32 test are shown only
                                         ' at that level or above. Lower levels see a shorter list
                                         ' whose flag names still follow the same bit positions.
-                                        If (FrmMain.Instance.Ctlr_Userlevel_Main.UserLevel >= 32) Then
+                                        If (FrmMain.Instance.Ctlr_Userlevel_Main.UserLevel >= Ctlr_Userlevel.enUI_Level.DEVELOPER) Then
                                             result += "E00-underVoltage_Power :" + ((sampleVal And &H1) > 0).ToString + vbNewLine
                                             result += "E01-overVoltage_Power  :" + ((sampleVal And &H2) > 0).ToString + vbNewLine
                                         End If
                                         result += "E02-R1_outRange_Min    :" + ((sampleVal And &H4) > 0).ToString + vbNewLine
                                         result += "E03-R1_outRange_Max    :" + ((sampleVal And &H8) > 0).ToString + vbNewLine
-                                        If (FrmMain.Instance.Ctlr_Userlevel_Main.UserLevel >= 32) Then
+                                        If (FrmMain.Instance.Ctlr_Userlevel_Main.UserLevel >= Ctlr_Userlevel.enUI_Level.DEVELOPER) Then
                                             result += "E04-R2_outRange_Min    :" + ((sampleVal And &H10) > 0).ToString + vbNewLine
                                             result += "E05-R2_outRange_Max    :" + ((sampleVal And &H20) > 0).ToString + vbNewLine
                                         End If
@@ -1004,7 +1002,7 @@ Public Class CrlMonitorElm
                                         result += "E07-F1_outRange_Max    :" + ((sampleVal And &H80) > 0).ToString + vbNewLine
                                         result += "E08-F2_outRange_Min    :" + ((sampleVal And &H100) > 0).ToString + vbNewLine
                                         result += "E09-F2_outRange_Max    :" + ((sampleVal And &H200) > 0).ToString + vbNewLine
-                                        If (FrmMain.Instance.Ctlr_Userlevel_Main.UserLevel >= 32) Then
+                                        If (FrmMain.Instance.Ctlr_Userlevel_Main.UserLevel >= Ctlr_Userlevel.enUI_Level.DEVELOPER) Then
                                             result += "E10-overflowPIC        :" + ((sampleVal And &H400) > 0).ToString + vbNewLine
                                             result += "E11-overflowPID0       :" + ((sampleVal And &H800) > 0).ToString + vbNewLine
                                             result += "E12-overflowPID1       :" + ((sampleVal And &H1000) > 0).ToString + vbNewLine
@@ -1012,7 +1010,7 @@ Public Class CrlMonitorElm
                                             result += "E14-faultPwrStage_A    :" + ((sampleVal And &H4000) > 0).ToString + vbNewLine
                                         End If
                                         result += "E15-Sol.A_NoConnected  :" + ((sampleVal And &H8000) > 0).ToString + vbNewLine
-                                        If (FrmMain.Instance.Ctlr_Userlevel_Main.UserLevel >= 32) Then
+                                        If (FrmMain.Instance.Ctlr_Userlevel_Main.UserLevel >= Ctlr_Userlevel.enUI_Level.DEVELOPER) Then
                                             result += "E16-faultPwrStage_B    :" + ((sampleVal And &H10000) > 0).ToString + vbNewLine
                                         End If
                                         result += "E17-Sol.B_NoConnected  :" + ((sampleVal And &H20000) > 0).ToString + vbNewLine
@@ -1020,7 +1018,7 @@ Public Class CrlMonitorElm
                                         result += "E19-Sol.B_ShortCircuit :" + ((sampleVal And &H80000) > 0).ToString + vbNewLine
                                         result += "E20-I2T_A              :" + ((sampleVal And &H100000) > 0).ToString + vbNewLine
                                         result += "E21-I2T_B              :" + ((sampleVal And &H200000) > 0).ToString + vbNewLine
-                                        If (FrmMain.Instance.Ctlr_Userlevel_Main.UserLevel >= 32) Then
+                                        If (FrmMain.Instance.Ctlr_Userlevel_Main.UserLevel >= Ctlr_Userlevel.enUI_Level.DEVELOPER) Then
                                             result += "E22-Monitor            :" + ((sampleVal And &H400000) > 0).ToString + vbNewLine
                                         End If
                                         result += "E23-OverTemperature    :" + ((sampleVal And &H800000) > 0).ToString + vbNewLine
@@ -1034,7 +1032,7 @@ Public Class CrlMonitorElm
                                         result += "W02-I2T value too low   :" + ((sampleVal And &H4) > 0).ToString + vbNewLine
                                     Case DiagnosticFields.DIGOUT
                                         result = ""
-                                        If (FrmMain.Instance.Ctlr_Userlevel_Main.UserLevel >= 32) Then
+                                        If (FrmMain.Instance.Ctlr_Userlevel_Main.UserLevel >= Ctlr_Userlevel.enUI_Level.DEVELOPER) Then
                                             result += "O00-setLed1      :" + ((sampleVal And &H1) > 0).ToString + vbNewLine
                                             result += "O01-setLed2      :" + ((sampleVal And &H2) > 0).ToString + vbNewLine
                                             result += "O02-setLed3      :" + ((sampleVal And &H4) > 0).ToString + vbNewLine
@@ -1112,13 +1110,13 @@ Public Class CrlMonitorElm
                                 Select Case (mField)
                                     Case DiagnosticFields.ERROR_FLAG
                                         result = ""
-                                        If (FrmMain.Instance.Ctlr_Userlevel_Main.UserLevel >= 32) Then
+                                        If (FrmMain.Instance.Ctlr_Userlevel_Main.UserLevel >= Ctlr_Userlevel.enUI_Level.DEVELOPER) Then
                                             result += "E00-underVoltage_Power :" + ((sampleVal And &H1) > 0).ToString + vbNewLine
                                             result += "E01-overVoltage_Power  :" + ((sampleVal And &H2) > 0).ToString + vbNewLine
                                         End If
                                         result += "E02-R1_outRange_Min    :" + ((sampleVal And &H4) > 0).ToString + vbNewLine
                                         result += "E03-R1_outRange_Max    :" + ((sampleVal And &H8) > 0).ToString + vbNewLine
-                                        If (FrmMain.Instance.Ctlr_Userlevel_Main.UserLevel >= 32) Then
+                                        If (FrmMain.Instance.Ctlr_Userlevel_Main.UserLevel >= Ctlr_Userlevel.enUI_Level.DEVELOPER) Then
                                             result += "E04-R2_outRange_Min    :" + ((sampleVal And &H10) > 0).ToString + vbNewLine
                                             result += "E05-R2_outRange_Max    :" + ((sampleVal And &H20) > 0).ToString + vbNewLine
                                         End If
@@ -1126,7 +1124,7 @@ Public Class CrlMonitorElm
                                         result += "E07-F1_outRange_Max    :" + ((sampleVal And &H80) > 0).ToString + vbNewLine
                                         result += "E08-F2_outRange_Min    :" + ((sampleVal And &H100) > 0).ToString + vbNewLine
                                         result += "E09-F2_outRange_Max    :" + ((sampleVal And &H200) > 0).ToString + vbNewLine
-                                        If (FrmMain.Instance.Ctlr_Userlevel_Main.UserLevel >= 32) Then
+                                        If (FrmMain.Instance.Ctlr_Userlevel_Main.UserLevel >= Ctlr_Userlevel.enUI_Level.DEVELOPER) Then
                                             result += "E10-overflowPIC        :" + ((sampleVal And &H400) > 0).ToString + vbNewLine
                                             result += "E11-overflowPID0       :" + ((sampleVal And &H800) > 0).ToString + vbNewLine
                                             result += "E12-overflowPID1       :" + ((sampleVal And &H1000) > 0).ToString + vbNewLine
@@ -1134,7 +1132,7 @@ Public Class CrlMonitorElm
                                             result += "E14-faultPwrStage_A    :" + ((sampleVal And &H4000) > 0).ToString + vbNewLine
                                         End If
                                         result += "E15-Sol.A_NoConnected  :" + ((sampleVal And &H8000) > 0).ToString + vbNewLine
-                                        If (FrmMain.Instance.Ctlr_Userlevel_Main.UserLevel >= 32) Then
+                                        If (FrmMain.Instance.Ctlr_Userlevel_Main.UserLevel >= Ctlr_Userlevel.enUI_Level.DEVELOPER) Then
                                             result += "E16-faultPwrStage_B    :" + ((sampleVal And &H10000) > 0).ToString + vbNewLine
                                         End If
                                         result += "E17-Sol.B_NoConnected  :" + ((sampleVal And &H20000) > 0).ToString + vbNewLine
@@ -1142,7 +1140,7 @@ Public Class CrlMonitorElm
                                         result += "E19-Sol.B_ShortCircuit :" + ((sampleVal And &H80000) > 0).ToString + vbNewLine
                                         result += "E20-I2T_A              :" + ((sampleVal And &H100000) > 0).ToString + vbNewLine
                                         result += "E21-I2T_B              :" + ((sampleVal And &H200000) > 0).ToString + vbNewLine
-                                        If (FrmMain.Instance.Ctlr_Userlevel_Main.UserLevel >= 32) Then
+                                        If (FrmMain.Instance.Ctlr_Userlevel_Main.UserLevel >= Ctlr_Userlevel.enUI_Level.DEVELOPER) Then
                                             result += "E22-Monitor            :" + ((sampleVal And &H400000) > 0).ToString + vbNewLine
                                         End If
                                         result += "E23-OverTemperature    :" + ((sampleVal And &H800000) > 0).ToString + vbNewLine
@@ -1156,7 +1154,7 @@ Public Class CrlMonitorElm
                                         result += "W02-I2T value too low   :" + ((sampleVal And &H4) > 0).ToString + vbNewLine
                                     Case DiagnosticFields.DIGOUT
                                         result = ""
-                                        If (FrmMain.Instance.Ctlr_Userlevel_Main.UserLevel >= 32) Then
+                                        If (FrmMain.Instance.Ctlr_Userlevel_Main.UserLevel >= Ctlr_Userlevel.enUI_Level.DEVELOPER) Then
                                             result += "O00-setLed1      :" + ((sampleVal And &H1) > 0).ToString + vbNewLine
                                             result += "O01-setLed2      :" + ((sampleVal And &H2) > 0).ToString + vbNewLine
                                             result += "O02-setLed3      :" + ((sampleVal And &H4) > 0).ToString + vbNewLine
@@ -1214,7 +1212,7 @@ Public Class CrlMonitorElm
                                         result += "W02-Card Reset Request     :" + ((sampleVal And &H4) > 0).ToString + vbNewLine
                                         result += "W03-Data Memory Warning    :" + ((sampleVal And &H8) > 0).ToString + vbNewLine
                                         result += "W04-Sol I2T value too low  :" + ((sampleVal And &H10) > 0).ToString + vbNewLine
-                                        If (FrmMain.Instance.Ctlr_Userlevel_Main.UserLevel >= 32) Then
+                                        If (FrmMain.Instance.Ctlr_Userlevel_Main.UserLevel >= Ctlr_Userlevel.enUI_Level.DEVELOPER) Then
                                             result += "W06-24V on Pin 13          :" + ((sampleVal And &H40) > 0).ToString + vbNewLine
                                         End If
                                         result += "W07-Vsupply < 24V          :" + ((sampleVal And &H80) > 0).ToString + vbNewLine
@@ -1282,7 +1280,7 @@ Public Class CrlMonitorElm
                                         result += "W03-Data Memory Warning    :" + ((sampleVal And &H8) > 0).ToString + vbNewLine
                                         result += "W04-SolA I2T value too low :" + ((sampleVal And &H10) > 0).ToString + vbNewLine
                                         result += "W05-SolB I2T value too low :" + ((sampleVal And &H20) > 0).ToString + vbNewLine
-                                        If (FrmMain.Instance.Ctlr_Userlevel_Main.UserLevel >= 32) Then
+                                        If (FrmMain.Instance.Ctlr_Userlevel_Main.UserLevel >= Ctlr_Userlevel.enUI_Level.DEVELOPER) Then
                                             result += "W06-24V on Pin 13          :" + ((sampleVal And &H40) > 0).ToString + vbNewLine
                                         End If
                                         result += "W07-Vsupply < 24V          :" + ((sampleVal And &H80) > 0).ToString + vbNewLine
@@ -1351,7 +1349,7 @@ Public Class CrlMonitorElm
                                         result += "W03-Data Memory Warning    :" + ((sampleVal And &H8) > 0).ToString + vbNewLine
                                         result += "W04-Sol1 I2T value too low :" + ((sampleVal And &H10) > 0).ToString + vbNewLine
                                         result += "W05-Sol2 I2T value too low :" + ((sampleVal And &H20) > 0).ToString + vbNewLine
-                                        If (FrmMain.Instance.Ctlr_Userlevel_Main.UserLevel >= 32) Then
+                                        If (FrmMain.Instance.Ctlr_Userlevel_Main.UserLevel >= Ctlr_Userlevel.enUI_Level.DEVELOPER) Then
                                             result += "W06-24V on Pin 13          :" + ((sampleVal And &H40) > 0).ToString + vbNewLine
                                         End If
                                         result += "W07-Vsupply < 24V          :" + ((sampleVal And &H80) > 0).ToString + vbNewLine
@@ -1403,18 +1401,18 @@ Public Class CrlMonitorElm
                                         ' This branch uses > 32 for most of its gated lines but >=
                                         ' 32 for E22 and W06 to W08. At exactly level 32, E22 is
                                         ' shown while E04 and E05 are not.
-                                        If (FrmMain.Instance.Ctlr_Userlevel_Main.UserLevel > 32) Then
+                                        If (FrmMain.Instance.Ctlr_Userlevel_Main.UserLevel > Ctlr_Userlevel.enUI_Level.DEVELOPER) Then
                                             result += "E04-R2_outRange_Min   :" + ((sampleVal And &H10) > 0).ToString + vbNewLine
                                             result += "E05-R2_outRange_Max   :" + ((sampleVal And &H20) > 0).ToString + vbNewLine
                                         End If
                                         result += "E06-F1_outRange_Min   :" + ((sampleVal And &H40) > 0).ToString + vbNewLine
                                         result += "E07-F1_outRange_Max   :" + ((sampleVal And &H80) > 0).ToString + vbNewLine
-                                        If (FrmMain.Instance.Ctlr_Userlevel_Main.UserLevel > 32) Then
+                                        If (FrmMain.Instance.Ctlr_Userlevel_Main.UserLevel > Ctlr_Userlevel.enUI_Level.DEVELOPER) Then
                                             result += "E08-F2_outRange_Min   :" + ((sampleVal And &H100) > 0).ToString + vbNewLine
                                             result += "E09-F2_outRange_Max   :" + ((sampleVal And &H200) > 0).ToString + vbNewLine
                                         End If
 
-                                        If (FrmMain.Instance.Ctlr_Userlevel_Main.UserLevel > 32) Then
+                                        If (FrmMain.Instance.Ctlr_Userlevel_Main.UserLevel > Ctlr_Userlevel.enUI_Level.DEVELOPER) Then
                                             result += "E10-spare1           :" + ((sampleVal And &H400) > 0).ToString + vbNewLine
                                             result += "E11-spare2           :" + ((sampleVal And &H800) > 0).ToString + vbNewLine
                                             result += "E12-spare3           :" + ((sampleVal And &H1000) > 0).ToString + vbNewLine
@@ -1423,19 +1421,19 @@ Public Class CrlMonitorElm
                                             result += "E14-spare6           :" + ((sampleVal And &H8000) > 0).ToString + vbNewLine
                                         End If
                                         result += "E16-Sol.A_NoConnected  :" + ((sampleVal And &H10000) > 0).ToString + vbNewLine
-                                        If (FrmMain.Instance.Ctlr_Userlevel_Main.UserLevel > 32) Then
+                                        If (FrmMain.Instance.Ctlr_Userlevel_Main.UserLevel > Ctlr_Userlevel.enUI_Level.DEVELOPER) Then
                                             result += "E17-Sol.B_NoConnected :" + ((sampleVal And &H20000) > 0).ToString + vbNewLine
                                         End If
                                         result += "E18-Sol.A_ShortCircuit:" + ((sampleVal And &H40000) > 0).ToString + vbNewLine
-                                        If (FrmMain.Instance.Ctlr_Userlevel_Main.UserLevel > 32) Then
+                                        If (FrmMain.Instance.Ctlr_Userlevel_Main.UserLevel > Ctlr_Userlevel.enUI_Level.DEVELOPER) Then
                                             result += "E19-Sol.B_ShortCircuit:" + ((sampleVal And &H80000) > 0).ToString + vbNewLine
                                         End If
 
                                         result += "E20-I2T_A             :" + ((sampleVal And &H100000) > 0).ToString + vbNewLine
-                                        If (FrmMain.Instance.Ctlr_Userlevel_Main.UserLevel > 32) Then
+                                        If (FrmMain.Instance.Ctlr_Userlevel_Main.UserLevel > Ctlr_Userlevel.enUI_Level.DEVELOPER) Then
                                             result += "E21-I2T_B             :" + ((sampleVal And &H200000) > 0).ToString + vbNewLine
                                         End If
-                                        If (FrmMain.Instance.Ctlr_Userlevel_Main.UserLevel >= 32) Then
+                                        If (FrmMain.Instance.Ctlr_Userlevel_Main.UserLevel >= Ctlr_Userlevel.enUI_Level.DEVELOPER) Then
                                             result += "E22-Monitor          :" + ((sampleVal And &H400000) > 0).ToString + vbNewLine
                                         End If
                                         result += "E23-OverTemp uP       :" + ((sampleVal And &H800000) > 0).ToString + vbNewLine
@@ -1451,10 +1449,10 @@ Public Class CrlMonitorElm
                                         result += "W02-Card Reset Request     :" + ((sampleVal And &H4) > 0).ToString + vbNewLine
                                         result += "W03-Data Memory Warning    :" + ((sampleVal And &H8) > 0).ToString + vbNewLine
                                         result += "W04-SolA_I2T value too low :" + ((sampleVal And &H10) > 0).ToString + vbNewLine
-                                        If (FrmMain.Instance.Ctlr_Userlevel_Main.UserLevel > 32) Then
+                                        If (FrmMain.Instance.Ctlr_Userlevel_Main.UserLevel > Ctlr_Userlevel.enUI_Level.DEVELOPER) Then
                                             result += "W05-SolB_I2T value too low :" + ((sampleVal And &H20) > 0).ToString + vbNewLine
                                         End If
-                                        If (FrmMain.Instance.Ctlr_Userlevel_Main.UserLevel >= 32) Then
+                                        If (FrmMain.Instance.Ctlr_Userlevel_Main.UserLevel >= Ctlr_Userlevel.enUI_Level.DEVELOPER) Then
                                             result += "W06-24V on Pin 13          :" + ((sampleVal And &H40) > 0).ToString + vbNewLine
                                             result += "W07-Vsupply < 24V          :" + ((sampleVal And &H80) > 0).ToString + vbNewLine
                                             result += "W08-Vsupply > 24V          :" + ((sampleVal And &H100) > 0).ToString + vbNewLine
@@ -1466,7 +1464,7 @@ Public Class CrlMonitorElm
                                         result += "O02-setLed3           :" + ((sampleVal And &H4) > 0).ToString + vbNewLine
                                         result += "O03-setLed4           :" + ((sampleVal And &H8) > 0).ToString + vbNewLine
                                         result += "O04-Cmd1.Type         :" + ((sampleVal And &H10) > 0).ToString + vbNewLine
-                                        If (FrmMain.Instance.Ctlr_Userlevel_Main.UserLevel > 32) Then
+                                        If (FrmMain.Instance.Ctlr_Userlevel_Main.UserLevel > Ctlr_Userlevel.enUI_Level.DEVELOPER) Then
                                             result += "O05-Cmd2.Type         :" + ((sampleVal And &H20) > 0).ToString + vbNewLine
                                             result += "O06-LinbusWake        :" + ((sampleVal And &H40) > 0).ToString + vbNewLine
                                         End If
@@ -1477,7 +1475,7 @@ Public Class CrlMonitorElm
                                         result += "O11-Select 24V out    :" + ((sampleVal And &H800) > 0).ToString + vbNewLine
                                         result += "O12-Bridge A1 Enabled :" + ((sampleVal And &H1000) > 0).ToString + vbNewLine
                                         result += "O13-Bridge A2 Enabled :" + ((sampleVal And &H2000) > 0).ToString + vbNewLine
-                                        If (FrmMain.Instance.Ctlr_Userlevel_Main.UserLevel > 32) Then
+                                        If (FrmMain.Instance.Ctlr_Userlevel_Main.UserLevel > Ctlr_Userlevel.enUI_Level.DEVELOPER) Then
                                             result += "O14-Bridge B1 Enabled :" + ((sampleVal And &H4000) > 0).ToString + vbNewLine
                                             result += "O15-Bridge B2 Enabled :" + ((sampleVal And &H8000) > 0).ToString + vbNewLine
                                             result += "O16-Bridge HighFreq   :" + ((sampleVal And &H10000) > 0).ToString + vbNewLine
@@ -1485,7 +1483,7 @@ Public Class CrlMonitorElm
                                     Case DiagnosticFields.DIGIN
 
                                         result = ""
-                                        If (FrmMain.Instance.Ctlr_Userlevel_Main.UserLevel > 32) Then
+                                        If (FrmMain.Instance.Ctlr_Userlevel_Main.UserLevel > Ctlr_Userlevel.enUI_Level.DEVELOPER) Then
                                             result += "I00-Enable Internal    :" + ((sampleVal And &H1) > 0).ToString + vbNewLine
                                             result += "I01-Enable CH2         :" + ((sampleVal And &H2) > 0).ToString + vbNewLine
                                             result += "I02-Dig In 1  (pin 9 ) :" + ((sampleVal And &H4) > 0).ToString + vbNewLine
@@ -1502,7 +1500,7 @@ Public Class CrlMonitorElm
                             Case DiagnosticFields.ERROR_FLAG
                                 result = ""
 
-                                If (FrmMain.Instance.Ctlr_Userlevel_Main.UserLevel > 32) Then
+                                If (FrmMain.Instance.Ctlr_Userlevel_Main.UserLevel > Ctlr_Userlevel.enUI_Level.DEVELOPER) Then
 
                                     result += "E00-underVoltage_Power:" + ((sampleVal And &H1) > 0).ToString + vbNewLine
                                     result += "E01-overVoltage_Power:" + ((sampleVal And &H2) > 0).ToString + vbNewLine
@@ -1510,7 +1508,7 @@ Public Class CrlMonitorElm
                                 result += "E02-R1_outRange_Min   :" + ((sampleVal And &H4) > 0).ToString + vbNewLine
                                 result += "E03-R1_outRange_Max   :" + ((sampleVal And &H8) > 0).ToString + vbNewLine
 
-                                If (FrmMain.Instance.Ctlr_Userlevel_Main.UserLevel > 32) Then
+                                If (FrmMain.Instance.Ctlr_Userlevel_Main.UserLevel > Ctlr_Userlevel.enUI_Level.DEVELOPER) Then
 
                                     result += "E04-R2_outRange_Min   :" + ((sampleVal And &H10) > 0).ToString + vbNewLine
                                     result += "E05-R2_outRange_Max   :" + ((sampleVal And &H20) > 0).ToString + vbNewLine
@@ -1520,7 +1518,7 @@ Public Class CrlMonitorElm
                                 result += "E08-F2_outRange_Min   :" + ((sampleVal And &H100) > 0).ToString + vbNewLine
                                 result += "E09-F2_outRange_Max   :" + ((sampleVal And &H200) > 0).ToString + vbNewLine
 
-                                If (FrmMain.Instance.Ctlr_Userlevel_Main.UserLevel > 32) Then
+                                If (FrmMain.Instance.Ctlr_Userlevel_Main.UserLevel > Ctlr_Userlevel.enUI_Level.DEVELOPER) Then
 
                                     result += "E10-overflowPIC      :" + ((sampleVal And &H400) > 0).ToString + vbNewLine
                                     result += "E11-overflowPID0     :" + ((sampleVal And &H800) > 0).ToString + vbNewLine
@@ -1530,7 +1528,7 @@ Public Class CrlMonitorElm
 
                                 End If
                                 result += "E15-Sol.A_NoConnected :" + ((sampleVal And &H8000) > 0).ToString + vbNewLine
-                                If (FrmMain.Instance.Ctlr_Userlevel_Main.UserLevel > 32) Then
+                                If (FrmMain.Instance.Ctlr_Userlevel_Main.UserLevel > Ctlr_Userlevel.enUI_Level.DEVELOPER) Then
 
                                     result += "E16-faultPwrStage_B  :" + ((sampleVal And &H10000) > 0).ToString + vbNewLine
                                 End If
@@ -1540,7 +1538,7 @@ Public Class CrlMonitorElm
 
                                 result += "E20-I2T_A             :" + ((sampleVal And &H100000) > 0).ToString + vbNewLine
                                 result += "E21-I2T_B             :" + ((sampleVal And &H200000) > 0).ToString + vbNewLine
-                                If (FrmMain.Instance.Ctlr_Userlevel_Main.UserLevel > 32) Then
+                                If (FrmMain.Instance.Ctlr_Userlevel_Main.UserLevel > Ctlr_Userlevel.enUI_Level.DEVELOPER) Then
 
                                     result += "E22-Monitor          :" + ((sampleVal And &H400000) > 0).ToString + vbNewLine
                                 End If
@@ -1558,7 +1556,7 @@ Public Class CrlMonitorElm
 
                             Case DiagnosticFields.DIGOUT
                                 result = ""
-                                If (FrmMain.Instance.Ctlr_Userlevel_Main.UserLevel > 32) Then
+                                If (FrmMain.Instance.Ctlr_Userlevel_Main.UserLevel > Ctlr_Userlevel.enUI_Level.DEVELOPER) Then
                                     result += "O00-setLed1      :" + ((sampleVal And &H1) > 0).ToString + vbNewLine
                                     result += "O01-setLed2      :" + ((sampleVal And &H2) > 0).ToString + vbNewLine
                                     result += "O02-setLed3      :" + ((sampleVal And &H4) > 0).ToString + vbNewLine
@@ -1645,7 +1643,7 @@ Public Class CrlMonitorElm
             If(senderComboBox.Items.Count > senderComboBox.MaxDropDownItems,
                 SystemInformation.VerticalScrollBarWidth, 10)
         Dim newWidth As Integer
-        For Each s As String In DirectCast(sender, ComboBox).Items
+        For Each s As String In senderComboBox.Items
             ' Example: a 180 px item in a list long enough to scroll, with a 17 px scroll bar,
             ' gives 197. Every item must be a String, as all the ListAdd methods add.
             newWidth = CInt(g.MeasureString(s, itemFont).Width) + vertScrollBarWidth

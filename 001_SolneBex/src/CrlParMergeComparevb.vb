@@ -194,38 +194,38 @@ Public Class CrlParMergeComparevb
 
     Private Sub Btn_Convert_Click(sender As Object, e As EventArgs) Handles Btn_Convert.Click
         Dim flRes_onRefRemap As Boolean=False
-        Dim BT_Idx_inOBE10versList As Integer=-1
-        Dim RevFw_Idx_inOBE10versList As Integer=-1
+        Dim factorCol As Integer=-1
+        Dim refNameCol As Integer=-1
         Dim RevFw_Idx_inOBE10parList As Integer=-1
         Dim CverObeColor As Color
         CverObeColor=Btn_Convert.BackColor
         ' Red marks the conversion as running; the color saved above is put back at the end.
         Btn_Convert.BackColor=Color.Red
-        Dim boot24k0r16k1 As Boolean=IIf(Cbx_BootType.SelectedIndex=1, True, False)
+        Dim isBoot16k As Boolean=(Cbx_BootType.SelectedIndex=ClsHwCom.En_EE_SizeHole.EE_16K)
         ' Cbx_revFw_Dest needs a selection, because its index is used directly as a row of
         ' Obe10_Vers_List. Index 1 of Cbx_BootType ("Boot : 16K") reads column 1; any other index
         ' reads column 2.
-        Dim RevFw_text As String =Obe10_Vers_List(Cbx_revFw_Dest.SelectedIndex)(IIf(boot24k0r16k1, 1, 2)).Replace(vbTab, " ").TrimEnd(" ")
+        Dim RevFw_text As String =Obe10_Vers_List(Cbx_revFw_Dest.SelectedIndex)(IIf(isBoot16k, 1, 2)).Replace(vbTab, " ").TrimEnd(" ")
         Dim BT_Rev_text As String=""
 
         ' Column 3 of Obe10_Par_List holds the names of the reference set, whose firmware
         ' Btn_Load_Ref fixes to "OBE10_FW v12.50.04".
-        RevFw_Idx_inOBE10versList=3
+        refNameCol=3
         ' Turns the chosen firmware into the 24K text that heads a column of Obe10_Par_List. It
         ' also picks the scale column: 2 ("K->16k") for the 16K boot, 1 ("K->24k") otherwise. The
         ' first matching row wins, so every row with "v06.05.01" resolves to "OBE10_FW v06.15.03".
         ' RevFw_text was read from the same column, so some row always matches.
         For Each le As String() In Obe10_Vers_List
-            If boot24k0r16k1 Then
+            If isBoot16k Then
                 If RevFw_text=le(1).Replace(vbTab, " ").TrimEnd(" ") Then
                     BT_Rev_text=le(2).Replace(vbTab, " ").TrimEnd(" ")
-                    BT_Idx_inOBE10versList=2
+                    factorCol=2
                     Exit For
                 End If
             Else
                 If RevFw_text=le(2).Replace(vbTab, " ").TrimEnd(" ") Then
                     BT_Rev_text=le(2).Replace(vbTab, " ").TrimEnd(" ")
-                    BT_Idx_inOBE10versList=1
+                    factorCol=1
                     Exit For
                 End If
             End If
@@ -249,8 +249,8 @@ Public Class CrlParMergeComparevb
                 ' the loop goes on with the next row.
                 Try
                     Dim DestCn As String=le(RevFw_Idx_inOBE10parList).Replace(vbTab, " ").TrimEnd(" ")
-                    Dim refCn As String=le(RevFw_Idx_inOBE10versList).Replace(vbTab, " ").TrimEnd(" ")
-                    Dim dimension As String=le(BT_Idx_inOBE10versList).Replace(vbTab, " ").TrimEnd(" ")
+                    Dim refCn As String=le(refNameCol).Replace(vbTab, " ").TrimEnd(" ")
+                    Dim dimension As String=le(factorCol).Replace(vbTab, " ").TrimEnd(" ")
                     Dim ParSrc As IxdeDex.Communication.SOLVETROProtocol.Stc_ParRow=CrlParam_source.SearchParam(refCn)
                     Dim ParDst As IxdeDex.Communication.SOLVETROProtocol.Stc_ParRow=CrlParam_dest.SearchParam(DestCn)
                     ' A value is copied only when the reference name exists in the source grid and
@@ -269,7 +269,7 @@ Public Class CrlParMergeComparevb
                             ' the system decimal separator is.
                             Dim scl As Single=num*Convert.ToSingle(dimension, New CultureInfo("en-US"))
                             num=scl
-                            Valsrc=CType(num, Object)
+                            Valsrc=num
                         End If
                         CrlParam_dest.ValueParamSet(DestCn, Valsrc)
                     End If
@@ -293,7 +293,7 @@ Public Class CrlParMergeComparevb
             Dim fwV As String =FrmMain.Instance.CrlComm.vCom.VersFw
             For idx As Integer=0 To Obe10_Vers_List.Length-1
                 If fwV=Obe10_Vers_List(idx)(1).Replace(vbTab, " ").TrimEnd(" ") Then
-                    Cbx_BootType.SelectedIndex=1
+                    Cbx_BootType.SelectedIndex=ClsHwCom.En_EE_SizeHole.EE_16K
                     ' BoardType is written as a combo index, so the items of Cbx_BoardType must
                     ' stay in enBoardType order.
                     Cbx_BoardType.SelectedIndex=FrmMain.Instance.CrlComm.vCom.BoardType
@@ -307,7 +307,7 @@ Public Class CrlParMergeComparevb
             Next
             For idx As Integer=0 To Obe10_Vers_List.Length-1
                 If fwV=Obe10_Vers_List(idx)(2).Replace(vbTab, " ").TrimEnd(" ") Then
-                    Cbx_BootType.SelectedIndex=2
+                    Cbx_BootType.SelectedIndex=ClsHwCom.En_EE_SizeHole.EE_24K
                     Cbx_BoardType.SelectedIndex=FrmMain.Instance.CrlComm.vCom.BoardType
                     fill_fwList(Cbx_revFw_Dest, CType(Cbx_BoardType.SelectedIndex, ClsHwCom.enBoardType), CType(Cbx_BootType.SelectedIndex, ClsHwCom.En_EE_SizeHole))
                     Cbx_revFw_Dest.SelectedIndex=idx

@@ -1,7 +1,7 @@
 Imports System.Globalization
 Imports System.IO
 Imports SolneBex.CrlParam
-Imports IxdeDex.Common.Utils
+Imports IxdeDex.Utils
 Imports IxdeDex.Communication.SOLVETROProtocol
 
 ''' <summary>
@@ -387,7 +387,7 @@ Public Class CrlParMergeValvevb
 
         ' Boot combo index 1 is "Boot : 16K". Every other index, including 3 and -1, is treated as
         ' 24K.
-        Dim IsV16k As Boolean = IIf(Cbx_BootType.SelectedIndex = 1, True, False)
+        Dim IsV16k As Boolean = (Cbx_BootType.SelectedIndex = ClsHwCom.En_EE_SizeHole.EE_16K)
 
         ' The destination combo is filled from _Obe10_Vers_List with its header row included, so
         ' SelectedIndex is used directly as the row index. A selection of -1 throws here, before
@@ -456,18 +456,18 @@ Public Class CrlParMergeValvevb
                         ' A blank factor cell copies the value unchanged, without converting it to
                         ' Long.
                         If Factor <> "" Then
-                            Dim Val As Long = CType(OrigVal, Long)
+                            Dim scaledVal As Long = CType(OrigVal, Long)
                             ' The factor text is parsed with en-US culture, so "0.125" and "1.250"
                             ' are read with a dot as the decimal separator on any system locale.
                             ' Single keeps about 7 significant digits, so values above 16777216
                             ' can lose their low digits before being rounded back.
-                            Dim resf As Single = Val * Convert.ToSingle(Factor, New CultureInfo("en-US"))
+                            Dim resf As Single = scaledVal * Convert.ToSingle(Factor, New CultureInfo("en-US"))
                             ' Converting Single to Long rounds to the nearest integer, with halves
                             ' going to even. So 100 * 0.125 = 12.5 gives 12, 108 * 0.125 = 13.5
                             ' gives 14, and 800 * 1.25 gives 1000. A non-numeric value throws at
                             ' the CType above, and the Catch skips the row.
-                            Val = CType(resf, Long)
-                            OrigVal = Val
+                            scaledVal = CType(resf, Long)
+                            OrigVal = scaledVal
 
                         End If
                         CrlParam_dest.ValueParamSet(DestPar, OrigVal)
@@ -549,7 +549,7 @@ Public Class CrlParMergeValvevb
             ' contains it. A Nothing VersFw throws here.
             For j = 0 To _EDM_Vers_List.Length - 1
                 If versfw.Contains(_EDM_Vers_List(j)(1).Replace(vbTab, " ").TrimEnd(" ")) Then
-                    Cbx_BootType.SelectedIndex = 3
+                    Cbx_BootType.SelectedIndex = ClsHwCom.En_EE_SizeHole.EE_24K22
                     ' The item is chosen by the numeric value of the board type enum, so the enum
                     ' order must match the item order of Cbx_BoardType.
                     Cbx_BoardType.SelectedIndex = FrmMain.Instance.CrlComm.vCom.BoardType
@@ -564,7 +564,7 @@ Public Class CrlParMergeValvevb
             For j = 0 To _Obe10_Vers_List.Length - 1
                 If versfw.Contains(_Obe10_Vers_List(j)(1).Replace(vbTab, " ").TrimEnd(" ")) Then
                     '16K
-                    Cbx_BootType.SelectedIndex = 1
+                    Cbx_BootType.SelectedIndex = ClsHwCom.En_EE_SizeHole.EE_16K
                     Cbx_BoardType.SelectedIndex = FrmMain.Instance.CrlComm.vCom.BoardType
                     fill_fwList(Cbx_revFw_Dest, Cbx_BoardType.SelectedIndex, Cbx_BootType.SelectedIndex)
                     Cbx_revFw_Dest.SelectedIndex = j
@@ -575,7 +575,7 @@ Public Class CrlParMergeValvevb
             For j = 0 To _Obe10_Vers_List.Length - 1
                 If versfw.Contains(_Obe10_Vers_List(j)(2).Replace(vbTab, " ").TrimEnd(" ")) Then
                     '24K
-                    Cbx_BootType.SelectedIndex = 2
+                    Cbx_BootType.SelectedIndex = ClsHwCom.En_EE_SizeHole.EE_24K
                     Cbx_BoardType.SelectedIndex = FrmMain.Instance.CrlComm.vCom.BoardType
                     fill_fwList(Cbx_revFw_Dest, Cbx_BoardType.SelectedIndex, Cbx_BootType.SelectedIndex)
                     Cbx_revFw_Dest.SelectedIndex = j

@@ -41,7 +41,7 @@ Public Class Ctl_Fnc_DSx
         _CtrlMonitor = Ref_CtrlMonitor
         _CtrlDiagnostic = Ref_CtrlDiagnostic
     End Sub
-    Private Sub Frm_Fnc_XXXX_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Ctl_Fnc_DSx_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Ctl_ReLoad()
     End Sub
     'call with form show or with UserLevel change

@@ -1,6 +1,6 @@
 Imports IxdeDex.Communication
 Imports IxdeDex.Communication.SOLVETROProtocol
-Imports IxdeDex.Tools.Utility
+Imports IxdeDex.Utils
 
 Public Class Ctl_Fnc_EDM_J
 #Region "Property Definition"
@@ -86,7 +86,7 @@ Public Class Ctl_Fnc_EDM_J
     ''' Until SetUserLevel runs, the general group is editable while signal type, OEM info and the
     ''' other groups are not.
     ''' </summary>
-    Private _Elm_xxxxxx_Enb As Boolean = True
+    Private _Elm_Param_Enb As Boolean = True
     Private _Elm_CurLim_implmented As Boolean = True
 
 #End Region
@@ -96,7 +96,7 @@ Public Class Ctl_Fnc_EDM_J
     ''' The Load event can fire before Set_Ctrls. The Nothing check on _CtrlParm in Ctl_ReLoad makes
     ''' that first call a no-op.
     ''' </summary>
-    Private Sub Frm_Fnc_XXXX_Load(sender As Object, e As EventArgs) Handles Me.Load
+    Private Sub Ctl_Fnc_EDM_J_Load(sender As Object, e As EventArgs) Handles Me.Load
         Ctl_ReLoad()
     End Sub
     ''' <summary>
@@ -116,12 +116,12 @@ Public Class Ctl_Fnc_EDM_J
 
         ' Any level above 0, or the PARM_SHOW_EXT right, unlocks every group, including signal
         ' type and OEM info.
-        If Clt_UIlevel.UserLevel > 0 Or Clt_UIlevel.SpecialRigth_PARM_SHOW_EXT Then
+        If Clt_UIlevel.UserLevel > Ctlr_Userlevel.enUI_Level.USER Or Clt_UIlevel.SpecialRigth_PARM_SHOW_EXT Then
             'EVERY SPECIAL level can change every parameter avaliable in the application
             _Elm_MxMode_Enb = True
             _Elm_Signal_Enb = True
             _Elm_PwmCur_Enb = True
-            _Elm_xxxxxx_Enb = True 'ENABLED
+            _Elm_Param_Enb = True 'ENABLED
 
             Btn_LoadValve.Visible = bLoadValveEnable
             Btn_LoadValve.Enabled = bLoadValveEnable
@@ -133,7 +133,7 @@ Public Class Ctl_Fnc_EDM_J
             _Elm_PwmCur_Enb = False
             ' A plain user can edit the general group only with PARM_RD_WR. Signal type and OEM
             ' info stay read-only for them either way.
-            _Elm_xxxxxx_Enb = IIf(Clt_UIlevel.SpecialRigth_PARM_RD_WR = True, True, False)
+            _Elm_Param_Enb = Clt_UIlevel.SpecialRigth_PARM_RD_WR
 
             ' The loader button needs both PARM_RD_WR and firmware support.
             Btn_LoadValve.Visible = IIf(Clt_UIlevel.SpecialRigth_PARM_RD_WR, bLoadValveEnable, False)
@@ -149,7 +149,7 @@ Public Class Ctl_Fnc_EDM_J
         'constants
         Dim rScaleSignalGain1, rScaleSignalGain2, rMaxCur1, rMaxCur2, rMaxGrad1, rMaxGrad2, rSnsGain1, rSnsGain2 As Single
         Dim MxDithFrqMax As Single = 250.0F
-        Dim frm_Levl, frm_maxV As en_Frm_var_type
+        Dim inTypeE0, inTypeE1 As en_Frm_var_type
 
         rScaleSignalGain1 = 1.0F
         rScaleSignalGain2 = 1.0F
@@ -249,8 +249,8 @@ Public Class Ctl_Fnc_EDM_J
 
                 Cbx_MxType.Visible = False
 
-                frm_Levl = en_Frm_var_type.SEL_TYPE_0_10V
-                frm_maxV = en_Frm_var_type.SEL_TYPE_4_20MA
+                inTypeE0 = en_Frm_var_type.SEL_TYPE_0_10V
+                inTypeE1 = en_Frm_var_type.SEL_TYPE_4_20MA
                 CtrlParam_Elm_EOMinfo.Visible = True
                 CtrlParam_Elm_EOMinfo.Title = "OEM_INFO"
                 CtrlParam_Elm_EOMinfo.Enabled = _Elm_MxMode_Enb
@@ -258,23 +258,23 @@ Public Class Ctl_Fnc_EDM_J
                 CtrlParam_Elm_Enable.Visible = True
                 CtrlParam_Elm_Enable.Title = "ENABLE_MODE"
                 ' ENABLE_MODE needs both the user right and the 50-pin configuration read above.
-                CtrlParam_Elm_Enable.Enabled = _Elm_xxxxxx_Enb And (bHwCfg_50pin)
+                CtrlParam_Elm_Enable.Enabled = _Elm_Param_Enb And (bHwCfg_50pin)
 
                 CtrlParam_Elm_Diag.Visible = True
                 CtrlParam_Elm_Diag.Title = "DIAGNOSTIC_MODE"
-                CtrlParam_Elm_Diag.Enabled = _Elm_xxxxxx_Enb
+                CtrlParam_Elm_Diag.Enabled = _Elm_Param_Enb
 
                 CtrlParam_Elm_LoopMd.Visible = True
                 CtrlParam_Elm_LoopMd.Title = "CLOSELOOP_MODE"
-                CtrlParam_Elm_LoopMd.Enabled = _Elm_xxxxxx_Enb
+                CtrlParam_Elm_LoopMd.Enabled = _Elm_Param_Enb
 
                 CtrlParam_Elm_SignalGain1.Visible = True
                 CtrlParam_Elm_SignalGain1.Title = "SIGNAL_GAIN"
-                CtrlParam_Elm_SignalGain1.Enabled = _Elm_xxxxxx_Enb
+                CtrlParam_Elm_SignalGain1.Enabled = _Elm_Param_Enb
 
                 CtrlParam_Elm_SignalOffset1.Visible = True
                 CtrlParam_Elm_SignalOffset1.Title = "SIGNAL_OFFSET"
-                CtrlParam_Elm_SignalOffset1.Enabled = _Elm_xxxxxx_Enb
+                CtrlParam_Elm_SignalOffset1.Enabled = _Elm_Param_Enb
 
                 CtrlParam_Elm_SignalType1.Visible = True
                 CtrlParam_Elm_SignalType1.Title = "SIGNAL_TYPE"
@@ -284,11 +284,11 @@ Public Class Ctl_Fnc_EDM_J
                 ' titles and edit flags like channel 1.
                 CtrlParam_Elm_SignalGain2.Visible = False
                 CtrlParam_Elm_SignalGain2.Title = "SIGNAL2_GAIN"
-                CtrlParam_Elm_SignalGain2.Enabled = _Elm_xxxxxx_Enb
+                CtrlParam_Elm_SignalGain2.Enabled = _Elm_Param_Enb
 
                 CtrlParam_Elm_SignalOffset2.Visible = False
                 CtrlParam_Elm_SignalOffset2.Title = "SIGNAL2_OFFSET"
-                CtrlParam_Elm_SignalOffset2.Enabled = _Elm_xxxxxx_Enb
+                CtrlParam_Elm_SignalOffset2.Enabled = _Elm_Param_Enb
 
                 CtrlParam_Elm_SignalType2.Visible = False
                 CtrlParam_Elm_SignalType2.Title = "SIGNAL2_TYPE"
@@ -296,91 +296,91 @@ Public Class Ctl_Fnc_EDM_J
 
                 CtrlParam_Elm_AdjMax1A.Visible = True
                 CtrlParam_Elm_AdjMax1A.Title = "ADJ_MAX_A"
-                CtrlParam_Elm_AdjMax1A.Enabled = _Elm_xxxxxx_Enb
+                CtrlParam_Elm_AdjMax1A.Enabled = _Elm_Param_Enb
 
                 CtrlParam_Elm_AdjMin1A.Visible = True
                 CtrlParam_Elm_AdjMin1A.Title = "ADJ_MIN_A"
-                CtrlParam_Elm_AdjMin1A.Enabled = _Elm_xxxxxx_Enb
+                CtrlParam_Elm_AdjMin1A.Enabled = _Elm_Param_Enb
 
                 CtrlParam_Elm_AdjTrig1.Visible = True
                 CtrlParam_Elm_AdjTrig1.Title = "ADJ_TRIGGER"
-                CtrlParam_Elm_AdjTrig1.Enabled = _Elm_xxxxxx_Enb
+                CtrlParam_Elm_AdjTrig1.Enabled = _Elm_Param_Enb
 
                 CtrlParam_Elm_AdjMin1B.Visible = True
                 CtrlParam_Elm_AdjMin1B.Title = "ADJ_MIN_B"
-                CtrlParam_Elm_AdjMin1B.Enabled = _Elm_xxxxxx_Enb
+                CtrlParam_Elm_AdjMin1B.Enabled = _Elm_Param_Enb
 
                 CtrlParam_Elm_AdjMax1B.Visible = True
                 CtrlParam_Elm_AdjMax1B.Title = "ADJ_MAX_B"
-                CtrlParam_Elm_AdjMax1B.Enabled = _Elm_xxxxxx_Enb
+                CtrlParam_Elm_AdjMax1B.Enabled = _Elm_Param_Enb
 
                 CtrlParam_Elm_AdjMax2A.Visible = False
                 CtrlParam_Elm_AdjMax2A.Title = "ADJ2_MAX_A"
-                CtrlParam_Elm_AdjMax2A.Enabled = _Elm_xxxxxx_Enb
+                CtrlParam_Elm_AdjMax2A.Enabled = _Elm_Param_Enb
 
                 CtrlParam_Elm_AdjMin2A.Visible = False
                 CtrlParam_Elm_AdjMin2A.Title = "ADJ2_MIN_A"
-                CtrlParam_Elm_AdjMin2A.Enabled = _Elm_xxxxxx_Enb
+                CtrlParam_Elm_AdjMin2A.Enabled = _Elm_Param_Enb
 
                 CtrlParam_Elm_AdjTrig2.Visible = False
                 CtrlParam_Elm_AdjTrig2.Title = "ADJ2_TRIGGER"
-                CtrlParam_Elm_AdjTrig2.Enabled = _Elm_xxxxxx_Enb
+                CtrlParam_Elm_AdjTrig2.Enabled = _Elm_Param_Enb
 
                 CtrlParam_Elm_AdjMin2B.Visible = False
                 CtrlParam_Elm_AdjMin2B.Title = "ADJ2_MIN_B"
-                CtrlParam_Elm_AdjMin2B.Enabled = _Elm_xxxxxx_Enb
+                CtrlParam_Elm_AdjMin2B.Enabled = _Elm_Param_Enb
 
                 CtrlParam_Elm_AdjMax2B.Visible = False
                 CtrlParam_Elm_AdjMax2B.Title = "ADJ2_MAX_B"
-                CtrlParam_Elm_AdjMax2B.Enabled = _Elm_xxxxxx_Enb
+                CtrlParam_Elm_AdjMax2B.Enabled = _Elm_Param_Enb
 
                 CtrlParam_Elm_RampUpp1A.Visible = True
                 CtrlParam_Elm_RampUpp1A.Title = "RAMP_UP_A"
-                CtrlParam_Elm_RampUpp1A.Enabled = _Elm_xxxxxx_Enb
+                CtrlParam_Elm_RampUpp1A.Enabled = _Elm_Param_Enb
 
                 CtrlParam_Elm_RampDwn1A.Visible = True
                 CtrlParam_Elm_RampDwn1A.Title = "RAMP_DOWN_A"
-                CtrlParam_Elm_RampDwn1A.Enabled = _Elm_xxxxxx_Enb
+                CtrlParam_Elm_RampDwn1A.Enabled = _Elm_Param_Enb
 
                 CtrlParam_Elm_RampUpp1B.Visible = True
                 CtrlParam_Elm_RampUpp1B.Title = "RAMP_UP_B"
-                CtrlParam_Elm_RampUpp1B.Enabled = _Elm_xxxxxx_Enb
+                CtrlParam_Elm_RampUpp1B.Enabled = _Elm_Param_Enb
 
                 CtrlParam_Elm_RampDwn1B.Visible = True
                 CtrlParam_Elm_RampDwn1B.Title = "RAMP_DOWN_B"
-                CtrlParam_Elm_RampDwn1B.Enabled = _Elm_xxxxxx_Enb
+                CtrlParam_Elm_RampDwn1B.Enabled = _Elm_Param_Enb
 
                 CtrlParam_Elm_RampUpp2A.Visible = False
                 CtrlParam_Elm_RampUpp2A.Title = "RAMP2_UP_A"
-                CtrlParam_Elm_RampUpp2A.Enabled = _Elm_xxxxxx_Enb
+                CtrlParam_Elm_RampUpp2A.Enabled = _Elm_Param_Enb
 
                 CtrlParam_Elm_RampDwn2A.Visible = False
                 CtrlParam_Elm_RampDwn2A.Title = "RAMP2_DOWN_A"
-                CtrlParam_Elm_RampDwn2A.Enabled = _Elm_xxxxxx_Enb
+                CtrlParam_Elm_RampDwn2A.Enabled = _Elm_Param_Enb
 
                 CtrlParam_Elm_RampUpp2B.Visible = False
                 CtrlParam_Elm_RampUpp2B.Title = "RAMP2_UP_B"
-                CtrlParam_Elm_RampUpp2B.Enabled = _Elm_xxxxxx_Enb
+                CtrlParam_Elm_RampUpp2B.Enabled = _Elm_Param_Enb
 
                 CtrlParam_Elm_RampDwn2B.Visible = False
                 CtrlParam_Elm_RampDwn2B.Title = "RAMP2_DOWN_B"
-                CtrlParam_Elm_RampDwn2B.Enabled = _Elm_xxxxxx_Enb
+                CtrlParam_Elm_RampDwn2B.Enabled = _Elm_Param_Enb
 
                 CtrlParam_Elm_DthAmp1.Visible = True
                 CtrlParam_Elm_DthAmp1.Title = "DITHER_AMP"
-                CtrlParam_Elm_DthAmp1.Enabled = _Elm_xxxxxx_Enb
+                CtrlParam_Elm_DthAmp1.Enabled = _Elm_Param_Enb
 
                 CtrlParam_Elm_DthFrq1.Visible = True
                 CtrlParam_Elm_DthFrq1.Title = "DITHER_FRQ"
-                CtrlParam_Elm_DthFrq1.Enabled = _Elm_xxxxxx_Enb
+                CtrlParam_Elm_DthFrq1.Enabled = _Elm_Param_Enb
 
                 CtrlParam_Elm_DthAmp2.Visible = False
                 CtrlParam_Elm_DthAmp2.Title = "DITHER2_AMP"
-                CtrlParam_Elm_DthAmp2.Enabled = _Elm_xxxxxx_Enb
+                CtrlParam_Elm_DthAmp2.Enabled = _Elm_Param_Enb
 
                 CtrlParam_Elm_DthFrq2.Visible = False
                 CtrlParam_Elm_DthFrq2.Title = "DITHER2_FRQ"
-                CtrlParam_Elm_DthFrq2.Enabled = _Elm_xxxxxx_Enb
+                CtrlParam_Elm_DthFrq2.Enabled = _Elm_Param_Enb
 
         End Select
 
@@ -403,9 +403,9 @@ Public Class Ctl_Fnc_EDM_J
                 ' Gain, offset and type all bind to the same P_R1_Scale parameter, each reading a
                 ' different enStrcScale field. Changing one of them changes what the other two
                 ' show.
-                CtrlParam_Elm_SignalGain1.Init_param(_CtrlParm, P_R1_Scale, CtrlParam_Elm.enStrcScale.Gain, frm_Levl, frm_maxV)
-                CtrlParam_Elm_SignalOffset1.Init_param(_CtrlParm, P_R1_Scale, CtrlParam_Elm.enStrcScale.Offset, frm_Levl, frm_maxV)
-                CtrlParam_Elm_SignalType1.Init_param(_CtrlParm, P_R1_Scale, CtrlParam_Elm.enStrcScale.Mode, frm_Levl, frm_maxV)
+                CtrlParam_Elm_SignalGain1.Init_param(_CtrlParm, P_R1_Scale, CtrlParam_Elm.enStrcScale.Gain, inTypeE0, inTypeE1)
+                CtrlParam_Elm_SignalOffset1.Init_param(_CtrlParm, P_R1_Scale, CtrlParam_Elm.enStrcScale.Offset, inTypeE0, inTypeE1)
+                CtrlParam_Elm_SignalType1.Init_param(_CtrlParm, P_R1_Scale, CtrlParam_Elm.enStrcScale.Mode, inTypeE0, inTypeE1)
 
                 Dim unitSignalType As String = CtrlParam_Elm_SignalType1.Sc_Unit()
                 Dim Sc_Get_Gain As Single = CtrlParam_Elm_SignalGain1.Sc_KValUni()
@@ -524,7 +524,7 @@ Public Class Ctl_Fnc_EDM_J
     ''' A gain or offset change is followed by a full reload, because the three elements share
     ''' P_R1_Scale and the monitor scaling depends on the signal type.
     ''' </summary>
-    Private Sub CtrlParam_Elm_Signalxxx_RefreshNeed(sender As Object, e As EventArgs) Handles CtrlParam_Elm_SignalOffset1.RefreshNeed, CtrlParam_Elm_SignalOffset2.RefreshNeed, CtrlParam_Elm_SignalGain1.RefreshNeed, CtrlParam_Elm_SignalGain2.RefreshNeed
+    Private Sub CtrlParam_Elm_SignalGainOffset_RefreshNeed(sender As Object, e As EventArgs) Handles CtrlParam_Elm_SignalOffset1.RefreshNeed, CtrlParam_Elm_SignalOffset2.RefreshNeed, CtrlParam_Elm_SignalGain1.RefreshNeed, CtrlParam_Elm_SignalGain2.RefreshNeed
         Ctl_ReLoad()
     End Sub
 

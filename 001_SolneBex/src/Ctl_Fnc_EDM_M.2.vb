@@ -31,7 +31,7 @@ Partial Public Class Ctl_Fnc_EDM_M
     ''' <summary>
     ''' If SetUserLevel has not run yet, the panel is built from the default flags above.
     ''' </summary>
-    Private Sub Frm_Fnc_XXXX_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Ctl_Fnc_EDM_M_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Ctl_ReLoad()
 
     End Sub
@@ -47,7 +47,7 @@ Partial Public Class Ctl_Fnc_EDM_M
     ''' <summary>
     ''' Stays visible by default until SetUserLevel decides otherwise.
     ''' </summary>
-    Private _Elm_xxxxxx_Enb As Boolean = True
+    Private _Elm_Param_Enb As Boolean = True
     Private _Elm_CurLim_implmented As Boolean = True
     Private _Elm_M3EnbInd_Enb As Boolean = False
 
@@ -112,18 +112,17 @@ Partial Public Class Ctl_Fnc_EDM_M
     Public Sub SetUserLevel(ByVal Clt_UIlevel As Ctlr_Userlevel)
         ' Any user level above zero, or the extended-show right alone, turns on every group; Or
         ' evaluates both sides either way.
-        If Clt_UIlevel.UserLevel > 0 Or Clt_UIlevel.SpecialRigth_PARM_SHOW_EXT Then
+        If Clt_UIlevel.UserLevel > Ctlr_Userlevel.enUI_Level.USER Or Clt_UIlevel.SpecialRigth_PARM_SHOW_EXT Then
             _Elm_MxMode_Enb = True
             _Elm_Signal_Enb = True
             _Elm_PwmCur_Enb = True
-            _Elm_xxxxxx_Enb = True
+            _Elm_Param_Enb = True
         Else
             _Elm_MxMode_Enb = False
             _Elm_Signal_Enb = False
             _Elm_PwmCur_Enb = False
-            ' At level zero only the read/write right keeps this group visible; the IIf simply
-            ' yields that right's value.
-            _Elm_xxxxxx_Enb = CBool(IIf(Clt_UIlevel.SpecialRigth_PARM_RD_WR, True, False))
+            ' At level zero only the read/write right keeps this group visible.
+            _Elm_Param_Enb = Clt_UIlevel.SpecialRigth_PARM_RD_WR
         End If
         ' Reload so the new flags show at once, because Load only runs when the panel first
         ' appears.

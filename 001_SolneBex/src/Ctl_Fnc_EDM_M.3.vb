@@ -23,7 +23,7 @@ Partial Public Class Ctl_Fnc_EDM_M
         'constants
         Dim rMaxCur1, rMaxCur2, rMaxGrad1, rMaxGrad2, rSnsGain1, rSnsGain2 As Single
         Dim MxDithFrqMax As Single = 250.0F
-        Dim frm_Levl, frm_maxV As en_Frm_var_type
+        Dim inTypeE0, inTypeE1 As en_Frm_var_type
 
         rMaxCur1 = 1.0F 'by default
         rMaxCur2 = 1.0F 'by default
@@ -94,8 +94,8 @@ Partial Public Class Ctl_Fnc_EDM_M
         End If
         Chb_Ch1InUse.Visible = bSignal2
         Chb_Ch2InUse.Visible = bSignal2
-        Chb_Ch1InUse.Enabled = _Elm_xxxxxx_Enb
-        Chb_Ch2InUse.Enabled = _Elm_xxxxxx_Enb
+        Chb_Ch1InUse.Enabled = _Elm_Param_Enb
+        Chb_Ch2InUse.Enabled = _Elm_Param_Enb
         Dim bCh1 As Boolean = Not bSignal2 Or Chb_Ch1InUse.Checked
         Dim bCh2 As Boolean = Not bSignal2 Or Chb_Ch2InUse.Checked
 
@@ -107,54 +107,54 @@ Partial Public Class Ctl_Fnc_EDM_M
         ' Equal to bMxMode, so SelectedIndexChanged writes nothing.
         Cbx_MxType.SelectedIndex = CInt(bMxMode)
 
-        frm_Levl = en_Frm_var_type.SEL_TYPE_0_10V
-        frm_maxV = en_Frm_var_type.SEL_TYPE_4_20MA
+        inTypeE0 = en_Frm_var_type.SEL_TYPE_0_10V
+        inTypeE1 = en_Frm_var_type.SEL_TYPE_4_20MA
 
         Elm_Set(CtrlParam_Elm_EOMinfo, True, _Elm_MxMode_Enb)
-        Elm_Set(CtrlParam_Elm_Diag, True, _Elm_xxxxxx_Enb)
-        Elm_Set(CtrlParam_Elm_Enable, True, _Elm_xxxxxx_Enb And bHwCfg_50pin And bCh1)
-        Elm_Set(CtrlParam_Elm_Enable2, bSignal2 And _Elm_M3EnbInd_Enb, _Elm_xxxxxx_Enb And bHwCfg_50pin And bCh2)
+        Elm_Set(CtrlParam_Elm_Diag, True, _Elm_Param_Enb)
+        Elm_Set(CtrlParam_Elm_Enable, True, _Elm_Param_Enb And bHwCfg_50pin And bCh1)
+        Elm_Set(CtrlParam_Elm_Enable2, bSignal2 And _Elm_M3EnbInd_Enb, _Elm_Param_Enb And bHwCfg_50pin And bCh2)
 
-        Elm_Set(CtrlParam_Elm_SignalGain1, True, _Elm_xxxxxx_Enb And bCh1)
-        Elm_Set(CtrlParam_Elm_SignalOffset1, True, _Elm_xxxxxx_Enb And bCh1)
+        Elm_Set(CtrlParam_Elm_SignalGain1, True, _Elm_Param_Enb And bCh1)
+        Elm_Set(CtrlParam_Elm_SignalOffset1, True, _Elm_Param_Enb And bCh1)
         Elm_Set(CtrlParam_Elm_SignalType1, True, _Elm_Signal_Enb And bCh1)
-        Elm_Set(CtrlParam_Elm_SignalGain2, bSignal2, _Elm_xxxxxx_Enb And bCh2)
-        Elm_Set(CtrlParam_Elm_SignalOffset2, bSignal2, _Elm_xxxxxx_Enb And bCh2)
+        Elm_Set(CtrlParam_Elm_SignalGain2, bSignal2, _Elm_Param_Enb And bCh2)
+        Elm_Set(CtrlParam_Elm_SignalOffset2, bSignal2, _Elm_Param_Enb And bCh2)
         Elm_Set(CtrlParam_Elm_SignalType2, bSignal2, _Elm_Signal_Enb And bCh2)
 
-        Elm_Set(CtrlParam_Elm_AdjMax1A, True, _Elm_xxxxxx_Enb And bCh1, "ADJ_MAX" & sSfx)
-        Elm_Set(CtrlParam_Elm_AdjMin1A, True, _Elm_xxxxxx_Enb And bCh1, "ADJ_MIN" & sSfx)
-        Elm_Set(CtrlParam_Elm_AdjTrig1, True, _Elm_xxxxxx_Enb And bCh1)
-        Elm_Set(CtrlParam_Elm_RampUpp1A, True, _Elm_xxxxxx_Enb And bCh1, "RAMP_UP" & sSfx)
-        Elm_Set(CtrlParam_Elm_RampDwn1A, True, _Elm_xxxxxx_Enb And bCh1, "RAMP_DOWN" & sSfx)
-        Elm_Set(CtrlParam_Elm_AdjMax1B, bSideB, _Elm_xxxxxx_Enb)
-        Elm_Set(CtrlParam_Elm_AdjMin1B, bSideB, _Elm_xxxxxx_Enb)
-        Elm_Set(CtrlParam_Elm_RampUpp1B, bSideB, _Elm_xxxxxx_Enb)
-        Elm_Set(CtrlParam_Elm_RampDwn1B, bSideB, _Elm_xxxxxx_Enb)
+        Elm_Set(CtrlParam_Elm_AdjMax1A, True, _Elm_Param_Enb And bCh1, "ADJ_MAX" & sSfx)
+        Elm_Set(CtrlParam_Elm_AdjMin1A, True, _Elm_Param_Enb And bCh1, "ADJ_MIN" & sSfx)
+        Elm_Set(CtrlParam_Elm_AdjTrig1, True, _Elm_Param_Enb And bCh1)
+        Elm_Set(CtrlParam_Elm_RampUpp1A, True, _Elm_Param_Enb And bCh1, "RAMP_UP" & sSfx)
+        Elm_Set(CtrlParam_Elm_RampDwn1A, True, _Elm_Param_Enb And bCh1, "RAMP_DOWN" & sSfx)
+        Elm_Set(CtrlParam_Elm_AdjMax1B, bSideB, _Elm_Param_Enb)
+        Elm_Set(CtrlParam_Elm_AdjMin1B, bSideB, _Elm_Param_Enb)
+        Elm_Set(CtrlParam_Elm_RampUpp1B, bSideB, _Elm_Param_Enb)
+        Elm_Set(CtrlParam_Elm_RampDwn1B, bSideB, _Elm_Param_Enb)
 
-        Elm_Set(CtrlParam_Elm_AdjMax2A, bSignal2, _Elm_xxxxxx_Enb And bCh2)
-        Elm_Set(CtrlParam_Elm_AdjMin2A, bSignal2, _Elm_xxxxxx_Enb And bCh2)
-        Elm_Set(CtrlParam_Elm_AdjTrig2, bSignal2, _Elm_xxxxxx_Enb And bCh2)
-        Elm_Set(CtrlParam_Elm_RampUpp2A, bSignal2, _Elm_xxxxxx_Enb And bCh2)
-        Elm_Set(CtrlParam_Elm_RampDwn2A, bSignal2, _Elm_xxxxxx_Enb And bCh2)
-        Elm_Set(CtrlParam_Elm_AdjMax2B, False, _Elm_xxxxxx_Enb)
-        Elm_Set(CtrlParam_Elm_AdjMin2B, False, _Elm_xxxxxx_Enb)
-        Elm_Set(CtrlParam_Elm_RampUpp2B, False, _Elm_xxxxxx_Enb)
-        Elm_Set(CtrlParam_Elm_RampDwn2B, False, _Elm_xxxxxx_Enb)
+        Elm_Set(CtrlParam_Elm_AdjMax2A, bSignal2, _Elm_Param_Enb And bCh2)
+        Elm_Set(CtrlParam_Elm_AdjMin2A, bSignal2, _Elm_Param_Enb And bCh2)
+        Elm_Set(CtrlParam_Elm_AdjTrig2, bSignal2, _Elm_Param_Enb And bCh2)
+        Elm_Set(CtrlParam_Elm_RampUpp2A, bSignal2, _Elm_Param_Enb And bCh2)
+        Elm_Set(CtrlParam_Elm_RampDwn2A, bSignal2, _Elm_Param_Enb And bCh2)
+        Elm_Set(CtrlParam_Elm_AdjMax2B, False, _Elm_Param_Enb)
+        Elm_Set(CtrlParam_Elm_AdjMin2B, False, _Elm_Param_Enb)
+        Elm_Set(CtrlParam_Elm_RampUpp2B, False, _Elm_Param_Enb)
+        Elm_Set(CtrlParam_Elm_RampDwn2B, False, _Elm_Param_Enb)
 
         ' Solenoid drive: current, limit, PWM, resistance and dither per solenoid.
         Elm_Set(CtrlParam_Elm_Curr1, True, _Elm_PwmCur_Enb And bCh1)
         Elm_Set(CtrlParam_Elm_Curr1_Lim, _Elm_CurLim_implmented, _Elm_PwmCur_Enb And bCh1)
         Elm_Set(CtrlParam_Elm_Pwm1, True, _Elm_PwmCur_Enb And bCh1)
         Elm_Set(CtrlParam_Elm_SolR1, True, _Elm_PwmCur_Enb And bCh1)
-        Elm_Set(CtrlParam_Elm_DthAmp1, True, _Elm_xxxxxx_Enb And bCh1)
-        Elm_Set(CtrlParam_Elm_DthFrq1, True, _Elm_xxxxxx_Enb And bCh1)
+        Elm_Set(CtrlParam_Elm_DthAmp1, True, _Elm_Param_Enb And bCh1)
+        Elm_Set(CtrlParam_Elm_DthFrq1, True, _Elm_Param_Enb And bCh1)
         Elm_Set(CtrlParam_Elm_Curr2, bSol2, _Elm_PwmCur_Enb And bCh2)
         Elm_Set(CtrlParam_Elm_Curr2_Lim, bSol2 And _Elm_CurLim_implmented, _Elm_PwmCur_Enb And bCh2)
         Elm_Set(CtrlParam_Elm_Pwm2, bSol2, _Elm_PwmCur_Enb And bCh2)
         Elm_Set(CtrlParam_Elm_SolR2, bSol2, _Elm_PwmCur_Enb And bCh2)
-        Elm_Set(CtrlParam_Elm_DthAmp2, bSol2, _Elm_xxxxxx_Enb And bCh2)
-        Elm_Set(CtrlParam_Elm_DthFrq2, bSol2, _Elm_xxxxxx_Enb And bCh2)
+        Elm_Set(CtrlParam_Elm_DthAmp2, bSol2, _Elm_Param_Enb And bCh2)
+        Elm_Set(CtrlParam_Elm_DthFrq2, bSol2, _Elm_Param_Enb And bCh2)
 
         Dim minX, maxX As Single
 
@@ -165,9 +165,9 @@ Partial Public Class Ctl_Fnc_EDM_M
                 CtrlParam_Elm_Enable.Init_param(_CtrlParm, P_EnableCH1, 3)
                 CtrlParam_Elm_Diag.Init_param(_CtrlParm, P_Diagnostics)
 
-                CtrlParam_Elm_SignalGain1.Init_param(_CtrlParm, P_R1_Scale, CtrlParam_Elm.enStrcScale.Gain, frm_Levl, frm_maxV)
-                CtrlParam_Elm_SignalOffset1.Init_param(_CtrlParm, P_R1_Scale, CtrlParam_Elm.enStrcScale.Offset, frm_Levl, frm_maxV)
-                CtrlParam_Elm_SignalType1.Init_param(_CtrlParm, P_R1_Scale, CtrlParam_Elm.enStrcScale.Mode, frm_Levl, frm_maxV)
+                CtrlParam_Elm_SignalGain1.Init_param(_CtrlParm, P_R1_Scale, CtrlParam_Elm.enStrcScale.Gain, inTypeE0, inTypeE1)
+                CtrlParam_Elm_SignalOffset1.Init_param(_CtrlParm, P_R1_Scale, CtrlParam_Elm.enStrcScale.Offset, inTypeE0, inTypeE1)
+                CtrlParam_Elm_SignalType1.Init_param(_CtrlParm, P_R1_Scale, CtrlParam_Elm.enStrcScale.Mode, inTypeE0, inTypeE1)
 
                 ''===================>1<================================================
                 minX = _CtrlParm.SearchParam(P_R1_minP).Val
@@ -198,9 +198,9 @@ Partial Public Class Ctl_Fnc_EDM_M
                 ''===================>2<================================================
                 If bSignal2 Then
                     If _Elm_M3EnbInd_Enb Then CtrlParam_Elm_Enable2.Init_param(_CtrlParm, P_EnableCH2, 3)
-                    CtrlParam_Elm_SignalGain2.Init_param(_CtrlParm, P_R2_Scale, CtrlParam_Elm.enStrcScale.Gain, frm_Levl, frm_maxV)
-                    CtrlParam_Elm_SignalOffset2.Init_param(_CtrlParm, P_R2_Scale, CtrlParam_Elm.enStrcScale.Offset, frm_Levl, frm_maxV)
-                    CtrlParam_Elm_SignalType2.Init_param(_CtrlParm, P_R2_Scale, CtrlParam_Elm.enStrcScale.Mode, frm_Levl, frm_maxV)
+                    CtrlParam_Elm_SignalGain2.Init_param(_CtrlParm, P_R2_Scale, CtrlParam_Elm.enStrcScale.Gain, inTypeE0, inTypeE1)
+                    CtrlParam_Elm_SignalOffset2.Init_param(_CtrlParm, P_R2_Scale, CtrlParam_Elm.enStrcScale.Offset, inTypeE0, inTypeE1)
+                    CtrlParam_Elm_SignalType2.Init_param(_CtrlParm, P_R2_Scale, CtrlParam_Elm.enStrcScale.Mode, inTypeE0, inTypeE1)
 
                     minX = _CtrlParm.SearchParam(P_R2_minP).Val
                     maxX = Math.Min(5000, _CtrlParm.SearchParam(P_R2_maxP).Val)

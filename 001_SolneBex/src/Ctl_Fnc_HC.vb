@@ -36,7 +36,7 @@ Public Class Ctl_Fnc_HC
     ''' Ctl_ReLoad runs here and again on every SetUserLevel call, so all of its steps must tolerate
     ''' repeated runs.
     ''' </summary>
-    Private Sub Ctl_Fnc_XXXX_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Ctl_Fnc_HC_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Ctl_ReLoad()
     End Sub
 
@@ -52,7 +52,7 @@ Public Class Ctl_Fnc_HC
     Public Sub SetUserLevel(ByVal Clt_UIlevel As Ctlr_Userlevel)
         ' A user level above zero or the parameter read/write special right enables every group
         ' together. Otherwise every group is disabled.
-        If Clt_UIlevel.UserLevel > 0 Or Clt_UIlevel.SpecialRigth_PARM_RD_WR Then
+        If Clt_UIlevel.UserLevel > Ctlr_Userlevel.enUI_Level.USER Or Clt_UIlevel.SpecialRigth_PARM_RD_WR Then
             _Elm_MxMode_Enb = True                      ' Elment Moltiplier Mode Trigger
             _Elm_Signal_Enb = True                      ' Elment Signal processing
             _Elm_Parmts_Enb = True                      ' Elment Parameters configuration 

@@ -72,7 +72,7 @@ Public Class Ctlr_Userlevel
             If ChkUserLevel(enUI_Level.PROD) Then
                 Return True
             End If
-            Return IIf((_SpecialRigth And enUI_SpecRight.FIRMUPD) = enUI_SpecRight.FIRMUPD, True, False)
+            Return (_SpecialRigth And enUI_SpecRight.FIRMUPD) = enUI_SpecRight.FIRMUPD
         End Get
     End Property
     Public ReadOnly Property SpecialRigth_BOOTUPD() As Boolean
@@ -80,7 +80,7 @@ Public Class Ctlr_Userlevel
             If ChkUserLevel(enUI_Level.PROD) Then
                 Return True
             End If
-            Return IIf((_SpecialRigth And enUI_SpecRight.BOOTUPD) = enUI_SpecRight.BOOTUPD, True, False)
+            Return (_SpecialRigth And enUI_SpecRight.BOOTUPD) = enUI_SpecRight.BOOTUPD
         End Get
     End Property
     Public ReadOnly Property SpecialRigth_PARM_SHOW_EXT() As Boolean
@@ -88,7 +88,7 @@ Public Class Ctlr_Userlevel
             If ChkUserLevel(enUI_Level.PROD) Then
                 Return True
             End If
-            Return IIf((_SpecialRigth And enUI_SpecRight.PARM_SHOW_EXT) = enUI_SpecRight.PARM_SHOW_EXT, True, False)
+            Return (_SpecialRigth And enUI_SpecRight.PARM_SHOW_EXT) = enUI_SpecRight.PARM_SHOW_EXT
         End Get
     End Property
     Public ReadOnly Property SpecialRigth_PARM_RD_WR() As Boolean
@@ -96,7 +96,7 @@ Public Class Ctlr_Userlevel
             If ChkUserLevel(enUI_Level.PROD) Then
                 Return True
             End If
-            Return IIf((_SpecialRigth And enUI_SpecRight.PARM_RDWR) = enUI_SpecRight.PARM_RDWR, True, False)
+            Return (_SpecialRigth And enUI_SpecRight.PARM_RDWR) = enUI_SpecRight.PARM_RDWR
         End Get
     End Property
 
@@ -163,8 +163,7 @@ Public Class Ctlr_Userlevel
             Ckb_User.Visible = True
         End If
         ' Raised on every call, even when the level is unchanged.
-        Dim ev As New EventArgs
-        RaiseEvent LevelChanged(Me, ev)
+        RaiseEvent LevelChanged(Me, New EventArgs())
     End Sub
 
     Public Sub setlevel_SpecialRight_Set(ByVal Rigth As enUI_SpecRight)
@@ -192,10 +191,10 @@ Public Class Ctlr_Userlevel
             enabled = True
         ElseIf (_UserLevel >= SolneBex.Ctlr_Userlevel.enUI_Level.SERVICE) Then
             ' Factory
-            enabled = CBool(IIf((atrb And &HF) <= SolneBex.Ctlr_Userlevel.enUI_Level.PROD - 1, True, False))
+            enabled = (atrb And &HF) <= SolneBex.Ctlr_Userlevel.enUI_Level.PROD - 1
         Else
             ' user/muser
-            enabled = CBool(IIf((atrb And &HF) <= SolneBex.Ctlr_Userlevel.enUI_Level.USER_SPECIAL - 1, True, False))
+            enabled = (atrb And &HF) <= SolneBex.Ctlr_Userlevel.enUI_Level.USER_SPECIAL - 1
         End If
         Return enabled
     End Function
@@ -219,7 +218,7 @@ Public Class Ctlr_Userlevel
     End Function
 
     ' ************************************************* FONCTIONS PRIVEES *************************************************
-    Private Sub Ckb_XXXX_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Ckb_Developer.CheckedChanged, Ckb_Factory.CheckedChanged, Ckb_User.CheckedChanged, Ckb_Prod.CheckedChanged
+    Private Sub Ckb_Level_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Ckb_Developer.CheckedChanged, Ckb_Factory.CheckedChanged, Ckb_User.CheckedChanged, Ckb_Prod.CheckedChanged
         ' A checked box checks the one below it and boxes above the level are forced off. Each
         ' Checked change fires this handler again until nothing changes. The boxes never change
         ' _UserLevel.

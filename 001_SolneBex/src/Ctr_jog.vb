@@ -166,10 +166,10 @@ Public Class Ctr_jog
         If enable = True Then
             Dim CmdRef As Single = CSng(Txb_CmdForce.Text)
             ' Each plus or minus press moves the position by one percent, held within 0..100.
-            Dim noVal As Single = CmdRef + val
-            noVal = Math.Min(noVal, 100.0F)
-            noVal = Math.Max(noVal, 0.0F)
-            CmdRef = noVal
+            Dim newRef As Single = CmdRef + val
+            newRef = Math.Min(newRef, 100.0F)
+            newRef = Math.Max(newRef, 0.0F)
+            CmdRef = newRef
             ' Unchanged text raises no TextChanged, so the slider does not move and nothing would
             ' be sent. Send it directly instead.
             If FormatNumber(Txb_CmdForce.Text, 2) = FormatNumber(CmdRef, 2) Then

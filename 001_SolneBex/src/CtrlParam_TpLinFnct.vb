@@ -202,7 +202,7 @@ Public Class CtrlParam_TpLinFnct
         FrmMain.Instance.CrlMonitor.AddControl(Me.CrlMonitorElm_Y)
         FrmMain.Instance.CrlMonitor.ListUpdateMon()
         ' -1 means no point is selected; single read, dragging and reference editing check it.
-        Me.objectToMove.foundedObject = -1
+        Me.objectToMove.foundedObject = NO_CURVE_SELECTED
         Me.setMode(False)
         ' Order matters. DrawGuideLines sets Coef_fncRef, which DrawReferenceLines uses to place
         ' the points of series 3 and 4. Calc_poli fits those points, and UpdateValuesLines draws
@@ -266,11 +266,11 @@ Public Class CtrlParam_TpLinFnct
         'conputing the reference
         ReDim Coef(order)
         'redim
-        ref_N_npoints = Me.Cht_Curve.Series.Item(3).Points.Count - 1
+        ref_N_npoints = Me.Cht_Curve.Series.Item(NEGATIVE_CURVE_INDEX).Points.Count - 1
         ' With only the positive side, the negative arrays shrink to one element and are not
         ' fitted. ccN and _Val.Ncoef then keep their previous values.
         If Me.Ckb_positiveOnly.Checked Then ref_N_npoints = 0
-        ref_P_npoints = Me.Cht_Curve.Series.Item(4).Points.Count - 1
+        ref_P_npoints = Me.Cht_Curve.Series.Item(POSITIVE_CURVE_INDEX).Points.Count - 1
         ReDim Me.RefPointN_X(ref_N_npoints)
         ReDim Me.RefPointN_Y(ref_N_npoints)
         ReDim Me.RefPointP_X(ref_P_npoints)
@@ -281,8 +281,8 @@ Public Class CtrlParam_TpLinFnct
                 ' ascending X. Chart X (percent) is scaled to ±32767, so -50 gives -16383.5. The
                 ' scaled X goes into the *_Y array and the chart Y into the *_X array, and both
                 ' are passed to the fit in that order.
-                Me.RefPointN_Y(ref_N_npoints - poliRefPoints) = Me.Cht_Curve.Series.Item(3).Points(poliRefPoints).XValue * CDbl(X_SCALE) / CDbl(X_GRAPH)
-                Me.RefPointN_X(ref_N_npoints - poliRefPoints) = Me.Cht_Curve.Series.Item(3).Points(poliRefPoints).YValues(0)
+                Me.RefPointN_Y(ref_N_npoints - poliRefPoints) = Me.Cht_Curve.Series.Item(NEGATIVE_CURVE_INDEX).Points(poliRefPoints).XValue * CDbl(X_SCALE) / CDbl(X_GRAPH)
+                Me.RefPointN_X(ref_N_npoints - poliRefPoints) = Me.Cht_Curve.Series.Item(NEGATIVE_CURVE_INDEX).Points(poliRefPoints).YValues(0)
             Next
             Me.MLmath.Poli_LLS_coef(Me.RefPointN_Y, Me.RefPointN_X, Coef)
             If Coef.Length > 0 Then Me.Coef_fncLin.ccN.a0 = CSng(Coef(0)) Else Me.Coef_fncLin.ccN.a0 = 0.0F
@@ -294,8 +294,8 @@ Public Class CtrlParam_TpLinFnct
         End If
         ReDim Coef(order)
         For poliRefPoints = 0 To ref_P_npoints
-            Me.RefPointP_Y(poliRefPoints) = Me.Cht_Curve.Series.Item(4).Points(poliRefPoints).XValue * CDbl(X_SCALE) / CDbl(X_GRAPH)
-            Me.RefPointP_X(poliRefPoints) = CDbl(Me.Cht_Curve.Series.Item(4).Points(poliRefPoints).YValues(0))
+            Me.RefPointP_Y(poliRefPoints) = Me.Cht_Curve.Series.Item(POSITIVE_CURVE_INDEX).Points(poliRefPoints).XValue * CDbl(X_SCALE) / CDbl(X_GRAPH)
+            Me.RefPointP_X(poliRefPoints) = Me.Cht_Curve.Series.Item(POSITIVE_CURVE_INDEX).Points(poliRefPoints).YValues(0)
         Next
         Me.MLmath.Poli_LLS_coef(Me.RefPointP_Y, Me.RefPointP_X, Coef)
         If Coef.Length > 0 Then Me.Coef_fncLin.ccP.a0 = CSng(Coef(0)) Else Me.Coef_fncLin.ccP.a0 = 0.0F
@@ -349,25 +349,23 @@ Public Class CtrlParam_TpLinFnct
 
     Private Function fnc_x_to_y_Lin(ByVal xx As Single) As Single
         Dim yy As Single
-        Dim yy1 As Single
         Try
             ' Any exception shows the overflow label and returns 0.
             If xx < 0.0F Then
-                yy1 = CSng(Me.Coef_fncLin.ccN.a0 * Math.Pow(xx, 0) + _
+                yy = CSng(Me.Coef_fncLin.ccN.a0 * Math.Pow(xx, 0) + _
                 Me.Coef_fncLin.ccN.a1 * Math.Pow(xx, 1) + _
                 Me.Coef_fncLin.ccN.a2 * Math.Pow(xx, 2) + _
                 Me.Coef_fncLin.ccN.a3 * Math.Pow(xx, 3) + _
                 Me.Coef_fncLin.ccN.a4 * Math.Pow(xx, 4) + _
                 Me.Coef_fncLin.ccN.a5 * Math.Pow(xx, 5))
             Else
-                yy1 = CSng(Me.Coef_fncLin.ccP.a0 * Math.Pow(xx, 0) + _
+                yy = CSng(Me.Coef_fncLin.ccP.a0 * Math.Pow(xx, 0) + _
                 Me.Coef_fncLin.ccP.a1 * Math.Pow(xx, 1) + _
                 Me.Coef_fncLin.ccP.a2 * Math.Pow(xx, 2) + _
                 Me.Coef_fncLin.ccP.a3 * Math.Pow(xx, 3) + _
                 Me.Coef_fncLin.ccP.a4 * Math.Pow(xx, 4) + _
                 Me.Coef_fncLin.ccP.a5 * Math.Pow(xx, 5))
             End If
-            yy = yy1
         Catch ex As Exception
             'overflow
             Me.Lbl_Overflow.Visible = True
@@ -377,9 +375,7 @@ Public Class CtrlParam_TpLinFnct
     End Function
 
     Private Function fnc_y_to_y_Adj(ByVal yy As Single) As Single
-        Dim xx As Single
-        xx = Me.fnc_x_to_y_Lin(yy)
-        Return (xx)
+        Return (Me.fnc_x_to_y_Lin(yy))
     End Function
 
     Private Function poliCoefNorm(ByVal SinglePoli As stc_poli, ByRef NormPoli As stc_Frm_Var_poli) As Single
@@ -508,7 +504,7 @@ Public Class CtrlParam_TpLinFnct
         Me.Coef_fncRef.ccP.a3 = 0.0F
         Me.Coef_fncRef.ccP.a4 = 0.0F
         Me.Coef_fncRef.ccP.a5 = 0.0F
-        Me.Cht_Curve.Series.Item(0).Points.Clear()
+        Me.Cht_Curve.Series.Item(DESIDERATA).Points.Clear()
         If Me.Ckb_positiveOnly.Checked Then
             Dim xxsmall As Single
             Dim xxBig As Single
@@ -518,7 +514,7 @@ Public Class CtrlParam_TpLinFnct
             ' Gives about 200 steps across the full range; with ±32767 limits the step is 327.67.
             xxStep = CSng((Math.Abs(Me.Limit_min) + Math.Abs(Me.Limit_max)) / 200)
             For xx As Single = xxsmall To xxBig Step xxStep
-                Me.Cht_Curve.Series.Item(0).Points.AddXY(CDbl(xx * 100.0F / Math.Abs(Me.Limit_max)), CDbl(Me.fnc_x_to_y_Ref(xx)))
+                Me.Cht_Curve.Series.Item(DESIDERATA).Points.AddXY(CDbl(xx * 100.0F / Math.Abs(Me.Limit_max)), CDbl(Me.fnc_x_to_y_Ref(xx)))
             Next
         Else
             Dim xxsmall As Single
@@ -529,9 +525,9 @@ Public Class CtrlParam_TpLinFnct
             xxStep = CSng((Math.Abs(Me.Limit_min) + Math.Abs(Me.Limit_max)) / 200)
             For xx As Single = xxsmall To xxBig Step xxStep
                 If xx < 0 Then
-                    Me.Cht_Curve.Series.Item(0).Points.AddXY(CDbl(xx * 100.0F / Math.Abs(Me.Limit_min)), CDbl(Me.fnc_x_to_y_Ref(xx)))
+                    Me.Cht_Curve.Series.Item(DESIDERATA).Points.AddXY(CDbl(xx * 100.0F / Math.Abs(Me.Limit_min)), CDbl(Me.fnc_x_to_y_Ref(xx)))
                 Else
-                    Me.Cht_Curve.Series.Item(0).Points.AddXY(CDbl(xx * 100.0F / Math.Abs(Me.Limit_max)), CDbl(Me.fnc_x_to_y_Ref(xx)))
+                    Me.Cht_Curve.Series.Item(DESIDERATA).Points.AddXY(CDbl(xx * 100.0F / Math.Abs(Me.Limit_max)), CDbl(Me.fnc_x_to_y_Ref(xx)))
                 End If
             Next
         End If
@@ -543,19 +539,19 @@ Public Class CtrlParam_TpLinFnct
         Dim xx As Double
         'Horizontal and vertical lines
         If Not Me.Ckb_positiveOnly.Checked Then
-            Me.Cht_Curve.Series.Item(3).Points.Clear()
+            Me.Cht_Curve.Series.Item(NEGATIVE_CURVE_INDEX).Points.Clear()
             For idx = 0 To -Me.NumSamples Step -1
                 xx = CDbl(Me.X_SCALE) / CDbl(Me.NumSamples) * idx
                 ' Adds NumSamples + 1 points from X = 0 to -100 in steps of 100 / NumSamples. With
                 ' 10 samples, idx -5 gives X = -50 and xx = -16383.5. Point 0 sits at X = 0 in
                 ' both series.
-                Me.Cht_Curve.Series.Item(3).Points.AddXY(idx * 100 / Me.NumSamples, Me.fnc_x_to_y_Ref(CSng(xx)))
+                Me.Cht_Curve.Series.Item(NEGATIVE_CURVE_INDEX).Points.AddXY(idx * 100 / Me.NumSamples, Me.fnc_x_to_y_Ref(CSng(xx)))
             Next
         End If
-        Me.Cht_Curve.Series.Item(4).Points.Clear()
+        Me.Cht_Curve.Series.Item(POSITIVE_CURVE_INDEX).Points.Clear()
         For idx = 0 To Me.NumSamples
             xx = CDbl(Me.X_SCALE) / Me.NumSamples * idx
-            Me.Cht_Curve.Series.Item(4).Points.AddXY(idx * 100 / Me.NumSamples, Me.fnc_x_to_y_Ref(CSng(xx)))
+            Me.Cht_Curve.Series.Item(POSITIVE_CURVE_INDEX).Points.AddXY(idx * 100 / Me.NumSamples, Me.fnc_x_to_y_Ref(CSng(xx)))
         Next
 
 
@@ -563,13 +559,13 @@ Public Class CtrlParam_TpLinFnct
 
     Private Sub UpdateValuesLines()
         Dim yy As Single
-        Me.Cht_Curve.Series.Item(5).Points.Clear()
-        Me.Cht_Curve.Series.Item(6).Points.Clear()
+        Me.Cht_Curve.Series.Item(NEGATIVE_ADJUSTED_INDEX).Points.Clear()
+        Me.Cht_Curve.Series.Item(POSITIVE_ADJUSTED_INDEX).Points.Clear()
         Try
             If Not Me.Ckb_positiveOnly.Checked Then
                 yy = 0.0F
                 Do
-                    Me.Cht_Curve.Series.Item(5).Points.AddXY(yy * 100 / Me.Y_SCALE, Me.fnc_x_to_y_Lin(yy))
+                    Me.Cht_Curve.Series.Item(NEGATIVE_ADJUSTED_INDEX).Points.AddXY(yy * 100 / Me.Y_SCALE, Me.fnc_x_to_y_Lin(yy))
                     ' The step is 32767 / 200 = 163.835. Do...Loop While always plots the origin
                     ' and then about 200 more points, with X plotted as a percentage of 32767.
                     yy += -CSng(Y_SCALE / X_SCALE_SAMPES)
@@ -577,7 +573,7 @@ Public Class CtrlParam_TpLinFnct
             End If
             yy = 0.0F
             Do
-                Me.Cht_Curve.Series.Item(6).Points.AddXY(yy * 100 / Me.Y_SCALE, Me.fnc_x_to_y_Lin(yy))
+                Me.Cht_Curve.Series.Item(POSITIVE_ADJUSTED_INDEX).Points.AddXY(yy * 100 / Me.Y_SCALE, Me.fnc_x_to_y_Lin(yy))
                 yy += CSng(Y_SCALE / X_SCALE_SAMPES)
             Loop While yy <= Y_SCALE
         Catch ex As Exception
@@ -585,17 +581,17 @@ Public Class CtrlParam_TpLinFnct
         End Try
 
         Try
-            Me.Cht_Curve.Series.Item(7).Points.Clear()
+            Me.Cht_Curve.Series.Item(NEGATIVE_CURVEADJ_INDEX).Points.Clear()
             If Not Me.Ckb_positiveOnly.Checked Then
-                For i = 0 To Me.Cht_Curve.Series.Item(3).Points.Count - 1
+                For i = 0 To Me.Cht_Curve.Series.Item(NEGATIVE_CURVE_INDEX).Points.Count - 1
                     ' The Y-adjusted series apply the fitted polynomial to each reference point's
                     ' Y and keep its X.
-                    Me.Cht_Curve.Series.Item(7).Points.AddXY(Me.Cht_Curve.Series.Item(3).Points(i).XValue, Me.fnc_y_to_y_Adj(CSng(Me.Cht_Curve.Series.Item(3).Points(i).YValues(0))))
+                    Me.Cht_Curve.Series.Item(NEGATIVE_CURVEADJ_INDEX).Points.AddXY(Me.Cht_Curve.Series.Item(NEGATIVE_CURVE_INDEX).Points(i).XValue, Me.fnc_y_to_y_Adj(CSng(Me.Cht_Curve.Series.Item(NEGATIVE_CURVE_INDEX).Points(i).YValues(0))))
                 Next
             End If
-            Me.Cht_Curve.Series.Item(8).Points.Clear()
-            For i = 0 To Me.Cht_Curve.Series.Item(4).Points.Count - 1
-                Me.Cht_Curve.Series.Item(8).Points.AddXY(Me.Cht_Curve.Series.Item(4).Points(i).XValue, Me.fnc_y_to_y_Adj(CSng(Me.Cht_Curve.Series.Item(4).Points(i).YValues(0))))
+            Me.Cht_Curve.Series.Item(POSITIVE_CURVEADJ_INDEX).Points.Clear()
+            For i = 0 To Me.Cht_Curve.Series.Item(POSITIVE_CURVE_INDEX).Points.Count - 1
+                Me.Cht_Curve.Series.Item(POSITIVE_CURVEADJ_INDEX).Points.AddXY(Me.Cht_Curve.Series.Item(POSITIVE_CURVE_INDEX).Points(i).XValue, Me.fnc_y_to_y_Adj(CSng(Me.Cht_Curve.Series.Item(POSITIVE_CURVE_INDEX).Points(i).YValues(0))))
             Next
         Catch ex As Exception
             Debug.WriteLine(ex.Message)
@@ -688,7 +684,7 @@ Public Class CtrlParam_TpLinFnct
     End Sub
     Private Sub Txb_samples_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles Txb_samples.Leave
         ' handle the leave of the tex field
-        Me.Txb_ModifyValue(sender, Me.NumSamples_check, Me.NumSamples, 4, MAX_SAMPLES)
+        Me.Txb_ModifyValue(sender, Me.NumSamples_check, Me.NumSamples, MIN_SAMPLES, MAX_SAMPLES)
         ' Same order as in Load, since each step uses what the previous one produced.
         Me.DrawGuideLines()
         Me.DrawReferenceLines()
@@ -727,7 +723,7 @@ Public Class CtrlParam_TpLinFnct
         Dim pVal As Point
         ' Only a selected point of series 3 or 4 can be edited. The typed value replaces its
         ' XValue, and the cursors are moved onto the point.
-        If Not (Me.objectToMove.foundedObject = 3 Or Me.objectToMove.foundedObject = 4) Then Return
+        If Not (Me.objectToMove.foundedObject = NEGATIVE_CURVE_INDEX Or Me.objectToMove.foundedObject = POSITIVE_CURVE_INDEX) Then Return
         ' handle the leave of the tex field
         ' select referrence object
         cRefPointObject = Me.Cht_Curve.Series.Item(Me.objectToMove.foundedObject).Points(Me.objectToMove.pointIndex)
@@ -785,7 +781,7 @@ Public Class CtrlParam_TpLinFnct
         Dim valVar As Single
 
         ' Needs a selected point and a non-empty monitor Y text.
-        If Me.objectToMove.foundedObject = -1 Or CrlMonitorElm_Y.Txb_Mon.Text = "" Then
+        If Me.objectToMove.foundedObject = NO_CURVE_SELECTED Or CrlMonitorElm_Y.Txb_Mon.Text = "" Then
             Return
         End If
         ' Converts the reference percent to drive units, so 50 gives 12000; the sample is scaled
@@ -827,26 +823,26 @@ Public Class CtrlParam_TpLinFnct
                 ' DrawReferenceLines leaves them. Dragging a point across zero moves it to the
                 ' other series and changes these counts. The forced value is XValue * 32767 / 100
                 ' * 24000 / 32767, which is XValue * 240, so X = -100 forces -24000.
-                RegVal = CSng(Me.Cht_Curve.Series.Item(3).Points(CInt(Me.Timer_AutRead_Count)).XValue * CDbl(Me.X_SCALE) / CDbl(Me.X_GRAPH))
+                RegVal = CSng(Me.Cht_Curve.Series.Item(NEGATIVE_CURVE_INDEX).Points(CInt(Me.Timer_AutRead_Count)).XValue * CDbl(Me.X_SCALE) / CDbl(Me.X_GRAPH))
                 RegVal = CSng(RegVal * Cf_global_limit_control)
                 Me.ForceOn(RegVal)
                 Me.Timer_AutRead_State = 2
             Case 2
                 'readValue
                 RegVal = CSng(-Convert.ToDouble(Me.CrlMonitorElm_Y.GetSample()) / 240.0)
-                Me.Cht_Curve.Series.Item(3).Points(CInt(Me.Timer_AutRead_Count)).YValues(0) = RegVal
-                Me.Txb_readedVal.Text = FormatNumber(Me.Cht_Curve.Series.Item(3).Points(CInt(Me.Timer_AutRead_Count)).YValues(0).ToString, 2)
+                Me.Cht_Curve.Series.Item(NEGATIVE_CURVE_INDEX).Points(CInt(Me.Timer_AutRead_Count)).YValues(0) = RegVal
+                Me.Txb_readedVal.Text = FormatNumber(Me.Cht_Curve.Series.Item(NEGATIVE_CURVE_INDEX).Points(CInt(Me.Timer_AutRead_Count)).YValues(0).ToString, 2)
                 'capture the signal
                 If Me.Timer_AutRead_Count > 0 Then
                     Me.Timer_AutRead_Count -= 1
-                    RegVal = CSng(Me.Cht_Curve.Series.Item(3).Points(CInt(Me.Timer_AutRead_Count)).XValue * CDbl(Me.X_SCALE) / CDbl(Me.X_GRAPH))
+                    RegVal = CSng(Me.Cht_Curve.Series.Item(NEGATIVE_CURVE_INDEX).Points(CInt(Me.Timer_AutRead_Count)).XValue * CDbl(Me.X_SCALE) / CDbl(Me.X_GRAPH))
                     RegVal = CSng(RegVal * Cf_global_limit_control)
                     Me.ForceOn(RegVal)
                 Else
                     ' Index 0 of both series sits at X = 0, so the origin is forced and read once
                     ' for each series.
                     Me.Timer_AutRead_Count = 0
-                    RegVal = CSng(Me.Cht_Curve.Series.Item(4).Points(CInt(Me.Timer_AutRead_Count)).XValue * CDbl(Me.X_SCALE) / CDbl(Me.X_GRAPH))
+                    RegVal = CSng(Me.Cht_Curve.Series.Item(POSITIVE_CURVE_INDEX).Points(CInt(Me.Timer_AutRead_Count)).XValue * CDbl(Me.X_SCALE) / CDbl(Me.X_GRAPH))
                     RegVal = CSng(RegVal * Cf_global_limit_control)
                     Me.ForceOn(RegVal)
                     Me.Timer_AutRead_State = 3
@@ -854,12 +850,12 @@ Public Class CtrlParam_TpLinFnct
             Case 3
                 'readValue
                 RegVal = CSng(Convert.ToDouble(Me.CrlMonitorElm_Y.GetSample()) / 240.0)
-                Me.Cht_Curve.Series.Item(4).Points(CInt(Me.Timer_AutRead_Count)).YValues(0) = RegVal
-                Me.Txb_readedVal.Text = FormatNumber(Me.Cht_Curve.Series.Item(4).Points(CInt(Me.Timer_AutRead_Count)).YValues(0).ToString, 2)
+                Me.Cht_Curve.Series.Item(POSITIVE_CURVE_INDEX).Points(CInt(Me.Timer_AutRead_Count)).YValues(0) = RegVal
+                Me.Txb_readedVal.Text = FormatNumber(Me.Cht_Curve.Series.Item(POSITIVE_CURVE_INDEX).Points(CInt(Me.Timer_AutRead_Count)).YValues(0).ToString, 2)
                 'capture the signal
                 If Me.Timer_AutRead_Count < Me.NumSamples Then
                     Me.Timer_AutRead_Count += 1
-                    RegVal = CSng(Me.Cht_Curve.Series.Item(4).Points(CInt(Me.Timer_AutRead_Count)).XValue * CDbl(Me.X_SCALE) / CDbl(Me.X_GRAPH))
+                    RegVal = CSng(Me.Cht_Curve.Series.Item(POSITIVE_CURVE_INDEX).Points(CInt(Me.Timer_AutRead_Count)).XValue * CDbl(Me.X_SCALE) / CDbl(Me.X_GRAPH))
                     RegVal = CSng(RegVal * Cf_global_limit_control)
                     Me.ForceOn(RegVal)
                 Else
@@ -889,25 +885,25 @@ Public Class CtrlParam_TpLinFnct
     End Sub
 
     Private Function FindObject(ByVal xPos As Double, ByVal yPos As Double, ByVal fullAproximation As Boolean) As Object
-        Dim xxApprox As Integer
+        Dim xTolerancePct As Integer
         Dim yyApprox As Integer
-        Dim xApprox As Integer
-        Dim iChartAs As Integer
+        Dim yTolerance As Integer
+        Dim seriesIdx As Integer
         Dim iCurvePts As Integer
-        xxApprox = 5
+        xTolerancePct = 5
         yyApprox = 3
         'search for the vertical click index on the curves
-        For iChartAs = NEGATIVE_CURVE_INDEX To POSITIVE_CURVE_INDEX
-            For iCurvePts = 0 To Me.Cht_Curve.Series.Item(iChartAs).Points.Count - 1
-                xApprox = CInt(Y_GRAPH * xxApprox / 100)
-                With Me.Cht_Curve.Series.Item(iChartAs).Points(iCurvePts)
+        For seriesIdx = NEGATIVE_CURVE_INDEX To POSITIVE_CURVE_INDEX
+            For iCurvePts = 0 To Me.Cht_Curve.Series.Item(seriesIdx).Points.Count - 1
+                yTolerance = CInt(Y_GRAPH * xTolerancePct / 100)
+                With Me.Cht_Curve.Series.Item(seriesIdx).Points(iCurvePts)
                     ' And binds tighter than Or. With fullAproximation False an exact X match is
                     ' enough whatever Y is. Otherwise the point must lie within ±5 on X (percent)
                     ' and within ±1638 on Y (CInt(32767 * 5 / 100)). The negative series is
                     ' searched first, so the shared point at X = 0 is taken from series 3.
-                    If Not fullAproximation And CDbl(.XValue) = xPos Or CDbl(.XValue) < xPos + xxApprox And CDbl(.XValue) > xPos - xxApprox And CDbl(.YValues(0)) < yPos + xApprox And CDbl(.YValues(0)) > yPos - xApprox Then
-                        If iChartAs = NEGATIVE_CURVE_INDEX Then
-                            Me.objectToMove.foundedObject = 3           'update the reference value moving the Y variale vertivally
+                    If Not fullAproximation And .XValue = xPos Or .XValue < xPos + xTolerancePct And .XValue > xPos - xTolerancePct And .YValues(0) < yPos + yTolerance And .YValues(0) > yPos - yTolerance Then
+                        If seriesIdx = NEGATIVE_CURVE_INDEX Then
+                            Me.objectToMove.foundedObject = NEGATIVE_CURVE_INDEX           'update the reference value moving the Y variale vertivally
                             Me.objectToMove.pointIndex = iCurvePts
                             Me.objectToMove.Direction = direction.vetical
                             Me.objectToMove.minimum = MIN_LIMIT_MIN
@@ -930,8 +926,8 @@ Public Class CtrlParam_TpLinFnct
                             Me.Txb_reference.Enabled = True
                             Me.Txb_readedVal.Enabled = False
                             Return True
-                        ElseIf iChartAs = POSITIVE_CURVE_INDEX Then
-                            Me.objectToMove.foundedObject = 4           'update the reference value moving the Y variale vertivally
+                        ElseIf seriesIdx = POSITIVE_CURVE_INDEX Then
+                            Me.objectToMove.foundedObject = POSITIVE_CURVE_INDEX           'update the reference value moving the Y variale vertivally
                             Me.objectToMove.pointIndex = iCurvePts
                             Me.objectToMove.Direction = direction.vetical
                             Me.objectToMove.minimum = MIN_LIMIT_MIN
@@ -959,7 +955,7 @@ Public Class CtrlParam_TpLinFnct
                 End With
             Next
         Next
-        Me.objectToMove.foundedObject = -1              'reset fount variable to prevent wrong reference save
+        Me.objectToMove.foundedObject = NO_CURVE_SELECTED              'reset fount variable to prevent wrong reference save
         Me.Txb_reference.Text = ""
         Me.Txb_readedVal.Text = ""
         ' Width 0 hides the cursors until a point is selected again.
@@ -972,41 +968,41 @@ Public Class CtrlParam_TpLinFnct
     Private Sub SetVariableToControl(ByVal yPos As Double, ByVal xPos As Double)
         'move the selected curve
         Select Case Me.objectToMove.foundedObject
-            Case 3
+            Case NEGATIVE_CURVE_INDEX
                 ' A negative-series point dragged to Y >= 0 moves into series 4 before the first
                 ' point with equal or larger X, keeping that series ascending; with none it goes
                 ' to the end. FindObject then reselects it by exact X.
                 If yPos >= 0 Then
                     Dim i As Integer
                     ' insert the value of the comparation loop
-                    For i = 0 To Me.Cht_Curve.Series.Item(4).Points.Count - 1
-                        If xPos <= Me.Cht_Curve.Series.Item(4).Points(i).XValue Then
+                    For i = 0 To Me.Cht_Curve.Series.Item(POSITIVE_CURVE_INDEX).Points.Count - 1
+                        If xPos <= Me.Cht_Curve.Series.Item(POSITIVE_CURVE_INDEX).Points(i).XValue Then
                             Exit For
                         End If
                     Next
-                    Me.Cht_Curve.Series.Item(4).Points.Insert(i, Me.Cht_Curve.Series.Item(3).Points(Me.objectToMove.pointIndex))
-                    Me.Cht_Curve.Series.Item(3).Points.RemoveAt(Me.objectToMove.pointIndex)
+                    Me.Cht_Curve.Series.Item(POSITIVE_CURVE_INDEX).Points.Insert(i, Me.Cht_Curve.Series.Item(NEGATIVE_CURVE_INDEX).Points(Me.objectToMove.pointIndex))
+                    Me.Cht_Curve.Series.Item(NEGATIVE_CURVE_INDEX).Points.RemoveAt(Me.objectToMove.pointIndex)
                     Me.FindObject(xPos, yPos, False)
                 Else
-                    Me.Cht_Curve.Series.Item(3).Points.Item(Me.objectToMove.pointIndex).YValues(0) = yPos
+                    Me.Cht_Curve.Series.Item(NEGATIVE_CURVE_INDEX).Points.Item(Me.objectToMove.pointIndex).YValues(0) = yPos
                 End If
                 Me.Txb_readedVal.Text = CStr(yPos)
-            Case 4
+            Case POSITIVE_CURVE_INDEX
                 Dim i As Integer
 
                 ' A positive-series point dragged below 0 moves into series 3 before the first
                 ' point with equal or smaller X, keeping that series descending.
                 If yPos < 0 Then
-                    For i = 0 To Me.Cht_Curve.Series.Item(3).Points.Count - 1
-                        If xPos >= Me.Cht_Curve.Series.Item(3).Points(i).XValue Then
+                    For i = 0 To Me.Cht_Curve.Series.Item(NEGATIVE_CURVE_INDEX).Points.Count - 1
+                        If xPos >= Me.Cht_Curve.Series.Item(NEGATIVE_CURVE_INDEX).Points(i).XValue Then
                             Exit For
                         End If
                     Next
-                    Me.Cht_Curve.Series.Item(3).Points.Insert(i, Me.Cht_Curve.Series.Item(4).Points(Me.objectToMove.pointIndex))
-                    Me.Cht_Curve.Series.Item(4).Points.RemoveAt(Me.objectToMove.pointIndex)
+                    Me.Cht_Curve.Series.Item(NEGATIVE_CURVE_INDEX).Points.Insert(i, Me.Cht_Curve.Series.Item(POSITIVE_CURVE_INDEX).Points(Me.objectToMove.pointIndex))
+                    Me.Cht_Curve.Series.Item(POSITIVE_CURVE_INDEX).Points.RemoveAt(Me.objectToMove.pointIndex)
                     Me.FindObject(xPos, yPos, False)
                 Else
-                    Me.Cht_Curve.Series.Item(4).Points.Item(Me.objectToMove.pointIndex).YValues(0) = yPos
+                    Me.Cht_Curve.Series.Item(POSITIVE_CURVE_INDEX).Points.Item(Me.objectToMove.pointIndex).YValues(0) = yPos
                 End If
                 Me.Txb_readedVal.Text = CStr(yPos)
         End Select
@@ -1016,7 +1012,7 @@ Public Class CtrlParam_TpLinFnct
         Dim PosPix As Point
         Dim x As Double
         Dim y As Double
-        If Me.mClicked And Me.objectToMove.foundedObject <> -1 Then
+        If Me.mClicked And Me.objectToMove.foundedObject <> NO_CURVE_SELECTED Then
             'find cursor reference
             PosPix = New Point(e.X, e.Y)
             'make Y cursor to follow the mouse movements
@@ -1129,8 +1125,7 @@ Public Class CtrlParam_TpLinFnct
         Try
             ' The whole parameter row, with _Val copied in, goes out through ValChange.
             Me._par.Val_Var_LinFnc = Me._Val
-            Dim e As New SendEventArgsParm(Me._par)
-            RaiseEvent ValChange(sender, e)
+            RaiseEvent ValChange(sender, New SendEventArgsParm(Me._par))
         Catch ex As Exception
             Debug.WriteLine("SendParameters - " & ex.Message)
         End Try
