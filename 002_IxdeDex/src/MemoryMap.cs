@@ -118,7 +118,7 @@ namespace IxdeDex
             {
                 // Pages are contiguous. Page i starts at baseAddress + i * pageSize, and
                 // MemorySize is pageCount * pageSize.
-                var pageAddress = (int)(baseAddress + i * pageSize);
+                var pageAddress = baseAddress + i * pageSize;
                 _Pages.Add(new MemoryPage(i, pageAddress, pageSize));
             }
         }
@@ -153,7 +153,7 @@ namespace IxdeDex
                 // The data is dataAmount bytes taken after the 4-byte header (count, 16-bit
                 // big-endian address, record type). The last byte, the checksum, is read but never
                 // verified.
-                var bytes = bytesInLine.Skip((int)index).Take((int)dataAmount).ToArray();
+                var bytes = bytesInLine.Skip(index).Take((int)dataAmount).ToArray();
                 var checkSum = bytesInLine[bytesInLine.Length - 1];
 
                 switch (recordType)
@@ -245,8 +245,7 @@ namespace IxdeDex
         private int GetByteIndex(int address)
         {
             CheckAddress(address);
-            var byteIndex = (address - BaseAddress);
-            return byteIndex;
+            return address - BaseAddress;
         }
        
         internal void WriteByte(int address, byte datum)

@@ -169,8 +169,7 @@ namespace IxdeDex
         public async Task<bool> StartApplicationAsync()
         {
             Logger.Error("Trying to start application...");
-            var res = await SendMessageAndWaitAck(new byte[] { (byte)MessageID.Go });
-            return res;
+            return await SendMessageAndWaitAck(new byte[] { (byte)MessageID.Go });
         }
 
         private enum MessageID : byte
@@ -201,14 +200,14 @@ namespace IxdeDex
             // The raw 0x00 0xFF exchange precedes GetID, and its reply is not examined.
             var resPedal = await ComManager.SendAndReceiveBytesRaw(new byte[] {(byte) 0x00, (byte) 0xFF}, 20, true, TimeSpan.Zero, TimeSpan.FromMilliseconds(150), true, LockKey);
             var res = await SendMessageAndWaitAck(new[] {(byte)MessageID.GetID}, 5);
-            var hasData = res.Result;
+            var idReply = res.Result;
             // The GetID reply must be exactly 5 bytes, with byte 0 as Ack (checked in
             // SendMessageAndWaitAck) and byte 4 as Ack.
-            if (res.Successful && hasData.Length == 5 && hasData[4] == (byte)MessageID.Ack )
+            if (res.Successful && idReply.Length == 5 && idReply[4] == (byte)MessageID.Ack )
             {
-                Logger.Info("Device id read: 0x" + hasData[3].ToString("X") + hasData[2].ToString("X"));
+                Logger.Info("Device id read: 0x" + idReply[3].ToString("X") + idReply[2].ToString("X"));
                 // The ID is little-endian from bytes 2 and 3, so 0x34 and 0x12 give 0x1234.
-                DeviceId = (hasData[2]) | (hasData[3] << 8);
+                DeviceId = (idReply[2]) | (idReply[3] << 8);
                 result = true;
             }
             else if(!res.Successful)
@@ -222,12 +221,12 @@ namespace IxdeDex
 
             if(result)
             {
-                res = await SendMessageAndReceiveData(new byte[1]);
+                res = await SendMessageAndReceiveData(new[] { (byte)MessageID.GetVersion });
                 if (res.Successful)
                 {
                     // The number is formatted from byte 1 of the GetID reply, padded to three
                     // digits, so 5 gives "v005".
-                    Version = $"OBE50 STM32 Bootloader v{hasData[1]:000}";
+                    Version = $"OBE50 STM32 Bootloader v{idReply[1]:000}";
                     Logger.Info("Bootloader version: '" + Version + "'");
                 }
                 result = res.Successful;

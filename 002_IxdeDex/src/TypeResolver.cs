@@ -18,7 +18,6 @@ namespace IxdeDex
   {
     public override Type BindToType(string assemblyName, string typeName)
     {
-      Type t = null;
       // Only this exact name of the settings type is mapped; assemblyName is ignored, so the match
       // does not depend on which assembly wrote the data.
       if (typeName == "SolneBex.ClsHwCom+Stc_ParRow")
@@ -26,7 +25,7 @@ namespace IxdeDex
         return typeof(Communication.SOLVETROProtocol.Stc_ParRow);
       }
       // Every other name yields null.
-      return t;
+      return null;
     }
   }
 }

@@ -142,8 +142,8 @@ namespace IOLink_SignalGenerator
                     // Position is the fraction of the current cycle in [0, 1); e.g. 2.7 s elapsed
                     // with a 2 s period gives 1.35, so position 0.35. A zero frequency makes
                     // Period infinite and position stays 0.
-                    double modCurrentTime = sw.Elapsed.TotalSeconds / Period;
-                    double position = modCurrentTime - Math.Truncate(modCurrentTime);
+                    double elapsedCycles = sw.Elapsed.TotalSeconds / Period;
+                    double position = elapsedCycles - Math.Truncate(elapsedCycles);
                     double value = CalculateValue(position);
 
                     DeviceUpdate(value, true);

@@ -118,7 +118,7 @@ namespace IOLink_SignalGenerator
                 clsTMGIOLUSBIF20.eError err = Master.Port[ActivePort].IOL_ReadInputs();
                 // A raw value of -1 from the read is treated as loss of the USB master; the next
                 // DeviceUpdate will then reconnect.
-                if ((int)err == (int)-1)
+                if ((int)err == -1)
                 {
                     Logger.Error("Connection lost to the connected USB IO-Link Master");
                     IsMasterConnected = false;

@@ -127,7 +127,7 @@ namespace IxdeDex.FirmwareConfig
         {
             // Only numeric values can be retyped, and only to type codes below 16. The value is
             // cloned unchanged, so no range conversion takes place.
-            if (varValue is NumericVariable && (int)destType < 16)
+            if (varValue is NumericVariable && (int)destType < (int)en_CfgVarType.FRM_VAR_TP_STRUCT)
             {
 
                 return varValue.Clone();

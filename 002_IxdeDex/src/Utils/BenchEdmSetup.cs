@@ -116,8 +116,8 @@ namespace IxdeDex.Utils
             else
                 SetStatus("Downloading parameters.");
 
-            var setp = await ComManager.GetFwVersionAsync();
-            if (!setp.Successful)
+            var fwVersion = await ComManager.GetFwVersionAsync();
+            if (!fwVersion.Successful)
                 SetError("Unable to request fw version");
 
             if (!HasError)
@@ -168,7 +168,7 @@ namespace IxdeDex.Utils
                     Parameters = LastTable.Rows.ToList(),
                     SaveDate = DateTime.Now,
                     VersionSOLVETRO = "",
-                    VersionFW = FirmwareVersion.Parse(setp.Result),
+                    VersionFW = FirmwareVersion.Parse(fwVersion.Result),
 
                 };
 
@@ -196,7 +196,7 @@ namespace IxdeDex.Utils
             for (int i = 0; i < LastTable.Rows.Length && eq; i++)
             {
                 var par = LastTable.Rows[i];
-                var retnPar = TargetSet.Parameters.FirstOrDefault(p => p.Name == par.Name && p.TabType == par.TabType);
+                var targetPar = TargetSet.Parameters.FirstOrDefault(p => p.Name == par.Name && p.TabType == par.TabType);
 
                 eq = true;
                 if (par.VarType == en_CfgVarType.FRM_VAR_TP_LINT_FNCT)
@@ -204,7 +204,7 @@ namespace IxdeDex.Utils
                     try
                     {
                         par.Val_Var_LinTFnc.InitializeInfo(par.Format);
-                        retnPar.Val_Var_LinTFnc.InitializeInfo(par.Format);
+                        targetPar.Val_Var_LinTFnc.InitializeInfo(par.Format);
 
                         // Linear function rows are never compared by value. They are skipped
                         // whether or not initialization succeeds.
@@ -213,12 +213,12 @@ namespace IxdeDex.Utils
                     catch (Exception) { continue; } //no info on fnc, assume new firmware                            
                 }
 
-                eq &= retnPar != null && retnPar.VariableValue.GetBytes().SequenceEqual(par.VariableValue.GetBytes());
+                eq &= targetPar != null && targetPar.VariableValue.GetBytes().SequenceEqual(par.VariableValue.GetBytes());
 
                 // For alpha types the Val comparison replaces the byte comparison made above
                 // instead of being combined with it.
                 if (par.VarType >= en_CfgVarType.FRM_VAR_TP_UCHAR && par.VarType <= en_CfgVarType.FRM_VAR_TP_FLOAT)
-                    eq = retnPar != null && retnPar.Val == par.Val;
+                    eq = targetPar != null && targetPar.Val == par.Val;
             }
 
             if (!eq)
@@ -301,10 +301,10 @@ namespace IxdeDex.Utils
                     // be decoded yet; undecoded it would be sent as an empty table.
                     if (par.VarType == en_CfgVarType.FRM_VAR_TP_LINT_FNCT)
                         par.Val_Var_LinTFnc.InitializeInfo(par.Format);
-                    var retn = await ComManager.SetParamValueAsync(par);
+                    var setResult = await ComManager.SetParamValueAsync(par);
                     Thread.Sleep(10);
 
-                    allSet &= retn.Successful;
+                    allSet &= setResult.Successful;
 
                     // The percentage uses the count of all target parameters, not only those
                     // uploaded. For example, with 10 FRM_TAB_TP_CFG rows out of 20, progress never
@@ -329,14 +329,14 @@ namespace IxdeDex.Utils
             var ret = await ComManager.GetParamsTableAsync(en_CfgTabID.FRM_TAB_TP_CFG);
             // The signature is stored even when its request failed. Its result may then be null,
             // which forces a full download next time.
-            var sret = await ComManager.GetParamsTableSignatureAsync(en_CfgTabID.FRM_TAB_TP_CFG);
+            var signatureResult = await ComManager.GetParamsTableSignatureAsync(en_CfgTabID.FRM_TAB_TP_CFG);
 
             if (ret.Successful)
             {
                 LastTable = new FwParamsTable();
                 LastTable.TableId = en_CfgTabID.FRM_TAB_TP_CFG;
                 LastTable.Rows = ret.Result;
-                LastTable.Signature = sret.Result;
+                LastTable.Signature = signatureResult.Result;
 
                 // Idx is rewritten to the row position so that rows keep their place in the
                 // downloaded array.

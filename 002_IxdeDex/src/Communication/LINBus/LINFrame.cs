@@ -28,11 +28,11 @@ namespace IxdeDex.Communication.LINBus
 			// must be at least 2, and all of those bytes must fit in the buffer.
 			if (Length < CRC_LEN || rawMessage.Length - msgStartInd - 3 < Length)
 				throw new ArgumentException("LIN frame length does not match the received data.", nameof(rawMessage));
-			Data = new byte[Length - 2];
-			Array.Copy(rawMessage, msgStartInd + 3, Data, 0, Length - 2);
-			int iii = (msgStartInd + 3 + Length - 2);
+			Data = new byte[Length - CRC_LEN];
+			Array.Copy(rawMessage, msgStartInd + 3, Data, 0, Length - CRC_LEN);
+			int crcIndex = (msgStartInd + 3 + Length - CRC_LEN);
 			// The CRC is read little-endian, low byte first.
-			CRC = (UInt16)((rawMessage[iii] << 0) | (rawMessage[iii + 1] << 8));
+			CRC = (UInt16)((rawMessage[crcIndex] << 0) | (rawMessage[crcIndex + 1] << 8));
 
 		}
 
@@ -49,16 +49,16 @@ namespace IxdeDex.Communication.LINBus
 
 		public byte[] GetBytes()
 		{
-			var RXMsg = new byte[1 + 1 + 1 + Data.Length + CRC_LEN];
-			RXMsg[0] = Header;
-			RXMsg[1] = Address;
-			RXMsg[2] = Length;
-			Data.CopyTo(RXMsg, 3);
-			int ii = 3 + Data.Length;
+			var frameBytes = new byte[1 + 1 + 1 + Data.Length + CRC_LEN];
+			frameBytes[0] = Header;
+			frameBytes[1] = Address;
+			frameBytes[2] = Length;
+			Data.CopyTo(frameBytes, 3);
+			int crcIndex = 3 + Data.Length;
 			// Written low byte first, matching the parsing constructor.
-			RXMsg[ii] = (byte)((CRC) & 0xFF);
-			RXMsg[ii + 1] = (byte)((CRC >> 8) & 0xFF);
-			return RXMsg;
+			frameBytes[crcIndex] = (byte)((CRC) & 0xFF);
+			frameBytes[crcIndex + 1] = (byte)((CRC >> 8) & 0xFF);
+			return frameBytes;
 		}
 		public override string ToString()
 		{

@@ -267,7 +267,7 @@ namespace IxdeDex.Communication.LINBus
                     Serial.ReadTimeout = delayMs;
                     if (Serial.BytesToRead > 0)
                     {
-                        int read = Serial.Read(dummyRxBuff, 0, Serial.BytesToRead);
+                        Serial.Read(dummyRxBuff, 0, Serial.BytesToRead);
                     }
                 }
                 catch (Exception)
@@ -339,11 +339,10 @@ namespace IxdeDex.Communication.LINBus
             // tengo q seguir leyendo hasta q me complete todo el rxBuff
             do
             {
-                int tempRead = rcvIndex;
                 // Serial.Read blocks, so it runs on a worker task. A read timeout throws
                 // TimeoutException to the caller.
-                int count2 = await Task.Factory.StartNew<int>(() => Serial.Read(rxBuff, offset + rcvIndex, count - rcvIndex));
-                rcvIndex = tempRead + count2;
+                int bytesRead = await Task.Factory.StartNew<int>(() => Serial.Read(rxBuff, offset + rcvIndex, count - rcvIndex));
+                rcvIndex += bytesRead;
             } while (fullbuffer && rcvIndex < count);
 
             return rcvIndex;

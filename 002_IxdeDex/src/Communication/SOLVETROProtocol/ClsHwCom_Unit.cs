@@ -61,7 +61,7 @@ namespace IxdeDex.Communication.SOLVETROProtocol
 		{
 		}
 
-		public ClsHwCom_Unit(en_CfgVarType CfgVarType, string frmm, int dec, long min, long max)
+		public ClsHwCom_Unit(en_CfgVarType CfgVarType, string format, int dec, long min, long max)
 		{
 			this._CfgVarType = en_CfgVarType.FRM_VAR_TP_NULL;
 			this._K = 1f;
@@ -72,7 +72,7 @@ namespace IxdeDex.Communication.SOLVETROProtocol
 			this._ABias = 0f;
 			this._AUnit = "";
 			this._ADec = 0;
-			bool flag = false;
+			bool parseUnitFormat = false;
 			this._CfgVarType = CfgVarType;
 			// Only the plain numeric types read unit, gain and offset from the unit string. Every
 			// other type, including any not listed, keeps K 1 and bias 0.
@@ -86,7 +86,7 @@ namespace IxdeDex.Communication.SOLVETROProtocol
 			case en_CfgVarType.FRM_VAR_TP_VAR_PID_001:
 			case en_CfgVarType.FRM_VAR_TP_STRING:
 			case en_CfgVarType.FRM_VAR_TP_SEL_UCHAR:
-				flag = false;
+				parseUnitFormat = false;
 				break;
 			case en_CfgVarType.FRM_VAR_TP_FLOAT:
 			case en_CfgVarType.FRM_VAR_TP_INT:
@@ -94,7 +94,7 @@ namespace IxdeDex.Communication.SOLVETROProtocol
 			case en_CfgVarType.FRM_VAR_TP_UCHAR:
 			case en_CfgVarType.FRM_VAR_TP_UINT:
 			case en_CfgVarType.FRM_VAR_TP_ULONG:
-				flag = true;
+				parseUnitFormat = true;
 				break;
 			}
 			this._Dec = dec;
@@ -119,34 +119,34 @@ namespace IxdeDex.Communication.SOLVETROProtocol
 			this._NormalizationFactor = 100f / this._NormalizationEndScale;
 			try
 			{
-				if (flag)
+				if (parseUnitFormat)
 				{
-					string[] array = frmm.Split(';');
-					this._Unit = array[0];
+					string[] formatParts = format.Split(';');
+					this._Unit = formatParts[0];
 					// Unit text is either "unit;K,Bias" with K and bias in one field, or
 					// "unit;K;Bias" with separate fields. K defaults to 1 and bias to 0 when
 					// absent.
-					if (array.Length == 2)
+					if (formatParts.Length == 2)
 					{
-						string[] array2 = array[1].Split(',');
-						if (array2.Length > 0)
+						string[] gainAndBias = formatParts[1].Split(',');
+						if (gainAndBias.Length > 0)
 						{
-							this._K = float.Parse(array2[0], System.Globalization.CultureInfo.InvariantCulture);
+							this._K = float.Parse(gainAndBias[0], System.Globalization.CultureInfo.InvariantCulture);
 						}
-						if (array2.Length > 1)
+						if (gainAndBias.Length > 1)
 						{
-							this._Bias = float.Parse(array2[1], System.Globalization.CultureInfo.InvariantCulture);
+							this._Bias = float.Parse(gainAndBias[1], System.Globalization.CultureInfo.InvariantCulture);
 						}
 					}
 					else
 					{
-						if (array.Length > 1)
+						if (formatParts.Length > 1)
 						{
-							this._K = float.Parse(array[1], System.Globalization.CultureInfo.InvariantCulture);
+							this._K = float.Parse(formatParts[1], System.Globalization.CultureInfo.InvariantCulture);
 						}
-						if (array.Length > 2)
+						if (formatParts.Length > 2)
 						{
-							this._Bias = float.Parse(array[2], System.Globalization.CultureInfo.InvariantCulture);
+							this._Bias = float.Parse(formatParts[2], System.Globalization.CultureInfo.InvariantCulture);
 						}
 					}
 				}

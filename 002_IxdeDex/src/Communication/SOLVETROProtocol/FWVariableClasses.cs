@@ -314,34 +314,34 @@ namespace IxdeDex.Communication.SOLVETROProtocol
         {
         }
 
-        public stc_Frm_Var_VarGain(byte[] RxBuf, int nx12)
+        public stc_Frm_Var_VarGain(byte[] RxBuf, int offset)
         {
-            CurvType = (en_Frm_var_NoGainType)Extensions.ReadInt16(RxBuf, ref nx12, false);
+            CurvType = (en_Frm_var_NoGainType)Extensions.ReadInt16(RxBuf, ref offset, false);
             // Fields are read as 16-bit integers and kept as float. GetBytes casts them back to
             // short, dropping any fraction.
-            GUpperVal = Extensions.ReadInt16(RxBuf, ref nx12, false);
+            GUpperVal = Extensions.ReadInt16(RxBuf, ref offset, false);
             // The lower P value precedes the lower N value on the wire, unlike the field
             // declaration order.
-            GLowerPVal = Extensions.ReadInt16(RxBuf, ref nx12, false);
-            GLowerNVal = Extensions.ReadInt16(RxBuf, ref nx12, false);
-            ERange = Extensions.ReadInt16(RxBuf, ref nx12, false);
-            PVpoint = Extensions.ReadInt16(RxBuf, ref nx12, false);
-            NVpoint = Extensions.ReadInt16(RxBuf, ref nx12, false);
+            GLowerPVal = Extensions.ReadInt16(RxBuf, ref offset, false);
+            GLowerNVal = Extensions.ReadInt16(RxBuf, ref offset, false);
+            ERange = Extensions.ReadInt16(RxBuf, ref offset, false);
+            PVpoint = Extensions.ReadInt16(RxBuf, ref offset, false);
+            NVpoint = Extensions.ReadInt16(RxBuf, ref offset, false);
             for (int index = 0; index < Ncoef.Length; index++)
             {
-                Ncoef.Array[index].Coef = Extensions.ReadInt16(RxBuf, ref nx12, false);
+                Ncoef.Array[index].Coef = Extensions.ReadInt16(RxBuf, ref offset, false);
             }
             for (int index = 0; index < Ncoef.Length; index++)
             {
-                Ncoef.Array[index].Shf = Extensions.ReadInt16(RxBuf, ref nx12, false);
+                Ncoef.Array[index].Shf = Extensions.ReadInt16(RxBuf, ref offset, false);
             }
             for (int index = 0; index < Pcoef.Length; index++)
             {
-                Pcoef.Array[index].Coef = Extensions.ReadInt16(RxBuf, ref nx12, false);
+                Pcoef.Array[index].Coef = Extensions.ReadInt16(RxBuf, ref offset, false);
             }
             for (int index = 0; index < Pcoef.Length; index++)
             {
-                Pcoef.Array[index].Shf = Extensions.ReadInt16(RxBuf, ref nx12, false);
+                Pcoef.Array[index].Shf = Extensions.ReadInt16(RxBuf, ref offset, false);
             }
         }
 
@@ -404,15 +404,15 @@ namespace IxdeDex.Communication.SOLVETROProtocol
         {
         }
 
-        public stc_Frm_Var_VarGainN(byte[] RxBuf, int nx12)
+        public stc_Frm_Var_VarGainN(byte[] RxBuf, int offset)
         {
-            GLowerRef = Extensions.ReadInt16(RxBuf, ref nx12, false);
-            GLowerGain = Extensions.ReadInt16(RxBuf, ref nx12, false);
-            GIntermRef = Extensions.ReadInt16(RxBuf, ref nx12, false);
-            GIntermGain = Extensions.ReadInt16(RxBuf, ref nx12, false);
-            GUpperRef = Extensions.ReadInt16(RxBuf, ref nx12, false);
-            GUpperGain = Extensions.ReadInt16(RxBuf, ref nx12, false);
-            NSide.CurvType = (en_Frm_var_NoGainType)Extensions.ReadInt16(RxBuf, ref nx12, false);
+            GLowerRef = Extensions.ReadInt16(RxBuf, ref offset, false);
+            GLowerGain = Extensions.ReadInt16(RxBuf, ref offset, false);
+            GIntermRef = Extensions.ReadInt16(RxBuf, ref offset, false);
+            GIntermGain = Extensions.ReadInt16(RxBuf, ref offset, false);
+            GUpperRef = Extensions.ReadInt16(RxBuf, ref offset, false);
+            GUpperGain = Extensions.ReadInt16(RxBuf, ref offset, false);
+            NSide.CurvType = (en_Frm_var_NoGainType)Extensions.ReadInt16(RxBuf, ref offset, false);
             // The point arrays are created here with three entries each. GetBytes needs them
             // non-null, so a default-constructed instance must have them set first.
             NSide.x = new short[3];
@@ -421,35 +421,35 @@ namespace IxdeDex.Communication.SOLVETROProtocol
             PSide.y = new short[3];
             for (int index = 0; index < NSide.x.Length; index++)
             {
-                NSide.x[index] = Extensions.ReadInt16(RxBuf, ref nx12, false);
+                NSide.x[index] = Extensions.ReadInt16(RxBuf, ref offset, false);
             }
             for (int index = 0; index < NSide.y.Length; index++)
             {
-                NSide.y[index] = Extensions.ReadInt16(RxBuf, ref nx12, false);
+                NSide.y[index] = Extensions.ReadInt16(RxBuf, ref offset, false);
             }
             for (int index = 0; index < NSide.Scoef.Length; index++)
             {
-                NSide.Scoef.Array[index].Coef = Extensions.ReadInt16(RxBuf, ref nx12, false);
+                NSide.Scoef.Array[index].Coef = Extensions.ReadInt16(RxBuf, ref offset, false);
             }
             for (int index = 0; index < NSide.Scoef.Length; index++)
             {
-                NSide.Scoef.Array[index].Shf = Extensions.ReadInt16(RxBuf, ref nx12, false);
+                NSide.Scoef.Array[index].Shf = Extensions.ReadInt16(RxBuf, ref offset, false);
             }
             for (int index = 0; index < PSide.x.Length; index++)
             {
-                PSide.x[index] = Extensions.ReadInt16(RxBuf, ref nx12, false);
+                PSide.x[index] = Extensions.ReadInt16(RxBuf, ref offset, false);
             }
             for (int index = 0; index < NSide.y.Length; index++)
             {
-                PSide.y[index] = Extensions.ReadInt16(RxBuf, ref nx12, false);
+                PSide.y[index] = Extensions.ReadInt16(RxBuf, ref offset, false);
             }
             for (int index = 0; index < NSide.Scoef.Length; index++)
             {
-                PSide.Scoef.Array[index].Coef = Extensions.ReadInt16(RxBuf, ref nx12, false);
+                PSide.Scoef.Array[index].Coef = Extensions.ReadInt16(RxBuf, ref offset, false);
             }
             for (int index = 0; index < NSide.Scoef.Length; index++)
             {
-                PSide.Scoef.Array[index].Shf = Extensions.ReadInt16(RxBuf, ref nx12, false);
+                PSide.Scoef.Array[index].Shf = Extensions.ReadInt16(RxBuf, ref offset, false);
             }
         }
 

@@ -10,7 +10,7 @@ namespace IxdeDex.Communication.SOLVETROProtocol
 
         public GetParamsTableMessage(int msgIdExtender, en_CfgTabID tableId)
         {
-            MessageType = (en_CFG_MsgType)(ushort)(81 + msgIdExtender);
+            MessageType = (en_CFG_MsgType)(ushort)((int)en_CFG_MsgType.MSG_CFG_PAR_TAB_REQ + msgIdExtender);
             TableId = tableId;
             Data = new byte[] { (byte)tableId };
         }

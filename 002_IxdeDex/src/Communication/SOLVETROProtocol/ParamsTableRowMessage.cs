@@ -79,7 +79,7 @@ namespace IxdeDex.Communication.SOLVETROProtocol
 
             // Types above 16 carry their real value after the description, length-prefixed. For
             // other types the slot value read earlier is used.
-            if ((int)TableRow.VarType > 16)
+            if ((int)TableRow.VarType > (int)en_CfgVarType.FRM_VAR_TP_STRUCT)
             {
                 TableRow.VariableValue = VariableValue.Read(TableRow.VarType, Data, ref position);
             }

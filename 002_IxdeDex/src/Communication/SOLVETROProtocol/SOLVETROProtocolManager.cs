@@ -65,20 +65,17 @@ namespace IxdeDex.Communication.SOLVETROProtocol
         /// </summary>
         public ComResult ConnectLinBus(string port)
         {
-            var res = Channel.Connect(port, 19200, 8, Parity.None, StopBits.One);
-            return res;
+            return Channel.Connect(port, 19200, 8, Parity.None, StopBits.One);
         }
 
         public ComResult ConnectSTBoot(string port)
         {
-            var res = Channel.Connect(port, 19200, 8, Parity.None, StopBits.One);
-            return res;
+            return Channel.Connect(port, 19200, 8, Parity.None, StopBits.One);
         }
 
         public ComResult ConnectUart(string port, int baud, int dataBits, Parity parity = Parity.None, StopBits stopBits = StopBits.One)
         {
-            var res = Channel.Connect(port, baud, dataBits, parity, stopBits);
-            return res;
+            return Channel.Connect(port, baud, dataBits, parity, stopBits);
         }
 
         /// <summary>
@@ -375,14 +372,14 @@ namespace IxdeDex.Communication.SOLVETROProtocol
                 {
                     // An empty string value counts as success whether or not an acknowledgement
                     // arrives.
-                    var readAriState = param.VarType == en_CfgVarType.FRM_VAR_TP_STRING && param.Val_Var_String.Length < 1;
+                    var writeAccepted = param.VarType == en_CfgVarType.FRM_VAR_TP_STRING && param.Val_Var_String.Length < 1;
 
 
                     var res = await ReceiveOneAsync(TimeSpan.FromMilliseconds(450));
 
-                    readAriState = readAriState || (res.Successful && res.Result is SetParamValueReplyMessage);
+                    writeAccepted = writeAccepted || (res.Successful && res.Result is SetParamValueReplyMessage);
 
-                    if (readAriState)
+                    if (writeAccepted)
                     {
                         return ComResult.SuccessfulResult();
                     }
@@ -390,16 +387,15 @@ namespace IxdeDex.Communication.SOLVETROProtocol
                     {
                         // Gives a late acknowledgement a second, 50 ms chance before the write is
                         // reported as failed.
-                        ComResult<SOLVETROMessage> res1 = null;
-                        res1 = await ReceiveOneAsync(TimeSpan.FromMilliseconds(50));
-                        readAriState = readAriState || (res1.Successful && res1.Result is SetParamValueReplyMessage);
-                        if (readAriState)
+                        ComResult<SOLVETROMessage> lateReply = await ReceiveOneAsync(TimeSpan.FromMilliseconds(50));
+                        writeAccepted = writeAccepted || (lateReply.Successful && lateReply.Result is SetParamValueReplyMessage);
+                        if (writeAccepted)
                         {
                             return ComResult.SuccessfulResult();
                         }
                         else
                         {
-                            return ComResult.FromError($"SetParamValue failed. {res.ErrorMessage} {res1?.ErrorMessage}");
+                            return ComResult.FromError($"SetParamValue failed. {res.ErrorMessage} {lateReply?.ErrorMessage}");
                         }
 
                     }
@@ -453,8 +449,7 @@ namespace IxdeDex.Communication.SOLVETROProtocol
         public async Task<ComResult> SetTracesAsync(ParamID[] traces, int sampleTime)
         {
             var message = new SetTracesMessage(traces, (short)sampleTime);
-            var r = await SendAndReceive(message);
-            return r;
+            return await SendAndReceive(message);
         }
 
 
@@ -467,22 +462,22 @@ namespace IxdeDex.Communication.SOLVETROProtocol
         {
             ComResult<TraceSamples[]> ret = null;
 
-            var tmp = Enumerable.Range(0, activeTracesCnt)
+            var traceBuffers = Enumerable.Range(0, activeTracesCnt)
                 .Select(ind => new TraceSamples(null, new NumericVariable[samplesCount]))
                 .ToArray();
             for (int sampleOffset = 0; sampleOffset < samplesCount && ret == null; sampleOffset += 16)
             {
-                for (int t = 0; t < tmp.Length && ret == null; t++)
+                for (int t = 0; t < traceBuffers.Length && ret == null; t++)
                 {
                     var res = await GetActiveTraceSamplesInternal(t, sampleOffset);
                     if (res.Successful)
                     {
-                        tmp[t].Id = res.Result.Id;
+                        traceBuffers[t].Id = res.Result.Id;
 
                         // Clips the copy so that a full 16-sample reply never writes past the end
                         // of the destination array.
-                        var v = Math.Min(tmp[t].Items.Length - sampleOffset, res.Result.Items.Length);
-                        Array.Copy(res.Result.Items, 0, tmp[t].Items, sampleOffset, v);
+                        var copyCount = Math.Min(traceBuffers[t].Items.Length - sampleOffset, res.Result.Items.Length);
+                        Array.Copy(res.Result.Items, 0, traceBuffers[t].Items, sampleOffset, copyCount);
                     }
                     else
                     {
@@ -492,7 +487,7 @@ namespace IxdeDex.Communication.SOLVETROProtocol
             }
             // Success only when every block of every trace arrived. If activeTracesCnt is 0, no
             // request is sent and the result is an empty array.
-            if (ret == null) ret = ComResult<TraceSamples[]>.FromResult(tmp);
+            if (ret == null) ret = ComResult<TraceSamples[]>.FromResult(traceBuffers);
 
             return ret;
         });
@@ -747,18 +742,14 @@ namespace IxdeDex.Communication.SOLVETROProtocol
         {
             var msgToSend = new SOLVETROMessage(msgType);
 
-            var res = await SendAndReceive(msgToSend, ms_timeout, lockKey);
-
-            return res;
+            return await SendAndReceive(msgToSend, ms_timeout, lockKey);
         }
 
         private async Task<ComResult> SendAndReceive(en_CFG_MsgType msgType, en_CFG_MsgType successType, int ms_timeout = 200)
         {
             var msgToSend = new SOLVETROMessage(msgType);
 
-            var res = await SendAndReceive(msgToSend, successType, ms_timeout);
-
-            return res;
+            return await SendAndReceive(msgToSend, successType, ms_timeout);
         }
 
         /// <summary>
@@ -908,7 +899,7 @@ namespace IxdeDex.Communication.SOLVETROProtocol
         /// </summary>
         async Task<ComResult> StartOperation(Func<Task<ComResult>> operation, Guid lockKey = default(Guid))
         {
-            var lockReleased = false;
+            var semaphoreTaken = false;
 
             try
             {
@@ -916,7 +907,7 @@ namespace IxdeDex.Communication.SOLVETROProtocol
                 // deadlock, since the holder already owns the single slot.
                 if (lockKey != LockKey)
                 {
-                    lockReleased = true;
+                    semaphoreTaken = true;
                     await Semaphore.WaitAsync();
                 }
 
@@ -929,9 +920,7 @@ namespace IxdeDex.Communication.SOLVETROProtocol
                 // bootloader reads one reply in parts and sends one packet in parts.
                 if (lockKey != LockKey) await Channel.ClearBuffers(5);
 
-                var operationResult = await operation();
-
-                return operationResult;
+                return await operation();
 
             }
             catch (Exception ex)
@@ -942,7 +931,7 @@ namespace IxdeDex.Communication.SOLVETROProtocol
             }
             finally
             {
-                if (lockReleased)
+                if (semaphoreTaken)
                 {
                     Semaphore.Release();
                 }
@@ -956,13 +945,13 @@ namespace IxdeDex.Communication.SOLVETROProtocol
         /// </summary>
         async Task<ComResult<T>> StartOperation<T>(Func<Task<ComResult<T>>> operation, Guid lockKey = default(Guid))
         {
-            var lockReleased = false;
+            var semaphoreTaken = false;
 
             try
             {
                 if (lockKey != LockKey)
                 {
-                    lockReleased = true;
+                    semaphoreTaken = true;
                     await Semaphore.WaitAsync();
                 }
 
@@ -971,9 +960,7 @@ namespace IxdeDex.Communication.SOLVETROProtocol
                 if (!Channel.Connected) Channel.ConnectRecover();
                 if (lockKey != LockKey) await Channel.ClearBuffers(5);
 
-                var operationResult = await operation();
-
-                return operationResult;
+                return await operation();
                 
 
             }
@@ -983,7 +970,7 @@ namespace IxdeDex.Communication.SOLVETROProtocol
             }
             finally
             {
-                if (lockReleased)
+                if (semaphoreTaken)
                 {
                     Semaphore.Release();
                 }

@@ -8,7 +8,7 @@ namespace IxdeDex.Communication.SOLVETROProtocol
         {
             // Types above 16 use the structure set request and the rest use the plain one,
             // matching the length-prefix split in VariableValue.Read.
-            if ((int)parRow.VarType > 16)
+            if ((int)parRow.VarType > (int)en_CfgVarType.FRM_VAR_TP_STRUCT)
             {
                 MessageType = en_CFG_MsgType.MSG_CFG_PAR_STC_SET_REQ;
             }

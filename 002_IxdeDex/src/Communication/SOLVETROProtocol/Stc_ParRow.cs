@@ -359,7 +359,7 @@ namespace IxdeDex.Communication.SOLVETROProtocol
         /// </summary>
         public Stc_ParRow Clone()
         {
-            Stc_ParRow row = new Stc_ParRow()
+            return new Stc_ParRow()
             {
                 TabType = TabType,
                 AddInfo = AddInfo,
@@ -380,8 +380,6 @@ namespace IxdeDex.Communication.SOLVETROProtocol
                 print = print,
                 Units = new ClsHwCom_Unit(VarType, Format, Dec, Min, Max)
             };
-
-            return row;
         }
 
         /// <summary>

@@ -13,7 +13,7 @@ namespace IxdeDex.Communication.SOLVETROProtocol
         {
             IConfigVariable variable;
             int length;
-            if ((int)varType > 16)
+            if ((int)varType > (int)en_CfgVarType.FRM_VAR_TP_STRUCT)
             {
                 // The length byte is consumed here, so the constructors below receive the offset
                 // of the payload itself.
