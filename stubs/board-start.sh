@@ -7,7 +7,7 @@
 # Usage: stubs/board-start.sh [version string] [n|none]   (BOARD_DIR: where the pty links and log go)
 set -eu
 version=${1:-OBE50_FW_v40.03.02}; n=${2:-3}
-stubs=$(cd "$(dirname "$0")" && pwd); repo=$(dirname "$stubs"); prog=$repo/001_SolneBex/src/bin/Debug
+stubs=$(cd "$(dirname "$0")" && pwd); repo=$(dirname "$stubs"); prog=$repo/SolneBex/bin/Debug
 dir=${BOARD_DIR:-/tmp/board-standin}; mkdir -p "$dir"
 shim=$stubs/ptyshim/ptyshim.so; exe=$stubs/BoardStandIn/bin/Debug/net48/BoardStandIn.exe
 [ "$shim" -nt "$stubs/ptyshim/ptyshim.c" ] || gcc -shared -fPIC -O2 -o "$shim" "$stubs/ptyshim/ptyshim.c" -ldl

@@ -1,7 +1,7 @@
 Imports System.Windows.Forms
 
 ''' <summary>
-''' Firmware update of STM32 boards as FrmBootUpdateST joins ClsHwCom and 002's
+''' Firmware update of STM32 boards as FrmBootUpdateST joins ClsHwCom and IxdeDex's
 ''' OBE50_STM_Bootloader: boot start at LIN address 0x41, the ST boot link, id and version, the file
 ''' check, the upload and the return to the application. Hex/stm-ok.Hex is a valid application,
 ''' Hex/stm-boot.Hex also writes into the bootloader's area.
