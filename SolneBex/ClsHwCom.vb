@@ -25,7 +25,6 @@ Public Class ClsHwCom
 #End Region
 
 #Region "State Parameter Scale"
-    Private Const LIN_MSG_ADDR As Integer = 64   'Communication version
     ''' <summary>
     ''' The low 7 bits carry the scale value and bit 7 a separate flag. Together the masks cover the
     ''' whole byte.
