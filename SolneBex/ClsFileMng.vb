@@ -155,10 +155,12 @@ Public Class ClsFileMng
 
         Try
             BF.Serialize(FS, LocalStoreApp)
-            FS.Close()
-            FS.Dispose()
         Catch ex As Exception
             Debug.Assert(False, "Exception while serializing configuration " & ex.Message)
+            MsgBox("Unable to save configuration " & Filename & " : " & ex.Message)
+        Finally
+            FS.Close()
+            FS.Dispose()
         End Try
 
         Dim jsonSerializeSettings As New Newtonsoft.Json.JsonSerializerSettings With {
@@ -249,6 +251,7 @@ Public Class ClsFileMng
             BF.Serialize(FS, ParAR)
         Catch ex As Exception
             Debug.Assert(False, "Config serialization failed.")
+            MsgBox("Unable to save " & Filename & " : " & ex.Message)
         Finally
             FS.Close()
             FS.Dispose()
@@ -265,9 +268,11 @@ Public Class ClsFileMng
         End Try
         Try
             BF.Serialize(FS, MonAR)
+        Catch ex As Exception
+            MsgBox("Unable to save " & Filename & " : " & ex.Message)
+        Finally
             FS.Close()
             FS.Dispose()
-        Catch ex As Exception
 
         End Try
     End Sub
@@ -329,6 +334,8 @@ Public Class ClsFileMng
                     BF.Binder = New LegacyTyesResolver()
                     Deserialized = BF.Deserialize(FSM)
                 Catch exEx As Exception
+                    FSM.Close()
+                    FSM.Dispose()
                     Return (eFileResult.FILEERROR)
                 End Try
             End Try
@@ -417,7 +424,9 @@ Public Class ClsFileMng
         sfd_save.CreatePrompt = False
         sfd_save.Title = "Save SolneBex Set"
         If (sfd_save.ShowDialog() = DialogResult.OK) Then
-            StoreByFileName(sfd_save.FileName, Recpa)
+            If Not StoreByFileName(sfd_save.FileName, Recpa) Then
+                MsgBox("Unable to save " & sfd_save.FileName)
+            End If
 
         End If
     End Sub
@@ -486,14 +495,15 @@ Public Class ClsFileMng
         Dim conversionAvailable As Boolean = Not IsNothing(convertedSet)
         Dim handleReportAnswer As DialogResult = HandleParametersIncompatibility(report, conversionAvailable)
 
-        If handleReportAnswer = DialogResult.Retry Then
+        Dim useConverted As Boolean = (handleReportAnswer = DialogResult.Retry)
+        If useConverted Then
             Dim report2 = onBoardImported.CheckCompatibility(convertedSet, tabs, byIndex)
             handleReportAnswer = HandleParametersIncompatibility(report2, False)
 
         End If
 
         If handleReportAnswer = DialogResult.OK Then
-            If convertedSet Is Nothing Then
+            If Not useConverted Then
                 convertedSet = loadedImported
             End If
             onBoardImported.CopyValuesFrom(convertedSet, tabs, byIndex)
