@@ -169,7 +169,7 @@ Public Class CltTraceGph
     ' Clear acquired NeTValve List
     Public Sub ListClear()
 
-        ReDim _TraceRow(0)
+        ReDim _TraceRow(-1)
         For Each TraceClt As CrlMonitorElm In _TraceClt
             TraceClt.ListClear()
         Next
@@ -347,9 +347,9 @@ Public Class CltTraceGph
     Private Sub GetTracesParCalculate()
         Dim nActiveTraces As Integer
 
-        Dim tmpmax As Integer
-        Dim tmpmin As Integer
-        Dim scalediff As Integer
+        Dim tmpmax As Double
+        Dim tmpmin As Double
+        Dim scalediff As Double
 
         nActiveTraces = GetActiveTraces()
 
@@ -389,10 +389,10 @@ Public Class CltTraceGph
                     ' Get Max and Min auto - Works on real trace in memory
 
                     ' Get max val in Sample - Converted
-                    tmpmax = CInt(Trace.TraceRowReq.Trace.Units.Val(Trace.TraceRowReq.TraceSamples.Max))
+                    tmpmax = Trace.TraceRowReq.Trace.Units.Val(Trace.TraceRowReq.TraceSamples.Max)
 
                     ' Get min val in Sample  - Converted
-                    tmpmin = CInt(Trace.TraceRowReq.Trace.Units.Val(Trace.TraceRowReq.TraceSamples.Min))
+                    tmpmin = Trace.TraceRowReq.Trace.Units.Val(Trace.TraceRowReq.TraceSamples.Min)
                 End If
 
             Next
@@ -418,9 +418,14 @@ Public Class CltTraceGph
     Private Sub Btn_Start_Click(ByVal sender As System.Object, ByVal e As EventArgs) Handles Btn_Start.Click
         If Not (FrmMain.Instance.Ctlr_Userlevel_Main.UserLevel = Ctlr_Userlevel.enUI_Level.DEVELOPER) Then
             ' For non-developer users the period picks the mode: under 100 ms reads the device
-            ' buffer, 100 ms or more polls with Tmr_Monitor. Convert.ToInt16 throws on non-numeric
-            ' text or values above 32767.
-            If (Convert.ToInt16(Txb_Time.Text) < 100) Then
+            ' buffer, 100 ms or more polls with Tmr_Monitor. A period that is not a whole number
+            ' stops the start.
+            Dim period As Integer
+            If Not Integer.TryParse(Txb_Time.Text, period) Then
+                MsgBox("Data error, verify parameters", MsgBoxStyle.Critical)
+                Exit Sub
+            End If
+            If (period < 100) Then
                 Ckb_ReadBuffered.Checked = True
             Else
                 Ckb_ReadBuffered.Checked = False
@@ -470,7 +475,7 @@ Public Class CltTraceGph
             ' Logs exists only after a header was written, so the recorder is closed only in that
             ' case. Resetting the flag makes the next run start a new recorder with its own
             ' header.
-            If Ckb_Logs.Checked And Not (_LogHeadsToDo) Then
+            If Not (_LogHeadsToDo) Then
                 Logs.Close()
             End If
             _LogHeadsToDo = True
@@ -490,7 +495,7 @@ Public Class CltTraceGph
         End If
         ScaleSmapleCounter = 0
         Try
-            If Ckb_Logs.Checked And Not (_LogHeadsToDo) Then
+            If Not (_LogHeadsToDo) Then
                 Logs.Close()
             End If
             _LogHeadsToDo = True
