@@ -281,7 +281,7 @@ Public Class CrlMonitorElm
             Case Else
                 vl = Nothing
         End Select
-        TrcR.Trace.Atrib = TrcR.Trace.Atrib Or 128
+        TrcR.Trace.Atrib = TrcR.Trace.Atrib And &HFFFFFF7F
         If (IsNothing(vl) = False) Then
             For Each il As String() In vl
                 If ((il(0).TrimEnd(" "c) = TrcR.Trace.Name) And il(3).Contains(CardType)) Then
@@ -1418,7 +1418,7 @@ Public Class CrlMonitorElm
                                             result += "E12-spare3           :" + ((sampleVal And &H1000) > 0).ToString + vbNewLine
                                             result += "E13-spare4           :" + ((sampleVal And &H2000) > 0).ToString + vbNewLine
                                             result += "E14-spare5           :" + ((sampleVal And &H4000) > 0).ToString + vbNewLine
-                                            result += "E14-spare6           :" + ((sampleVal And &H8000) > 0).ToString + vbNewLine
+                                            result += "E15-spare6           :" + ((sampleVal And &H8000) > 0).ToString + vbNewLine
                                         End If
                                         result += "E16-Sol.A_NoConnected  :" + ((sampleVal And &H10000) > 0).ToString + vbNewLine
                                         If (FrmMain.Instance.Ctlr_Userlevel_Main.UserLevel > Ctlr_Userlevel.enUI_Level.DEVELOPER) Then
@@ -1652,6 +1652,7 @@ Public Class CrlMonitorElm
             End If
         Next
 
+        g.Dispose()
         senderComboBox.DropDownWidth = maxWidth
 
     End Sub
