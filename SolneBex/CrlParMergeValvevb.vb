@@ -336,7 +336,7 @@ Public Class CrlParMergeValvevb
                 If IsNothing(RecParSource.VersionFW) Then
                     Cbx_revFw_Ref.Items.Add("Fw Parameter - Old Format : No valid")
                 Else
-                    Cbx_revFw_Ref.Items.Add(Me.RecParDest.VersionFW + " - No")
+                    Cbx_revFw_Ref.Items.Add(vfw + " - No")
                 End If
                 Cbx_revFw_Ref.SelectedIndex = 0
                 Cbx_revFw_Ref.Enabled = False
@@ -361,9 +361,9 @@ Public Class CrlParMergeValvevb
         ' The suggested file name comes from whichever file OpenFileDialog1 opened last. That can
         ' be the source file if it was loaded after the destination.
         SaveFileDialog1.FileName = Path.GetFileName(OpenFileDialog1.FileName)
-        ' This stores RecParDest. In board mode the destination grid was filled from RecParBoard
-        ' instead.
-        FrmMain.Instance.FileMan.Store(SaveFileDialog1, RecParDest)
+        ' In board mode this stores RecParBoard, from which the destination grid was filled.
+        ' Otherwise it stores RecParDest.
+        FrmMain.Instance.FileMan.Store(SaveFileDialog1, If(Ckb_Board.Checked, RecParBoard, RecParDest))
     End Sub
 
     ''' <summary>
@@ -375,6 +375,11 @@ Public Class CrlParMergeValvevb
         Dim DestIndx As Integer = -1
         Dim SourceIndx As Integer = -1
         Dim FactorIndx As Integer = -1
+
+        If Cbx_revFw_Dest.SelectedIndex < 0 Then
+            MsgBox("Select the destination firmware first !")
+            Exit Sub
+        End If
 
         Dim oldBackClr As Object
         oldBackClr = sender.BackColor
@@ -390,8 +395,8 @@ Public Class CrlParMergeValvevb
         Dim IsV16k As Boolean = (Cbx_BootType.SelectedIndex = ClsHwCom.En_EE_SizeHole.EE_16K)
 
         ' The destination combo is filled from _Obe10_Vers_List with its header row included, so
-        ' SelectedIndex is used directly as the row index. A selection of -1 throws here, before
-        ' any Try.
+        ' SelectedIndex is used directly as the row index. A selection of -1 is rejected at the
+        ' start.
         Dim NameCbx As String = _Obe10_Vers_List(Cbx_revFw_Dest.SelectedIndex)(IIf(IsV16k, 1, 2)).Replace(vbTab, " ").TrimEnd(" ")
 
         Dim nameFw As String = ""
@@ -478,7 +483,9 @@ Public Class CrlParMergeValvevb
             Next
         End If
 
-
+        If err Then
+            MsgBox("Some parameters were not converted !")
+        End If
 
         sender.BackColor = oldBackClr
         Btn_Save_Dest.Enabled = True
@@ -529,6 +536,10 @@ Public Class CrlParMergeValvevb
                     err = True
                 End Try
             Next
+
+        If err Then
+            MsgBox("Some parameters were not copied !")
+        End If
 
         sender.BackColor = oldBackClr
         Btn_Save_Dest.Enabled = True
