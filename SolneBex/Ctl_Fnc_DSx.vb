@@ -82,7 +82,6 @@ Public Class Ctl_Fnc_DSx
             Catch ex As Exception
                 bMxMode = en_BoardMxMode.Unknow
             End Try
-            bMxMode = en_BoardMxMode._2S
         End If
         ' Every case sets Visible, Title and Enabled on all twelve fields, so a reload fully
         ' replaces the previous layout. A field added later must be set in each case, or it keeps
