@@ -65,7 +65,7 @@ Public Class Ctl_Fnc_EDM_J
     Private M_R1_Final As String = "R1_Final"
     Private M_R2_Final As String = "R2_Final"
     Private M_CH0_HWCal As String = "CH0_HWCal"
-    Private M_CH2_HWCal As String = "CH0_HWCal"
+    Private M_CH2_HWCal As String = "CH2_HWCal"
 #End Region
 
 #End Region '********************************************* Property Definition
@@ -211,7 +211,7 @@ Public Class Ctl_Fnc_EDM_J
             M_R1_Final = "R1_Final"
             M_R2_Final = "R2_Final"
             M_CH0_HWCal = "CH0_HWCal"
-            M_CH2_HWCal = "CH0_HWCal"
+            M_CH2_HWCal = "CH2_HWCal"
         Else
         End If
 
