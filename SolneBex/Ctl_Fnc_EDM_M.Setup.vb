@@ -106,7 +106,7 @@ Partial Public Class Ctl_Fnc_EDM_M
     Private M_R2_Final As String = "R2_Final"
 
     Private M_CH0_HWCal As String = "CH0_HWCal"
-    Private M_CH2_HWCal As String = "CH0_HWCal"
+    Private M_CH2_HWCal As String = "CH2_HWCal"
 #Region "View or Hide Element from User Level definition"
 
     Public Sub SetUserLevel(ByVal Clt_UIlevel As Ctlr_Userlevel)
