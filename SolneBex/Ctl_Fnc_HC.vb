@@ -282,6 +282,8 @@ Public Class Ctl_Fnc_HC
 
             Try
                 If Not IsNothing(_CtrlMonitor) Then
+                    _CtrlMonitor.RemoveControl(CrlMonitorElmRef)
+                    _CtrlMonitor.RemoveControl(CrlMonitorElmTrs)
                     _CtrlMonitor.RemoveControl(CrlMonitorElmCil)
                 End If
             Catch ex As Exception
