@@ -124,7 +124,7 @@ Public Class CtrlParam_Elm
                     Case en_Frm_var_type.SEL_TYPE_4_20MA, en_Frm_var_type.SEL_TYPE_4_12_20MA, en_Frm_var_type.SEL_TYPE_10_10MA, en_Frm_var_type.SEL_TYPE_USER_I
                         _if_K_convert = 2 / 1000.0
                         _if_Off_convert = 0
-                        _if_PhisicalType = enStrcSignType.Voltage
+                        _if_PhisicalType = enStrcSignType.Current
                 End Select
                 _if_IsNumeric = True
             Case enStrcScale.Offset
@@ -153,7 +153,7 @@ Public Class CtrlParam_Elm
                         _Max = 3000 / 10 ^ _Dec
                         _Val = _Parm.Val_Var_Scal.off * _Kk / 10 ^ _Dec
                         Txb_PValue.Text = FormatNumber(_Val, _Dec)
-                        _if_Bias = "5+"
+                        _if_Bias = "5+-"
                         _Prefix = "5+-"
                         _if_Off_convert = 5
                         _if_PhisicalType = enStrcSignType.Voltage
@@ -383,6 +383,7 @@ Public Class CtrlParam_Elm
     ''' </summary>
     Public Overloads Sub Init_param(ByVal CrlPm As CrlParam, ByVal pName As String, ByVal mask As Integer, ByVal StrDesc As String())
 
+        InitDone = False
         modrun = False
         _CrlPm = CrlPm
         Dim rif As Stc_ParRow = CrlPm.SearchParam(pName)
