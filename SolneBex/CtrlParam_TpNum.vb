@@ -86,6 +86,7 @@ Public Class CtrlParam_TpNum : Inherits CtrlParam_Tp
     Txt_Min.Text = FormatNumber(_Min, _Dec)
     Txt_Max.Text = FormatNumber(_Max, _Dec)
     _Val = Val
+    modrun = False
   End Function
 
   Public Function ToConverted() As String
