@@ -191,20 +191,11 @@ Public Class CtrlParam_TpVarGainN
             Return _Val
         End Get
         Set(value As stc_Frm_Var_VarGainN)
-            ' _Val is replaced before the combos change. Changing SelectedIndex can fire
-            ' SelectedIndexChanged, which writes the curve type into _Val and raises ValChange.
-            ' Curve types above the item count leave the selection as it is.
+            ' _Val, the boxes and the working values are filled before the combos change. Changing
+            ' SelectedIndex can fire SelectedIndexChanged, which refits from them, writes the curve
+            ' type into _Val and raises ValChange. A curve type with no combo item leaves the
+            ' selection as it is.
             _Val = value
-            If Cbx_NCurveType.Items.Count < value.NSide.CurvType Then
-                'Not possible
-            Else
-                Cbx_NCurveType.SelectedIndex = value.NSide.CurvType
-            End If
-            If Cbx_PCurveType.Items.Count < value.PSide.CurvType Then
-                'Not possible
-            Else
-                Cbx_PCurveType.SelectedIndex = value.PSide.CurvType
-            End If
             Txb_GainMax.Text = value.GIntermGain
             Txb_GainNmin.Text = value.GLowerGain
             Txb_GainPmin.Text = value.GUpperGain
@@ -222,6 +213,16 @@ Public Class CtrlParam_TpVarGainN
             VPpoint = value.PSide.y(1)
             Txb_NVpoint.Text = value.NSide.y(1)
             Txb_PVpoint.Text = value.PSide.y(1)
+            If Cbx_NCurveType.Items.Count <= value.NSide.CurvType Then
+                'Not possible
+            Else
+                Cbx_NCurveType.SelectedIndex = value.NSide.CurvType
+            End If
+            If Cbx_PCurveType.Items.Count <= value.PSide.CurvType Then
+                'Not possible
+            Else
+                Cbx_PCurveType.SelectedIndex = value.PSide.CurvType
+            End If
 
             modrunGainMax = False
             modrunGainNmin = False
@@ -1316,6 +1317,7 @@ Public Class CtrlParam_TpVarGainN
         If Not IsNumeric(tbox.Text) Then
             If tbox.Text = "" Then
                 parameter = 0
+                tbox.Text = "0"
             Else
                 tbox.Text = parameter
                 Exit Sub
@@ -1425,18 +1427,18 @@ Public Class CtrlParam_TpVarGainN
                                 If RefPointN_X.Length > 6 Then
                                     If index = 3 Then
                                         objectToMove.foundedOnject = variablesToControl.vnpoint
-                                        objectToMove.minimum = -NstepN
-                                        objectToMove.maximum = 0
+                                        objectToMove.minimum = fnc_x(-NstepN)
+                                        objectToMove.maximum = fnc_x(0)
                                     ElseIf index = 10 Then
                                         objectToMove.foundedOnject = variablesToControl.vppoint
-                                        objectToMove.minimum = 0
-                                        objectToMove.maximum = NstepP
+                                        objectToMove.minimum = fnc_x(0)
+                                        objectToMove.maximum = fnc_x(NstepP)
                                     End If
                                 ElseIf index = 3 Then
 
                                     objectToMove.foundedOnject = variablesToControl.vppoint
-                                    objectToMove.minimum = 0
-                                    objectToMove.maximum = NstepP
+                                    objectToMove.minimum = fnc_x(0)
+                                    objectToMove.maximum = fnc_x(NstepP)
 
                                 End If
 
@@ -1502,7 +1504,7 @@ Public Class CtrlParam_TpVarGainN
             Case variablesToControl.vppoint
                 Return VPpoint
             Case variablesToControl.vnpoint
-                Return -VNpoint
+                Return VNpoint
             Case variablesToControl.gain_max
                 Return Gain_Max
             Case variablesToControl.gain_pmin
@@ -1521,8 +1523,18 @@ Public Class CtrlParam_TpVarGainN
     End Function
 
     ''' <summary>
-    ''' During a drag every move applies the clamped cursor value without raising ValChange. Abs
-    ''' turns positions left of zero into positive values.
+    ''' Converts an error-axis position to the V-point percentage of the side being dragged.
+    ''' </summary>
+    Private Function XToVpoint(ByVal x As Double) As Double
+        If objectToMove.foundedOnject = variablesToControl.vnpoint Then
+            Return (Error_Center - x) * 100 / Error_SpanN
+        End If
+        Return (x - Error_Center) * 100 / Error_SpanP
+    End Function
+
+    ''' <summary>
+    ''' During a drag every move applies the clamped cursor value without raising ValChange.
+    ''' Horizontal positions are turned into V-point percentages.
     ''' </summary>
     Private Sub Cht_Gain_MouseMove(sender As Object, e As MouseEventArgs) Handles Cht_Gain.MouseMove
         If Not mPreview Then
@@ -1536,19 +1548,19 @@ Public Class CtrlParam_TpVarGainN
                 With objectToMove
                     If .Direction = direction.horizontal Then
                         If xPos > .maximum Then
-                            SetVariableToControl(Abs(CInt(.maximum)), False)
+                            SetVariableToControl(XToVpoint(.maximum), False)
                         ElseIf xPos < .minimum Then
-                            SetVariableToControl(Abs(CInt(.minimum)), False)
+                            SetVariableToControl(XToVpoint(.minimum), False)
                         Else
-                            SetVariableToControl(Abs(xPos), False)
+                            SetVariableToControl(XToVpoint(xPos), False)
                         End If
                     ElseIf .Direction = direction.vetical Then
                         If yPos > .maximum Then
-                            SetVariableToControl(Abs(CInt(.maximum)), False)
+                            SetVariableToControl(CInt(.maximum), False)
                         ElseIf yPos < .minimum Then
-                            SetVariableToControl(Abs(CInt(.minimum)), False)
+                            SetVariableToControl(CInt(.minimum), False)
                         Else
-                            SetVariableToControl(Abs(yPos), False)
+                            SetVariableToControl(yPos, False)
                         End If
 
                     End If
@@ -1578,6 +1590,7 @@ Public Class CtrlParam_TpVarGainN
             Dim xPos As Double = Me.Cht_Gain.ChartAreas(0).CursorX.Position
             Dim yPos As Double = Me.Cht_Gain.ChartAreas(0).CursorY.Position
 
+            objectToMove.foundedOnject = variablesToControl.none
             FindObject(xPos, yPos)
 
 
