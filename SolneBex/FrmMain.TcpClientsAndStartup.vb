@@ -122,7 +122,7 @@ Partial Public Class FrmMain
             If FileMan.StoreByFileName(e.NameFile, Me.RecParAR) Then
                 If e.Create_PDF Then
                     Dim pdf = New PdfPrint(Me)
-                    pdf.PrintPdf(Me.RecParAR, True, e.NameFile.Replace(".amt", ".pdf"))
+                    pdf.PrintPdf(Me.RecParAR, True, IO.Path.ChangeExtension(e.NameFile, ".pdf"))
                 End If
                 e.Res = SendEventArgsClsSrv.enResult.OK
             Else
@@ -201,7 +201,7 @@ Partial Public Class FrmMain
                 i = i + 1
             End While
             If vchk = False Then
-                MsgBox(String.Format("Unable to send all parameters, {0}/{1} sent", i, Me.RecParAR.Param.ParmList.Length))
+                MsgBox(String.Format("Unable to send all parameters, {0}/{1} sent", i - 1, Me.RecParAR.Param.ParmList.Length))
                 e.Res = SendEventArgsClsSrv.enResult.NOTOK
                 Return
             End If
@@ -209,6 +209,8 @@ Partial Public Class FrmMain
             vchk = vchk And CrlComm.vCom.Cmd_UpdateParAll()
             If vchk = False Then
                 MsgBox("Cmd_UpdateParAll failed")
+                e.Res = SendEventArgsClsSrv.enResult.NOTOK
+                Return
             End If
             Select Case e.StoreType
                 Case ClsHwCom.en_Store.enSTORE_USER, ClsHwCom.en_Store.enSTORE_FACTORY, ClsHwCom.en_Store.enSTORE_CALIB
@@ -287,6 +289,7 @@ Partial Public Class FrmMain
                 Icon = My.Resources.Remote
                 Nfy.Icon = My.Resources.Remote
                 Nfy.Visible = True
+                Nfy_Remote = Nfy
                 Me.Text = Me.Text & " : Remote"
                 BackColor = Color.Aquamarine
             Case My.MyApplication.En_AppRunMode.USE_REMOTE
@@ -402,6 +405,7 @@ Partial Public Class FrmMain
     End Sub
 
     Private WithEvents SrvService As clsTCPservice
+    Private Nfy_Remote As NotifyIcon
 
     Private Sub FrmMain_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Try
@@ -410,6 +414,12 @@ Partial Public Class FrmMain
             End If
         Catch ex As Exception
         End Try
+
+        If Nfy_Remote IsNot Nothing Then
+            Nfy_Remote.Visible = False
+            Nfy_Remote.Dispose()
+            Nfy_Remote = Nothing
+        End If
 
         System.Diagnostics.Process.GetCurrentProcess.Kill()
     End Sub
