@@ -168,9 +168,9 @@ Partial Public Class FrmMain
             CtrlStatusBar1.SetProgress("Writing parameters", ProcCnt, False)
         End While
         If ResultAllOp = False Then
-            ' ProcCnt is incremented before the loop test, so it includes the write that failed.
-            ' If the 3rd of 40 fails, the text reads "3/40".
-            MsgBox(String.Format("Unable to send all parameters, {0}/{1} sent", ProcCnt, RecParAR.Param.ParmList.Length))
+            ' ProcCnt is incremented before the loop test, so it includes the write that failed and
+            ' one is subtracted. If the 3rd of 40 fails, the text reads "2/40".
+            MsgBox(String.Format("Unable to send all parameters, {0}/{1} sent", ProcCnt - 1, RecParAR.Param.ParmList.Length))
         End If
 
         'VEr 4.1.0.7: messa qui il ripristino dei valori 
@@ -461,7 +461,10 @@ Partial Public Class FrmMain
         File_Amt &= "_" & Format(Now(), "yy") & DateWeek
         File_Amt &= ".amt"
 
-        FileMan.StoreByFileName(File_Amt, RecParAR)
+        If Not FileMan.StoreByFileName(File_Amt, RecParAR) Then
+            MsgBox("Unable to save " & File_Amt)
+            Exit Sub
+        End If
         pdf = New PdfPrint(Me)
         ' The PDF report goes next to the .amt file with the same base name.
         pdf.PrintPdf(RecParAR, True, File_Amt.Replace(".amt", ".pdf"))
