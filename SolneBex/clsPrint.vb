@@ -28,8 +28,8 @@ Public Class ClsPrint
 
   Public Function FnzImpostaStampanteDefault(ByVal PrinterName As String) As Boolean
 
-    Dim searcher As New ManagementObjectSearcher("Select * from Win32_Printer")
-    Dim printers As ManagementObjectCollection = searcher.[Get]()
+    Using searcher As New ManagementObjectSearcher("Select * from Win32_Printer")
+    Using printers As ManagementObjectCollection = searcher.[Get]()
     Dim printer As ManagementObject
     Dim RC = False
 
@@ -42,6 +42,8 @@ Public Class ClsPrint
     Next
 
     Return RC
+    End Using
+    End Using
 
   End Function
 
