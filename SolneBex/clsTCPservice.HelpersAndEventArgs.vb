@@ -44,7 +44,6 @@ Partial Public Class clsTCPservice
                 Else
                     Result = "NO; Set_Application_off No Write; " & Varf(0) & " = " & Varf(1) & "; " & Parm.off.ToString
                 End If
-                Result = "OK; Set_Application_off; " & Varf(0) & " = " & Varf(1) & "; " & Parm.off.ToString
             Else
                 Result = "NO; Set_Application_off; " & Varf(0) & " = " & Varf(1) & " ; No Monitor"
             End If
@@ -90,7 +89,6 @@ Partial Public Class clsTCPservice
                 Else
                     Result = "NO; Set_Application_off No Write; " & Varf(0) & " = " & Varf(1) & "; " & Parm.off.ToString
                 End If
-                Result = "OK; Set_Application_off; " & Varf(0) & " = " & Varf(1) & "; " & Parm.off.ToString
             Else
                 Result = "NO; Set_Application_off; " & Varf(0) & " = " & Varf(1) & " ; No Monitor"
             End If
