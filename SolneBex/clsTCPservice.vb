@@ -156,6 +156,8 @@ Partial Public Class clsTCPservice
     'ListenForClients
     Private Shared clientThreads() As Thread = {}   'Lista dei Thread Client
     Dim client As TcpClient
+    Private clientTaken As New AutoResetEvent(False)
+    Private ReadOnly cmdLock As New Object
 	'--------------------------------------------------------------
 	'    ListenForClients() - Method
 	'    Ascolto delle connesioni
@@ -180,11 +182,14 @@ Partial Public Class clsTCPservice
                     'start client thread with passed array index
                     clientThread.SetApartmentState(ApartmentState.MTA)
                     clientThread.Start()
+                    clientTaken.WaitOne()
 
                 Catch ex As Exception
 
-                    FrmMsg.Txb_TCPstatus.Text       = "TCP Not Run"
-                    FrmMsg.Txb_TCPstatus.BackColor  = Color.Red
+                    FrmMsg.BeginInvoke(New Action(Sub()
+                                                      FrmMsg.Txb_TCPstatus.Text       = "TCP Not Run"
+                                                      FrmMsg.Txb_TCPstatus.BackColor  = Color.Red
+                                                  End Sub))
 
                     'Abort all client threads, close extant client sockets
                     For Each clientThread As Thread In clientThreads
@@ -205,6 +210,7 @@ Partial Public Class clsTCPservice
     Private Shared taaknum As Integer = 0			
     Private Sub HandleClientComm()
         Dim clientConn As TcpClient = client
+        clientTaken.Set()
         Dim clientStream As NetworkStream = clientConn.GetStream()
         Dim message As [Byte]() = New [Byte](4095) {}
         Dim bytesRead As Integer
@@ -213,8 +219,8 @@ Partial Public Class clsTCPservice
 
         Randomize()
 
-        FrmMsg.ClientAdd(Me, taaknum.ToString)
-        taaknum += 1
+        Dim taakId As Integer = Interlocked.Increment(taaknum) - 1
+        FrmMsg.ClientAdd(Me, taakId.ToString)
 
         Try
             While True
@@ -229,13 +235,16 @@ Partial Public Class clsTCPservice
                 End If
 
                 'Lettura da TCP ( Buffer di comando da Client )
-                _stCmd = Encoding.ASCII.GetString(message, 0, bytesRead)
+                Dim buffer As Byte()
+                SyncLock cmdLock
+                    _stCmd = Encoding.ASCII.GetString(message, 0, bytesRead)
 
-                'Comprensione comando ( operazione svolta di consepguenza a messaggi su client )
-                _stRep = Cmd_Parser(_stCmd)
+                    'Comprensione comando ( operazione svolta di consepguenza a messaggi su client )
+                    _stRep = Cmd_Parser(_stCmd)
 
-                ' Stringa di Risposta e ritorno al client ( buffer di risposta su client)
-                Dim buffer As Byte() = ASCIIEncoding.ASCII.GetBytes(_stRep)
+                    ' Stringa di Risposta e ritorno al client ( buffer di risposta su client)
+                    buffer = ASCIIEncoding.ASCII.GetBytes(_stRep)
+                End SyncLock
                 clientStream.Write(buffer, 0, buffer.Length)
                 clientStream.Flush()
             End While
