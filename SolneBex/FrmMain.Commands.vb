@@ -37,12 +37,13 @@ Partial Public Class FrmMain
             CtrlStatusBar1.SetRelatives(0, 0)
         End If
 
-        ' This is reached even when the sequence is skipped. After closing the link, the code
-        ' below still builds the tabs and title.
+        ' This is reached even when the sequence is skipped. After closing the link, the handler
+        ' exits without building the tabs and title.
         If FlagMainFlagAbort Then
             MsgBox("Loss Comunication : Board Disconnect ? " & vbCr &
                        "Disconnect and Reconnect")
             CrlComm.CommOpCl(False)
+            Exit Sub
         End If
 
         CtrlStatusBar1.SetProgress("Apply User Setting", 100)
@@ -382,8 +383,8 @@ Partial Public Class FrmMain
         RecParAR.Param.ParmList = (New IxdeDex.Communication.SOLVETROProtocol.Stc_ParRow() {})                  'Svuoto la struttura
 
         CtrlStatusBar1.SetProgress("Loading parameters")
-        ' A Nothing reply means the query failed. It sets the abort flag instead of touching the
-        ' grid.
+        ' A Nothing reply means the query failed. It sets the abort flag and clears the grid to
+        ' match the emptied list.
         Dim Cmd_QueryPar_tmp As IxdeDex.Communication.SOLVETROProtocol.Stc_ParRow() = CrlComm.vCom.Cmd_QueryPar(CrlParam_All.ExtendedConfig_Mode)
 
         If Not IsNothing(Cmd_QueryPar_tmp) Then
@@ -397,6 +398,7 @@ Partial Public Class FrmMain
 
             CtrlStatusBar1.SetRelatives(0, 0)
         Else
+            CrlParam_All.ListClear()                                                                    ' Clear Windows Control 
             FlagMainFlagAbort = True
         End If
         CtrlStatusBar1.EndProcess()
