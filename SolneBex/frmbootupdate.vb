@@ -77,10 +77,12 @@ Public Class FrmBootUpdate
     End Sub
 
     Private BootloaderReady As Boolean = False
+    Private UpdateFwFailed As Boolean = False
 
     Private Sub Btn_UpdateFw_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Btn_UpdateFw.Click
-        Dim fileReader As System.IO.StreamReader
+        Dim fileReader As System.IO.StreamReader = Nothing
         Dim Result As Boolean = False
+        UpdateFwFailed = False
         ' BootloaderReady is set only by a Read Id that returned a known EE size.
         If BootloaderReady Then
             Flg_abort = False
@@ -102,7 +104,7 @@ Public Class FrmBootUpdate
                         Dim CfgItem As New ClsHwCom.PicFirmwareUpdateConfig
                         ' Remove(0, 2) drops a two-character prefix, "0x" or "&h", before "&h" is
                         ' added. For example "0x4000" becomes &h4000 = 16384. The text "Unknown"
-                        ' throws here, and the empty Catch drops it, so nothing is sent.
+                        ' throws here, and the Catch reports it, so nothing is sent.
                         CfgItem.EE_StartAdd = CULng("&h" & Txt_EE_StartAdd.Text.Remove(0, 2))
                         CfgItem.EE_Len = CULng("&h" & Txt_EE_len.Text.Remove(0, 2))
                         CfgItem.PreserveBootArea = Cbx_PresBootArea.Checked
@@ -116,9 +118,15 @@ Public Class FrmBootUpdate
 
                         fileReader.Close()
                         fileReader.Dispose()
+                    Else
+                        UpdateFwFailed = True
+                        Rich_MsgList.AppendText(vbNewLine & "ERROR: the file does not fit the board EE size.")
                     End If
-                Catch
-
+                Catch ex As Exception
+                    UpdateFwFailed = True
+                    Rich_MsgList.AppendText(vbNewLine & "ERROR: " & ex.Message)
+                Finally
+                    If fileReader IsNot Nothing Then fileReader.Dispose()
                 End Try
 
             End If
@@ -285,9 +293,9 @@ Public Class FrmBootUpdate
             If Not BootloaderReady Then Btn_ReadId_Click(Me, e)
             If ((vCom._DeviceId <> 0) And BootloaderReady) Then
                 Btn_UpdateFw_Click(Me, e)
-                ' True means the update was started, not that it succeeded. Errors inside
-                ' Btn_UpdateFw_Click are caught and not returned.
-                retval = True
+                ' True means the update was started and raised no error. Errors inside
+                ' Btn_UpdateFw_Click are caught and returned as False.
+                retval = Not UpdateFwFailed
             Else
                 retval = False
             End If
@@ -494,6 +502,12 @@ Public Class FrmBootUpdate
                 ' reopened right after.
                 Btn_UpdateFw_Click(Me, New EventArgs)
                 FrmMain.Instance.ClientsCommOpCl(Me, New SendEventArgsClsSrvCmd(True))
+                If UpdateFwFailed Then
+                    Rich_MsgList.AppendText("download FW : failed " & vbNewLine)
+                    Rich_MsgList.ScrollToCaret()
+                    Seq_status = SeqCase.IDLEE
+                    Exit Select
+                End If
                 Rich_MsgList.AppendText("download FW : finish " & vbNewLine)
                 Rich_MsgList.ScrollToCaret()
                 Seq_status_Next = SeqCase.DOWNLOAD_PAR
