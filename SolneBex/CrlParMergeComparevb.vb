@@ -189,7 +189,7 @@ Public Class CrlParMergeComparevb
         ' OpenFileDialog1 serves both loads, so the suggested name is that of whichever file was
         ' loaded last, destination or reference.
         SaveFileDialog1.FileName=IO.Path.GetFileName(OpenFileDialog1.FileName)
-        FrmMain.Instance.FileMan.Store(SaveFileDialog1, RecParDest)
+        FrmMain.Instance.FileMan.Store(SaveFileDialog1, If(Ckb_Board.Checked, RecParBoard, RecParDest))
     End Sub
 
     Private Sub Btn_Convert_Click(sender As Object, e As EventArgs) Handles Btn_Convert.Click
@@ -198,6 +198,10 @@ Public Class CrlParMergeComparevb
         Dim refNameCol As Integer=-1
         Dim RevFw_Idx_inOBE10parList As Integer=-1
         Dim CverObeColor As Color
+        If Cbx_revFw_Dest.SelectedIndex<0 Then
+            MsgBox("Select the destination firmware first !")
+            Exit Sub
+        End If
         CverObeColor=Btn_Convert.BackColor
         ' Red marks the conversion as running; the color saved above is put back at the end.
         Btn_Convert.BackColor=Color.Red
@@ -277,6 +281,9 @@ Public Class CrlParMergeComparevb
                     flRes_onRefRemap=True
                 End Try
             Next
+        End If
+        If flRes_onRefRemap Then
+            MsgBox("Some parameters were not converted !")
         End If
         Btn_Convert.BackColor=CverObeColor
     End Sub
