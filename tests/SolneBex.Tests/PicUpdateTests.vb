@@ -34,6 +34,9 @@ Public Class PicUpdateTests
             Dim com As ClsHwCom = OpenBoot(board)
             Using boot As New FrmBootUpdate With {.vCom = com}
                 boot.Show()
+                ' A file that can't be read, or that the board's EE size refuses, is no download.
+                Assert.False(boot.AutomatedDownload(HexFile("missing.Hex")))
+                Assert.False(boot.AutomatedDownload(HexFile("pic-16k.Hex")))
                 Assert.True(boot.AutomatedDownload(HexFile("pic-ok.Hex")))
                 Dim check As New StreamReader(HexFile("pic-16k.Hex"))
                 Assert.False(com.Btl_EEsizeFile(check))
