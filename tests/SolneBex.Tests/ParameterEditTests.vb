@@ -54,6 +54,23 @@ Public Class ParameterEditTests
         Assert.Equal(1, sends)
     End Sub
 
+    ' The editor of a FLOAT row, clicked without typing, sends nothing.
+    <Fact>
+    Public Sub EditorClickedWithoutAnEdit_SendsNothing()
+        Dim list As New CrlParam
+        Dim level As New Ctlr_Userlevel
+        level.setlevel(Ctlr_Userlevel.enUI_Level.USER)
+        list.SetUserLevel(level)
+        Dim sends As Integer = 0
+        AddHandler list.ParmSend, Sub() sends += 1
+        list.ListAddPar(Nothing, Row("Filter", en_CfgVarType.FRM_VAR_TP_FLOAT, 3, 0))
+        list.GetType().GetMethod("ShowEditor", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(list, {list.SearchParam("Filter")})
+        Dim editor As CtrlParam_TpNum = list.Controls.Find("Pnl_Editor", True)(0).Controls.OfType(Of CtrlParam_TpNum)().Single()
+
+        MonitorTests.Handler(editor, "txb_Value_Leave")
+        Assert.Equal(0, sends)
+    End Sub
+
     <Fact>
     Public Sub RowsAboveTheUsersLevelAreReadOnly()
         Dim list As New CrlParam
