@@ -273,7 +273,6 @@ Public Class ClsFileMng
         Finally
             FS.Close()
             FS.Dispose()
-
         End Try
     End Sub
 

@@ -29,20 +29,20 @@ Public Class ClsPrint
   Public Function FnzImpostaStampanteDefault(ByVal PrinterName As String) As Boolean
 
     Using searcher As New ManagementObjectSearcher("Select * from Win32_Printer")
-    Using printers As ManagementObjectCollection = searcher.[Get]()
-    Dim printer As ManagementObject
-    Dim RC = False
+      Using printers As ManagementObjectCollection = searcher.[Get]()
+        Dim printer As ManagementObject
+        Dim RC = False
 
-    For Each printer In printers
-      If printer("name").ToString().ToUpper() = PrinterName.ToUpper() Then
-        Dim retval As Object = printer.InvokeMethod("SetDefaultPrinter", Nothing)
-        RC = True
-        Exit For
-      End If
-    Next
+        For Each printer In printers
+          If printer("name").ToString().ToUpper() = PrinterName.ToUpper() Then
+            printer.InvokeMethod("SetDefaultPrinter", Nothing)
+            RC = True
+            Exit For
+          End If
+        Next
 
-    Return RC
-    End Using
+        Return RC
+      End Using
     End Using
 
   End Function
