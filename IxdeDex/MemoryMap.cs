@@ -151,10 +151,8 @@ namespace IxdeDex
                 var address = bytesInLine.ReadUInt16(ref index, true);
                 var recordType = bytesInLine.ReadByte(ref index);
                 // The data is dataAmount bytes taken after the 4-byte header (count, 16-bit
-                // big-endian address, record type). The last byte, the checksum, is read but never
-                // verified.
+                // big-endian address, record type). The last byte, the checksum, is not verified.
                 var bytes = bytesInLine.Skip(index).Take((int)dataAmount).ToArray();
-                var checkSum = bytesInLine[bytesInLine.Length - 1];
 
                 switch (recordType)
                 {

@@ -198,7 +198,7 @@ namespace IxdeDex
             bool result = false;
 
             // The raw 0x00 0xFF exchange precedes GetID, and its reply is not examined.
-            var resPedal = await ComManager.SendAndReceiveBytesRaw(new byte[] {(byte) 0x00, (byte) 0xFF}, 20, true, TimeSpan.Zero, TimeSpan.FromMilliseconds(150), true, LockKey);
+            await ComManager.SendAndReceiveBytesRaw(new byte[] {(byte) 0x00, (byte) 0xFF}, 20, true, TimeSpan.Zero, TimeSpan.FromMilliseconds(150), true, LockKey);
             var res = await SendMessageAndWaitAck(new[] {(byte)MessageID.GetID}, 5);
             var idReply = res.Result;
             // The GetID reply must be exactly 5 bytes, with byte 0 as Ack (checked in
@@ -288,7 +288,7 @@ namespace IxdeDex
 
                     //make sure the bootloader protocol manager is talking with
                     //with the running firmare
-                    var initRes = await ComManager.SendAndReceiveBytesRaw(new byte[] { (byte)0x00, (byte)0xFF }, 20, true, TimeSpan.Zero, TimeSpan.FromMilliseconds(150), true, LockKey);
+                    await ComManager.SendAndReceiveBytesRaw(new byte[] { (byte)0x00, (byte)0xFF }, 20, true, TimeSpan.Zero, TimeSpan.FromMilliseconds(150), true, LockKey);
 
                     //let's try to read the device to see if it is in bootloader area
                     var success = await ReadVersionAndDeviceId();
@@ -309,7 +309,7 @@ namespace IxdeDex
                         ComManager.Address = 0x41;
                         await TaskEx.Delay(1000);
 
-                        var resBootload = await ComManager.BootloaderStart(LockKey);
+                        await ComManager.BootloaderStart(LockKey);
 
                         ComManager.Disconnect();
                         ComManager.ConnectSTBoot(this.ComPort);
@@ -556,7 +556,7 @@ namespace IxdeDex
             // commands (two bytes with checksum) use the 500 ms Timeout.
             if (packetToSend.Length > 2)
             {
-                var firstSend = await ComManager.SendAndReceiveBytesRaw(packetToSend.Take(2).ToArray(), 0, true, TimeSpan.Zero, Timeout, false, LockKey);
+                await ComManager.SendAndReceiveBytesRaw(packetToSend.Take(2).ToArray(), 0, true, TimeSpan.Zero, Timeout, false, LockKey);
                 var res = await ComManager.SendAndReceiveBytesRaw(packetToSend.Skip(2).ToArray(), 1, true, TimeSpan.Zero, TimeSpan.FromMilliseconds(10000), false, LockKey);
 
                 if (res.Successful)

@@ -78,7 +78,7 @@ namespace IxdeDex.FirmwareConfig
             {
                 throw new InvalidOperationException("This conversion does not apply to the source/destination pairs");
             }
-            var parsetDest = new ParametersSet
+            var convertedSet = new ParametersSet
             {
                 VersionFW = dest,
                 Parameters = source.Parameters.Select(p => p.Clone()).ToList()
@@ -87,10 +87,10 @@ namespace IxdeDex.FirmwareConfig
 
             foreach (var op in Operations)
             {
-                op.Apply(parsetDest);
+                op.Apply(convertedSet);
             }
 
-            return parsetDest;
+            return convertedSet;
 
         }
     }

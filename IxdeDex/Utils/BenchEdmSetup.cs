@@ -381,8 +381,7 @@ namespace IxdeDex.Utils
 
                 Console.WriteLine("Downloading params.");
 
-                var vf = await comm.GetFwVersionAsync();
-                string swver = vf.Result;
+                string swver = (await comm.GetFwVersionAsync()).Result;
 
 
                 var setup = new BenchEdmSetup(comm);

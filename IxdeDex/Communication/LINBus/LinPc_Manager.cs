@@ -291,11 +291,10 @@ namespace IxdeDex.Communication.LINBus
             {
                 do
                 {
-                    int offset = rcvIndex;
                     // Read blocks up to ReadTimeout (50 ms per call); a timeout throws and ends
                     // the loop with whatever arrived.
                     int count = await TaskEx.Run(() => Serial.Read(rxBuff, rcvIndex, rxBuff.Length - rcvIndex));
-                    rcvIndex = offset + count;
+                    rcvIndex += count;
                 } while (rcvIndex < rxBuff.Length);
             }
             catch

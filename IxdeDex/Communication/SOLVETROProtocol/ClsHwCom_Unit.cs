@@ -268,7 +268,7 @@ namespace IxdeDex.Communication.SOLVETROProtocol
 			case DataConversion.Absolute:
 				return ValScaledA(Oval);
 			default:
-				return ValRow(Oval);
+				return ValRaw(Oval);
 			}
 		}
 
@@ -283,7 +283,7 @@ namespace IxdeDex.Communication.SOLVETROProtocol
 			case DataConversion.Absolute:
 				return InvValScaledA(Oval);
 			default:
-				return InvValRow(Oval);
+				return InvValRaw(Oval);
 			}
 		}
 
@@ -299,7 +299,7 @@ namespace IxdeDex.Communication.SOLVETROProtocol
 			return (Oval - _Bias) * _K;
 		}
 
-		public float ValRow(float Oval)
+		public float ValRaw(float Oval)
 		{
 			return Oval;
 		}
@@ -325,7 +325,7 @@ namespace IxdeDex.Communication.SOLVETROProtocol
 			return Oval + _Bias;
 		}
 
-		public float InvValRow(float Oval)
+		public float InvValRaw(float Oval)
 		{
 			return Oval;
 		}

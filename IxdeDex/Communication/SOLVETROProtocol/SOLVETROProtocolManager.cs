@@ -167,7 +167,7 @@ namespace IxdeDex.Communication.SOLVETROProtocol
                                     break;
 
                                 // The end marker carries no value. It only ends the loop.
-                                case var msgType  when msgType.MessageType == en_CFG_MsgType.MSG_CFG_PAR_TAB_REPLY_END:
+                                case var endMessage  when endMessage.MessageType == en_CFG_MsgType.MSG_CFG_PAR_TAB_REPLY_END:
                                     readingValues = false;
                                     break;
 
@@ -437,8 +437,7 @@ namespace IxdeDex.Communication.SOLVETROProtocol
             if (monitorsToSet.Length > 0)
             {
                 var message = new SetMonitorsMessage(monitorsToSet);
-                var res = await SendAndReceive(message, en_CFG_MsgType.MSG_MON_PAR_CFG_REPLY, 500);
-                ret = res;
+                ret = await SendAndReceive(message, en_CFG_MsgType.MSG_MON_PAR_CFG_REPLY, 500);
             }
             return ret;
         }
