@@ -116,7 +116,7 @@ Public Class CtrlParam_Elm
                 Txb_PValue.Text = FormatNumber(_Val, _Dec)
                 'K convert is to convert in Volt
                 'Off convert is to add in Volt
-                Select Case _Parm.Val_Var_Scal.InType And &H7F
+                Select Case _Parm.Val_Var_Scal.InType And ClsHwCom.SEL_TYPE_SCALE_MASK_VAL
                     Case en_Frm_var_type.SEL_TYPE_0_10V, en_Frm_var_type.SEL_TYPE_10_10V, en_Frm_var_type.SEL_TYPE_0_5_10V, en_Frm_var_type.SEL_TYPE_USER_V
                         _if_K_convert = 1 / 1000.0
                         _if_Off_convert = 0
@@ -131,7 +131,7 @@ Public Class CtrlParam_Elm
                 Txb_PValue.Visible = True
                 Cbx_PCombo.Visible = False
                 Cbx_UCombo.Visible = False
-                Select Case _Parm.Val_Var_Scal.InType And &H7F
+                Select Case _Parm.Val_Var_Scal.InType And ClsHwCom.SEL_TYPE_SCALE_MASK_VAL
                     Case en_Frm_var_type.SEL_TYPE_0_10V
                         _Unit = "V"
                         _Dec = 3
@@ -299,7 +299,7 @@ Public Class CtrlParam_Elm
 
                 ' Maps the stored input type to its list position. Any other type leaves
                 ' SelectedIndex unchanged.
-                Select Case _Parm.Val_Var_Scal.InType And &H7F
+                Select Case _Parm.Val_Var_Scal.InType And ClsHwCom.SEL_TYPE_SCALE_MASK_VAL
                     Case en_Frm_var_type.SEL_TYPE_0_10V, en_Frm_var_type.SEL_TYPE_10_10V, en_Frm_var_type.SEL_TYPE_0_5_10V
                         Cbx_PCombo.SelectedIndex = 0
                         _if_UnitTxt = "V"
@@ -335,18 +335,18 @@ Public Class CtrlParam_Elm
 
                 'Creazione lista selezione modo
                 Cbx_PCombo.Items.Clear()
-                Select Case _Parm.Val_Var_Scal.InType And &H7F
+                Select Case _Parm.Val_Var_Scal.InType And ClsHwCom.SEL_TYPE_SCALE_MASK_VAL
                     Case en_Frm_var_type.SEL_TYPE_0_10V, en_Frm_var_type.SEL_TYPE_10_10V, en_Frm_var_type.SEL_TYPE_0_5_10V, en_Frm_var_type.SEL_TYPE_USER_V
                         Cbx_PCombo.Items.Add("0-10V->0-100%")
                         Cbx_PCombo.Items.Add("0-10V->100-0%")
                         ' Bit &H80 set means the reversed "100-0%" entry, index 1.
-                        Cbx_PCombo.SelectedIndex = IIf((_Parm.Val_Var_Scal.InType And &H80) = &H80, 1, 0)
+                        Cbx_PCombo.SelectedIndex = IIf((_Parm.Val_Var_Scal.InType And ClsHwCom.SEL_TYPE_SCALE_MASK_INV) = ClsHwCom.SEL_TYPE_SCALE_MASK_INV, 1, 0)
                         _if_UnitTxt = "V"
 
                     Case en_Frm_var_type.SEL_TYPE_4_20MA, en_Frm_var_type.SEL_TYPE_4_12_20MA, en_Frm_var_type.SEL_TYPE_10_10MA, en_Frm_var_type.SEL_TYPE_USER_I
                         Cbx_PCombo.Items.Add("4-20mA->0-100%")
                         Cbx_PCombo.Items.Add("4-20mA->100-0%")
-                        Cbx_PCombo.SelectedIndex = IIf((_Parm.Val_Var_Scal.InType And &H80) = &H80, 1, 0)
+                        Cbx_PCombo.SelectedIndex = IIf((_Parm.Val_Var_Scal.InType And ClsHwCom.SEL_TYPE_SCALE_MASK_INV) = ClsHwCom.SEL_TYPE_SCALE_MASK_INV, 1, 0)
                         _if_UnitTxt = "mA"
                 End Select
                 _if_HelpText = "Selection List :"
@@ -770,24 +770,24 @@ Public Class CtrlParam_Elm
             If _ScaleMode = enStrcScale.Mode Then
                 Select Case Cbx_PCombo.SelectedIndex
                     Case 0
-                        _Parm.Val_Var_Scal.InType = (_Parm.Val_Var_Scal.InType And Not &H7F) Or _E0mode
+                        _Parm.Val_Var_Scal.InType = (_Parm.Val_Var_Scal.InType And Not ClsHwCom.SEL_TYPE_SCALE_MASK_VAL) Or _E0mode
                     Case 1
-                        _Parm.Val_Var_Scal.InType = (_Parm.Val_Var_Scal.InType And Not &H7F) Or _E1mode
+                        _Parm.Val_Var_Scal.InType = (_Parm.Val_Var_Scal.InType And Not ClsHwCom.SEL_TYPE_SCALE_MASK_VAL) Or _E1mode
                     Case 2
                         ' Not binds before And, and And before Or, so this equals the bracketed
                         ' form of cases 0 and 1.
-                        _Parm.Val_Var_Scal.InType = _Parm.Val_Var_Scal.InType And Not &H7F Or en_Frm_var_type.SEL_TYPE_USER_V
+                        _Parm.Val_Var_Scal.InType = _Parm.Val_Var_Scal.InType And Not ClsHwCom.SEL_TYPE_SCALE_MASK_VAL Or en_Frm_var_type.SEL_TYPE_USER_V
                     Case 3
-                        _Parm.Val_Var_Scal.InType = _Parm.Val_Var_Scal.InType And Not &H7F Or en_Frm_var_type.SEL_TYPE_USER_I
+                        _Parm.Val_Var_Scal.InType = _Parm.Val_Var_Scal.InType And Not ClsHwCom.SEL_TYPE_SCALE_MASK_VAL Or en_Frm_var_type.SEL_TYPE_USER_I
                 End Select
 
             Else
                 ' SchIncDec only sets or clears &H80 and keeps the type bits.
                 Select Case Cbx_PCombo.SelectedIndex
                     Case 0
-                        _Parm.Val_Var_Scal.InType = _Parm.Val_Var_Scal.InType And Not &H80
+                        _Parm.Val_Var_Scal.InType = _Parm.Val_Var_Scal.InType And Not ClsHwCom.SEL_TYPE_SCALE_MASK_INV
                     Case 1
-                        _Parm.Val_Var_Scal.InType = _Parm.Val_Var_Scal.InType Or &H80
+                        _Parm.Val_Var_Scal.InType = _Parm.Val_Var_Scal.InType Or ClsHwCom.SEL_TYPE_SCALE_MASK_INV
                 End Select
             End If
             _CrlPm.ValueParamSet(_Parm.Name, _Parm.Val_Var_Scal)

@@ -136,7 +136,6 @@ Public Class CtrlParam_TpVarGainN
             Cht_Gain.Width = Me.Width - start
 
             Cht_Gain.Height = Me.Height
-            Dim PointLimit As New Point(-1, -1)
             Cht_Gain.ChartAreas(0).CursorX.LineWidth = 0
             Cht_Gain.ChartAreas(0).CursorY.LineWidth = 0
 
@@ -1538,7 +1537,7 @@ Public Class CtrlParam_TpVarGainN
     ''' </summary>
     Private Sub Cht_Gain_MouseMove(sender As Object, e As MouseEventArgs) Handles Cht_Gain.MouseMove
         If Not mPreview Then
-            If mClicked And Not objectToMove.foundedOnject = 0 Then
+            If mClicked And objectToMove.foundedOnject <> variablesToControl.none Then
                 Dim pos As New Point(e.X, e.Y)
                 Me.Cht_Gain.ChartAreas(0).CursorY.SetCursorPixelPosition(pos, False)
                 Me.Cht_Gain.ChartAreas(0).CursorX.SetCursorPixelPosition(pos, False)
