@@ -967,7 +967,6 @@ Public Class ClsHwCom
     ''' False and resets the board type on no reply.
     ''' </summary>
     Public Function Cmd_QueryVers(WithRetry As Boolean) As Boolean
-        Dim Rst As Boolean = True
         Dim Result As Boolean = False
 
         Dim r_vers = Task.Factory.StartNew(Of ComResult(Of String))(Function() Me.ComManager.GetFwVersionAsync().Result, TaskCreationOptions.LongRunning).Result
@@ -1275,7 +1274,7 @@ Public Class ClsHwCom
             ' caller's thread then blocks for 100 ms plus "time" while forwarding is switched to
             ' monitor and back to UART.
             If sel = 1 Or sel = 12 Then
-                Dim Et As Integer = Cmd_DeviceX(en_CMD_DEVICE.FORCE, 1, sel, val, time, False)
+                Cmd_DeviceX(en_CMD_DEVICE.FORCE, 1, sel, val, time, False)
                 If TypeOf Me.ComManager.Channel Is LinPc_Manager Then
                     Dim manager = DirectCast(Me.ComManager.Channel, LinPc_Manager)
                     System.Threading.Thread.Sleep(100) 'Aspetta la coda del messaggio Comando 
@@ -1687,7 +1686,7 @@ Public Class ClsHwCom
                 i = i + 1
             End While
 
-            Dim wres = TaskEx.Run(Of ComResult)(Function() Me.ComManager.SetActiveMonitorsAsync(ParId.ToArray()).Result).Result
+            TaskEx.Run(Of ComResult)(Function() Me.ComManager.SetActiveMonitorsAsync(ParId.ToArray()).Result).Wait()
 
 
         Catch ex As Exception
@@ -1724,7 +1723,6 @@ Public Class ClsHwCom
                 ' delivering anything.
                 res = TaskEx.Run(Function() Me.ComManager.GetActiveMonitorsValuesAsync().Result).Result
                 If res.Successful Then
-                    Dim i = 0
                     For Each monVal As ParamValue In res.Result
 
 
@@ -1869,7 +1867,7 @@ Public Class ClsHwCom
         Next
 
 
-        Dim resSts = TaskEx.Run(Of ComResult)(Function() Me.ComManager.SetTracesAsync(ParId.ToArray(), SampleTime).Result).Result
+        TaskEx.Run(Of ComResult)(Function() Me.ComManager.SetTracesAsync(ParId.ToArray(), SampleTime).Result).Wait()
 
     End Sub
 
@@ -2233,8 +2231,8 @@ Public Class ClsHwCom
                 'read Version number
                 Dim Lst = New Byte(4) {}
                 Array.Copy(RxBuf, 8, Lst, 0, 4)
-                Dim Vert As String = Encoding.Default.GetString(Lst)
-                _BootVersion = String.Format("{0}.{1}.{2}", Vert(0), Vert.Substring(1, 2), Vert(3))
+                Dim bootVersionText As String = Encoding.Default.GetString(Lst)
+                _BootVersion = String.Format("{0}.{1}.{2}", bootVersionText(0), bootVersionText.Substring(1, 2), bootVersionText(3))
 
                 'Evaluate program version
                 If System.Convert.ToChar(RxBuf(11)) >= "A"c Then
@@ -2377,11 +2375,7 @@ Public Class ClsHwCom
         ':0800000002e004000000000012  Class eee
         ':0400000804
 
-        Dim textR As String = ""
-        Dim Rec0 As String = ""
-        Dim Rec1 As String = ""
-        Dim Rec2 As String = ""
-        Dim Rec_End As String = ":020000040000fa"
+        Dim secondLine As String = ""
         Dim Rec_BootUpd As String = ":0800000066030400000000008b"
         Dim Rec_DM100 As String = ":080000009cf104000000000067"
 
@@ -2391,18 +2385,16 @@ Public Class ClsHwCom
         Dim Rec_OBE5_448KB As String = ":0800000002e004000000000012"
         Dim Rec_DM100CE As String = ":080000000212040000000000e0"
 
-        Rec_End = ":020000040000fa"
-
         Btl_EEsizeFile = False
 
-        textR = stream.ReadLine()
-        Rec0 = stream.ReadLine()
-        Rec1 = stream.ReadLine()
+        stream.ReadLine()
+        secondLine = stream.ReadLine()
+        stream.ReadLine()
 
 
         'Se il record1 è www le specialwa
         ' DM100 Boot035
-        Select Case Rec0
+        Select Case secondLine
             Case Rec_DM100
                 Boot_File_EE_SizeHole = En_EE_SizeHole.EE_24K22
                 Btl_EEsizeFile = True
@@ -2482,17 +2474,17 @@ Public Class ClsHwCom
 
         'Legge Intero File Hex e parsing inserimento in Flash
         _MsgRich.AppendText(("Reading HexFile" + vbCrLf))
-        Dim Textr As String = stream.ReadLine()
+        Dim hexLine As String = stream.ReadLine()
         ' ReadLine returns Nothing at end of file, and VB compares Nothing equal to "". The loop
         ' therefore stops at end of file or at the first blank line. Any line after a blank line
         ' is ignored.
-        While Textr <> ""
+        While hexLine <> ""
 
             ' Intel hex layout: ':' comes first, then the byte count in chars 1-2, the address in
             ' chars 3-6, the record type in chars 7-8, and the data from char 9.
-            Dim ByteCnt As Integer = UInteger.Parse((Textr(1) + Textr(2)), NumberStyles.HexNumber)
-            Dim RecAdd As Integer = UInteger.Parse((Textr(3) + Textr(4) + Textr(5) + Textr(6)), NumberStyles.HexNumber)
-            Dim RecType As Integer = UInteger.Parse((Textr(7) + Textr(8)), NumberStyles.HexNumber)
+            Dim ByteCnt As Integer = UInteger.Parse((hexLine(1) + hexLine(2)), NumberStyles.HexNumber)
+            Dim RecAdd As Integer = UInteger.Parse((hexLine(3) + hexLine(4) + hexLine(5) + hexLine(6)), NumberStyles.HexNumber)
+            Dim RecType As Integer = UInteger.Parse((hexLine(7) + hexLine(8)), NumberStyles.HexNumber)
             Dim ok As Boolean
 
             Select Case RecType
@@ -2508,7 +2500,7 @@ Public Class ClsHwCom
                         ' that no row accepts stops the whole update before anything has been sent
                         ' to the target.
                         For ii = 0 To flashtext.Length - 1
-                            ok = flashtext(ii).InsertData(CUInt(RecAdd), Textr.Substring(9 + i, 4))
+                            ok = flashtext(ii).InsertData(CUInt(RecAdd), hexLine.Substring(9 + i, 4))
                             If ok = True Then Exit For
                         Next
                         If ok = False Then
@@ -2523,13 +2515,13 @@ Public Class ClsHwCom
                     ' An extended linear address record (type 4) sets the upper 16 bits for the
                     ' data records that follow. Data "0001" gives add = &H10000. Type 1 (end of
                     ' file) is accepted and ignored.
-                    add = (UInteger.Parse((Textr(9) + Textr(10) + Textr(11) + Textr(12)), NumberStyles.HexNumber))
+                    add = (UInteger.Parse((hexLine(9) + hexLine(10) + hexLine(11) + hexLine(12)), NumberStyles.HexNumber))
                     add <<= 16
                 Case Else
                     _MsgRich.AppendText("Unknown hex record type " + vbCrLf)
                     Exit Sub
             End Select
-            Textr = stream.ReadLine()
+            hexLine = stream.ReadLine()
 
         End While
         _MsgRich.ScrollToCaret()
@@ -2612,53 +2604,52 @@ Public Class ClsHwCom
         'se modalita di sovrascritura semplice e cancello il contenuto della EE. predispogo la scrittura e cancellazione comunque di tutta la area
         _MsgRich.AppendText("Programming Device " + vbCrLf)
 
-        'Invert list
         'Tutta la flash vardare ram vedere writeeememmory rom
 
         'cosl 0x400000 - 0x5fffff
-        Dim RevFlash As New List(Of clsHwCom_Mem_cMemRow)(flashtext)
-        Dim RevIndex As List(Of Integer) = Enumerable.Range(0, RevFlash.Count).ToList()
+        Dim rowsToSend As New List(Of clsHwCom_Mem_cMemRow)(flashtext)
+        Dim rowNumbers As List(Of Integer) = Enumerable.Range(0, rowsToSend.Count).ToList()
 
         '0,0000,0055 to &hAA
 
-        For i = 0 To RevFlash.Count - 2
+        For i = 0 To rowsToSend.Count - 2
             ' The row that contains _AppStartAddress is sent with only that entry erased to FFFF
             ' (or reserved). The full original row is appended to the end of the list, so it is
-            ' written last. RevIndex travels with it so the log keeps the original row number. The
+            ' written last. rowNumbers travels with it so the log keeps the original row number. The
             ' For bound is evaluated once, so appended rows are not scanned again.
             ' _AppStartAddress of -1 never matches a row.
-            If _AppStartAddress >= RevFlash(i).RecordAddress() And
-                _AppStartAddress < (RevFlash(i).RecordAddress() + PMRowSize) Then
+            If _AppStartAddress >= rowsToSend(i).RecordAddress() And
+                _AppStartAddress < (rowsToSend(i).RecordAddress() + PMRowSize) Then
 
-                Dim splitedRow As clsHwCom_Mem_cMemRow = RevFlash(i)
-                Dim oldIndex As Integer = RevIndex(i)
+                Dim splitedRow As clsHwCom_Mem_cMemRow = rowsToSend(i)
+                Dim oldIndex As Integer = rowNumbers(i)
 
                 Dim appStartAddr As UInt32 = CUInt(_AppStartAddress)
 
-                RevFlash(i) = New clsHwCom_Mem_cMemRow(splitedRow.GetEType, CUInt(splitedRow.RecordAddress()), splitedRow.Number, splitedRow.EFamily)
+                rowsToSend(i) = New clsHwCom_Mem_cMemRow(splitedRow.GetEType, CUInt(splitedRow.RecordAddress()), splitedRow.Number, splitedRow.EFamily)
 
                 If Not splitedRow.Reserved Then
-                    RevFlash(i).InsertData(appStartAddr, "FFFF")
-                    RevFlash(i).InsertData(appStartAddr, "FFFF")
+                    rowsToSend(i).InsertData(appStartAddr, "FFFF")
+                    rowsToSend(i).InsertData(appStartAddr, "FFFF")
                 Else
-                    RevFlash(i).reserve(appStartAddr, 2)
+                    rowsToSend(i).reserve(appStartAddr, 2)
                 End If
 
-                RevFlash.Add(splitedRow)
-                RevIndex.Add(oldIndex)
+                rowsToSend.Add(splitedRow)
+                rowNumbers.Add(oldIndex)
                 i = i - 1
 
             End If
         Next
 
-        For i = 0 To RevFlash.Count - 1
-            Dim crWr As clsHwCom_Mem_cMemRow = RevFlash(i)
+        For i = 0 To rowsToSend.Count - 1
+            Dim row As clsHwCom_Mem_cMemRow = rowsToSend(i)
 
             '-- Pointer should be displaced here
-            Result = crWr.SendData(Me)
+            Result = row.SendData(Me)
 
             If Result Then
-                _MsgRich.AppendText("Programming Device : " + RevIndex(i).ToString() + " - " + crWr.RecordAddress().ToString("X8") + " - " & IIf(Result, "Write", "Empty") & vbCrLf)
+                _MsgRich.AppendText("Programming Device : " + rowNumbers(i).ToString() + " - " + row.RecordAddress().ToString("X8") + " - " & IIf(Result, "Write", "Empty") & vbCrLf)
                 _MsgRich.ScrollToCaret()
             End If
 
@@ -2670,7 +2661,6 @@ Public Class ClsHwCom
 
         Dim TxBuf(&H1000) As Byte
         Dim RxBuf(&H1000) As Byte
-        Dim add As Integer = 0
         Dim family As eFamily
         Dim i As Integer
         Dim Result As Boolean
@@ -2708,7 +2698,7 @@ Public Class ClsHwCom
             ' Every second address in the range is set to FFFF. The row index is eeAdd / &H800
             ' rounded. Only 1536 rows exist, so the range must end below 1536 * &H800 = &H300000.
             For eeAdd As Long = CEE_Address_Bottom To CEE_Address_Bottom + CEE_Address_Len - 1 Step 2
-                Dim crCorrect As Boolean = flashtext(eeAdd / &H800).InsertData(eeAdd, "FFFF")
+                flashtext(eeAdd / &H800).InsertData(eeAdd, "FFFF")
 
             Next
 
@@ -2732,17 +2722,6 @@ Public Class ClsHwCom
             TxBuf(3) = &H0
 
             MsgTxRx(TxBuf, 4, RxBuf, PMRowSize * 3, en_TxRxMode.RX_NO_PROTO_XXLEN, TXRX_PAUSE_MS, 500)
-
-            'Insert Data Form Bootloader
-            Dim Add_str As String
-            Add_str = RxBuf(2).ToString("X2")
-            Add_str = Add_str + RxBuf(1).ToString("X2")
-            Add_str = Add_str + RxBuf(0).ToString("X2")
-            Add_str = Add_str + "00"
-            Add_str = Add_str + RxBuf(5).ToString("X2")
-            Add_str = Add_str + RxBuf(4).ToString("X2")
-            Add_str = Add_str + RxBuf(3).ToString("X2")
-            Add_str = Add_str + "00"
 
 
             If frmBootUpdate.Cbx_PresEEData.Checked Then

@@ -68,7 +68,6 @@ Public Class ClsServerConnection
             ReceivedData = System.Text.Encoding.ASCII.GetString(bytesFrom, 0, bytesFrom.Length)
 
             HandleReceivedDate(ReceivedData)
-            temp = ReceivedData
             temp = "VALVE_CONNECT"
             OutStream = System.Text.Encoding.ASCII.GetBytes(temp)
             ServerStream.Write(OutStream, 0, OutStream.Length)

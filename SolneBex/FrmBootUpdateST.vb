@@ -32,8 +32,8 @@ Public Class FrmBootUpdateST
     Private Sub Btn_BootModeExit_Click(sender As Object, e As EventArgs) Handles Btn_BootModeExit.Click
 
         ' The async call runs inside TaskEx.Run, so its awaits do not resume on the UI thread that
-        ' is blocked on Result here.
-        Dim res = TaskEx.Run(Function() Bootloader.StartApplicationAsync().Result).Result
+        ' is blocked on Wait here.
+        TaskEx.Run(Function() Bootloader.StartApplicationAsync().Result).Wait()
 
         ' After the board is told to run its application, the port goes back to LIN traffic.
         vCom.CommSetLinbus()

@@ -13,7 +13,7 @@ Public Class ClsPrint
     pdfObj = pdfQue.NextJob
     pdfObj = CreateObject("PDFCreator.PDFCreatorObj")
 
-    Dim ok As Boolean = pdfQue.WaitForJob(10)
+    pdfQue.WaitForJob(10)
     pdfQue.ReleaseCom()
   End Sub
 
