@@ -278,7 +278,6 @@ Public Class ClsFileMng
 
 #Region "Set .amt"
     Public Function Load(ofd_load As System.Windows.Forms.OpenFileDialog, ByRef RecPa As ClsStoreSet, demo As Boolean) As DialogResult
-        Dim BF As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter()
         Dim Result As DialogResult
         Dim LctLocalStoreSet As New ClsStoreSet
 
@@ -306,8 +305,6 @@ Public Class ClsFileMng
     Public Function LoadByFileName(filename As String, ByRef Recpa As ClsStoreSet, demo As Boolean, mode As Integer, Ld_cal As Boolean, ld_cfg As Boolean) As eFileResult
         Dim BF As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter()
         Dim FSM As IO.Stream
-        Dim LctBFCV As Boolean
-        Dim PA_ID_Name As Object
         Dim ImportType As eImportType
         Dim Result As eFileResult
 
@@ -315,12 +312,9 @@ Public Class ClsFileMng
 
         Try
             LocalStoreSet.Name = filename
-            Dim SetName = Path.GetFileNameWithoutExtension(LocalStoreSet.Name)
             Dim Listname As String = Path.GetDirectoryName(LocalStoreSet.Name) & "\" & Path.GetFileNameWithoutExtension(LocalStoreSet.Name)
             LocalStoreSet.Param.ParmList = {}
-            LctBFCV = True
 
-            Dim LctSetName As String = LocalStoreSet.Name
             FSM = File.Open(LocalStoreSet.Name, FileMode.Open, FileAccess.Read)
 
             Dim Deserialized As Object = Nothing

@@ -334,21 +334,21 @@ Public Class CltTraceGph
     End Sub
 
     Private Function GetActiveTraces() As Integer
-        Dim tmp As Integer
+        Dim activeCount As Integer
         ' Get the number of traces active
         For Each Trace As CrlMonitorElm In _TraceClt
             If Trace.TraceRowReq.Active Then
-                tmp = tmp + 1
+                activeCount = activeCount + 1
             End If
         Next
-        Return tmp
+        Return activeCount
     End Function
 
     Private Sub GetTracesParCalculate()
         Dim nActiveTraces As Integer
 
-        Dim tmpmax As Double
-        Dim tmpmin As Double
+        Dim sampleMax As Double
+        Dim sampleMin As Double
         Dim scalediff As Double
 
         nActiveTraces = GetActiveTraces()
@@ -382,29 +382,29 @@ Public Class CltTraceGph
             ' With one active trace in buffered mode, the scale comes from the stored samples
             ' after unit conversion, padded by 5% each side. Example: min 10, max 50 gives 8..52
             ' with step Round(44 / 7, 2) = 6.29.
-            tmpmax = 0
-            tmpmin = 0
+            sampleMax = 0
+            sampleMin = 0
             For Each Trace As CrlMonitorElm In _TraceClt
                 If Trace.TraceRowReq.Active Then
                     ' Get Max and Min auto - Works on real trace in memory
 
                     ' Get max val in Sample - Converted
-                    tmpmax = Trace.TraceRowReq.Trace.Units.Val(Trace.TraceRowReq.TraceSamples.Max)
+                    sampleMax = Trace.TraceRowReq.Trace.Units.Val(Trace.TraceRowReq.TraceSamples.Max)
 
                     ' Get min val in Sample  - Converted
-                    tmpmin = Trace.TraceRowReq.Trace.Units.Val(Trace.TraceRowReq.TraceSamples.Min)
+                    sampleMin = Trace.TraceRowReq.Trace.Units.Val(Trace.TraceRowReq.TraceSamples.Min)
                 End If
 
             Next
-            scalediff = tmpmax - tmpmin
+            scalediff = sampleMax - sampleMin
             ' A flat trace has no range, so all three values are NaN and the axis scales itself.
             If scalediff = 0 Then
                 mMax = Single.NaN
                 mMin = Single.NaN
                 mStep = Single.NaN
             Else
-                mMin = tmpmin - (scalediff * 0.05)
-                mMax = tmpmax + (scalediff * 0.05)
+                mMin = sampleMin - (scalediff * 0.05)
+                mMax = sampleMax + (scalediff * 0.05)
                 mStep = Math.Round((mMax - mMin) / 7, 2)
             End If
         Else
@@ -546,21 +546,21 @@ Public Class CltTraceGph
 
     Private Function CalcBufTime() As Integer
 
-        Dim tmp As Integer
+        Dim bufferTime As Integer
         Dim nTraces As Integer
 
         nTraces = GetActiveTraces()
         If nTraces = 0 Then
-            tmp = Tmr_Monitor.Interval
+            bufferTime = Tmr_Monitor.Interval
         Else
             ' The result is an Integer, so each step rounds. Example: 3 active traces and 10 ms
             ' give 256 / 3 = 85, then 85 * 10 = 850, then 850 * 1.3 = 1105.
-            tmp = 256 / nTraces ' Set it to follow new buffer structure
-            tmp = CInt(tmp * CDbl(Txb_Time.Text))
-            tmp = tmp * 1.3 ' Add 30% to be sure data is acquired
+            bufferTime = 256 / nTraces ' Set it to follow new buffer structure
+            bufferTime = CInt(bufferTime * CDbl(Txb_Time.Text))
+            bufferTime = bufferTime * 1.3 ' Add 30% to be sure data is acquired
         End If
 
-        Return tmp
+        Return bufferTime
 
     End Function
 
@@ -605,7 +605,6 @@ Public Class CltTraceGph
     Private Sub ApplyTracesScale()
         Dim chartX As Integer ' Axes X status variable
         Dim scaleX As Double  ' Zoom status variable
-        Dim nRepeat As Integer
 
         GetTracesParCalculate()
 
@@ -624,7 +623,6 @@ Public Class CltTraceGph
         If Ckb_ReadBuffered.Checked Then
             If Not (Double.IsNaN(scaleX)) Then
                 If scaleX < 1 Then scaleX = 1
-                nRepeat = nSample / scaleX
                 For chartX = 0 To nSample Step CInt(scaleX)
                     If Tmr_Monitor.Interval < 100 Then
                         ' In buffered mode the labels are seconds elapsed since the first sample.
@@ -637,7 +635,6 @@ Public Class CltTraceGph
         Else
             If Not (Double.IsNaN(scaleX)) Then
                 If scaleX < 1 Then scaleX = 1
-                nRepeat = nSample / scaleX
                 For chartX = 0 To nSample Step CInt(scaleX)
                     If Tmr_Monitor.Interval < 100 Then
                         ' When polling, labels are seconds measured from the newest sample.

@@ -81,8 +81,8 @@ Public Class CrlMonitorElm
     ''' aliased. In diagnostic layout it ends by picking the row itself.
     ''' </summary>
     Public Sub ListAddMon(ByRef comm As ClsHwCom, rows As MonitorSubscription())
-        Dim ii As Integer
-        Dim iii As Integer
+        Dim rowNumber As Integer
+        Dim rowIndex As Integer
         Dim hasAlias As Object
 
         vCom = comm
@@ -101,8 +101,8 @@ Public Class CrlMonitorElm
         ' aligned. Its ID of 0 is never read, because the change handler treats index 0 as
         ' "nothing selected".
         Cbx_Idx_Mon.Add(0)
-        ii = 0
-        iii = 0
+        rowNumber = 0
+        rowIndex = 0
         For Each mrow In MonRow
             ' Rows without parameter data get an empty one, so the alias and listing code below
             ' can read Mon.
@@ -129,14 +129,14 @@ Public Class CrlMonitorElm
 
             ' Stores the row back at its own position, so that edits made through the loop
             ' variable land in the array whatever kind of type the row is. For Each gives no
-            ' index, which is why iii tracks the position.
-            MonRow(iii) = mrow
-            iii = iii + 1
+            ' index, which is why rowIndex tracks the position.
+            MonRow(rowIndex) = mrow
+            rowIndex = rowIndex + 1
 
-            ' ii counts every row, including those filtered out below, so the "Mnnn" number is the
+            ' rowNumber counts every row, including those filtered out below, so the "Mnnn" number is the
             ' row's 1-based position in MonRow. Hidden rows leave gaps in the numbering, for
             ' example M001 followed by M003.
-            ii = ii + 1
+            rowNumber = rowNumber + 1
             ' Bit 0x80 of Atrib is the "alias found" mark set by the Alias_Compile routines. A row
             ' carrying it is listed whatever the user level and visibility checks below say.
             hasAlias = IIf((mrow.Mon.Atrib And 128) <> 0, True, False)
@@ -150,14 +150,14 @@ Public Class CrlMonitorElm
                 If _show_Alias Then
                     If ((mrow.Mon.Atrib And 128) <> 0) Then
                         ' In alias mode only rows with the 0x80 mark are listed. The name is
-                        ' padded to 15 characters, and ii gives a three-digit number. Example: the
+                        ' padded to 15 characters, and rowNumber gives a three-digit number. Example: the
                         ' seventh row shows as its alias, then " - M007 - ", then the alias
                         ' description.
-                        Cbx_Mon.Items.Add(mrow.Mon.AddInfo.AliasName.PadRight(15) & " - M" & ii.ToString("000") & " - " & mrow.Mon.AddInfo.AliasDescription)
+                        Cbx_Mon.Items.Add(mrow.Mon.AddInfo.AliasName.PadRight(15) & " - M" & rowNumber.ToString("000") & " - " & mrow.Mon.AddInfo.AliasDescription)
                         Cbx_Idx_Mon.Add(mrow.Mon.ID)
                     End If
                 Else
-                    Cbx_Mon.Items.Add(mrow.Mon.Name.PadRight(15) & " - M" & ii.ToString("000") & " - " & mrow.Mon.Descr)
+                    Cbx_Mon.Items.Add(mrow.Mon.Name.PadRight(15) & " - M" & rowNumber.ToString("000") & " - " & mrow.Mon.Descr)
                     Cbx_Idx_Mon.Add(mrow.Mon.ID)
                 End If
 
@@ -373,8 +373,8 @@ Public Class CrlMonitorElm
     ''' the alias mark does not bypass the user-level check.
     ''' </summary>
     Public Sub ListAddTrace(Boardtype As enBoardType, traces As Stc_TraceRow(), rows As MonitorSubscription())
-        Dim ii As Integer
-        Dim iii As Integer
+        Dim rowNumber As Integer
+        Dim rowIndex As Integer
 
         ' Only the board type comes from the caller. The EDM mode used below was stored by the
         ' last ListAddMon call.
@@ -386,8 +386,8 @@ Public Class CrlMonitorElm
         Cbx_Idx_Mon.Clear()
         Cbx_Mon.Items.Add("<----->")
         Cbx_Idx_Mon.Add(0)
-        ii = 0
-        iii = 0
+        rowNumber = 0
+        rowIndex = 0
         For Each mrow In TraceRow
             Select Case _Boardtype
                 Case enBoardType.Edm
@@ -406,10 +406,10 @@ Public Class CrlMonitorElm
                 Case Else
             End Select
 
-            TraceRow(iii) = mrow
-            iii = iii + 1
+            TraceRow(rowIndex) = mrow
+            rowIndex = rowIndex + 1
 
-            ii = ii + 1
+            rowNumber = rowNumber + 1
             ' Only the user level decides here, and aliased rows are not exempt from it.
             If (FrmMain.Instance.Ctlr_Userlevel_Main.GetParEnabled(mrow.Trace.Atrib)) Then
                 If (Not ElementsVisibilityLevel.VerifyVisibility(mrow)) Then
@@ -417,13 +417,13 @@ Public Class CrlMonitorElm
                 End If
                 If _show_Alias Then
                     If ((mrow.Trace.Atrib And 128) <> 0) Then
-                        Cbx_Mon.Items.Add(mrow.Trace.AddInfo.AliasName.PadRight(15) & " - T" & ii.ToString("000") & " - " & mrow.Trace.AddInfo.AliasDescription)
+                        Cbx_Mon.Items.Add(mrow.Trace.AddInfo.AliasName.PadRight(15) & " - T" & rowNumber.ToString("000") & " - " & mrow.Trace.AddInfo.AliasDescription)
                         Cbx_Idx_Mon.Add(mrow.Trace.ID)
                     End If
                 Else
                     ' Same label layout as monitors, with a T prefix. The number is the row's
                     ' 1-based position in TraceRow.
-                    Cbx_Mon.Items.Add(mrow.Trace.Name.PadRight(15) & " - T" & ii.ToString("000") & " - " & mrow.Trace.Descr)
+                    Cbx_Mon.Items.Add(mrow.Trace.Name.PadRight(15) & " - T" & rowNumber.ToString("000") & " - " & mrow.Trace.Descr)
                     Cbx_Idx_Mon.Add(mrow.Trace.ID)
                 End If
             End If
@@ -550,7 +550,6 @@ Public Class CrlMonitorElm
     Private ToolTipFont As New Font("Courier New", 8)
 
 
-    Dim findMonRowReq As Predicate(Of MonitorSubscription)
     ''' <summary>
     ''' Rows stored by the last ListAddMon or ListAddTrace call. MonRow and TraceRow are indexed by
     ''' row ID.
@@ -638,23 +637,23 @@ Public Class CrlMonitorElm
     ''' was found.
     ''' </summary>
     Public Function SelMonitor(MonName As String) As Boolean
-        Dim ls As String
-        Dim acc As Boolean = False
+        Dim itemName As String
+        Dim found As Boolean = False
         For Each itm As Object In Cbx_Mon.Items
-            ls = itm.ToString
+            itemName = itm.ToString
             ' Only the text before the first '-' is compared, trimmed of spaces. This matches the
             ' "name - Mnnn - description" layout. A name that itself contains '-' can never be
             ' matched.
-            ls = ls.Split("-"c)(0).Trim(" "c)
-            If ls = MonName Then
+            itemName = itemName.Split("-"c)(0).Trim(" "c)
+            If itemName = MonName Then
                 Cbx_Mon.SelectedItem = 0
                 Cbx_Mon.SelectedItem = itm
-                acc = True
+                found = True
             End If
         Next
-        ' acc is True if any item matched. The loop does not stop, so when several items match,
+        ' found is True if any item matched. The loop does not stop, so when several items match,
         ' the last one stays selected.
-        Return (acc)
+        Return (found)
     End Function
 
     ''' <summary>
@@ -662,14 +661,14 @@ Public Class CrlMonitorElm
     ''' by alias. Only the first row with that name is tried.
     ''' </summary>
     Public Function SelMonitorByName(mName As String) As Integer
-        Dim acc As Boolean = False
+        Dim found As Boolean = False
         If mName <> "" Then
             For Each itm In MonRow
                 If itm.Mon.Name = mName Then
-                    acc = SelMonitor(itm.Mon.Name)
+                    found = SelMonitor(itm.Mon.Name)
                     ' In alias mode the combo text starts with the alias rather than the firmware
                     ' name, so the alias is tried when the name finds nothing.
-                    If (acc = False) Then acc = SelMonitor(itm.Mon.AddInfo.AliasName)
+                    If (found = False) Then found = SelMonitor(itm.Mon.AddInfo.AliasName)
                     Exit For
                 End If
             Next
@@ -680,7 +679,7 @@ Public Class CrlMonitorElm
         End If
         ' CInt(True) is -1 in Visual Basic, so callers receive -1 when an item was selected and 0
         ' when it was not. A test for "= 1" never succeeds.
-        Return (CInt(acc))
+        Return (CInt(found))
     End Function
 
     ''' <summary>

@@ -193,16 +193,16 @@ Public Class CrlParMergeComparevb
     End Sub
 
     Private Sub Btn_Convert_Click(sender As Object, e As EventArgs) Handles Btn_Convert.Click
-        Dim flRes_onRefRemap As Boolean=False
+        Dim conversionFailed As Boolean=False
         Dim factorCol As Integer=-1
         Dim refNameCol As Integer=-1
         Dim RevFw_Idx_inOBE10parList As Integer=-1
-        Dim CverObeColor As Color
+        Dim oldBackColor As Color
         If Cbx_revFw_Dest.SelectedIndex<0 Then
             MsgBox("Select the destination firmware first !")
             Exit Sub
         End If
-        CverObeColor=Btn_Convert.BackColor
+        oldBackColor=Btn_Convert.BackColor
         ' Red marks the conversion as running; the color saved above is put back at the end.
         Btn_Convert.BackColor=Color.Red
         Dim isBoot16k As Boolean=(Cbx_BootType.SelectedIndex=ClsHwCom.En_EE_SizeHole.EE_16K)
@@ -254,7 +254,7 @@ Public Class CrlParMergeComparevb
                 Try
                     Dim DestCn As String=le(RevFw_Idx_inOBE10parList).Replace(vbTab, " ").TrimEnd(" ")
                     Dim refCn As String=le(refNameCol).Replace(vbTab, " ").TrimEnd(" ")
-                    Dim dimension As String=le(factorCol).Replace(vbTab, " ").TrimEnd(" ")
+                    Dim factor As String=le(factorCol).Replace(vbTab, " ").TrimEnd(" ")
                     Dim ParSrc As IxdeDex.Communication.SOLVETROProtocol.Stc_ParRow=CrlParam_source.SearchParam(refCn)
                     Dim ParDst As IxdeDex.Communication.SOLVETROProtocol.Stc_ParRow=CrlParam_dest.SearchParam(DestCn)
                     ' A value is copied only when the reference name exists in the source grid and
@@ -263,7 +263,7 @@ Public Class CrlParMergeComparevb
                         Dim Valsrc As Object=CrlParam_source.ValueParam(refCn)
                         ' A blank scale cell copies the reference value as it is, without
                         ' converting it to a number.
-                        If dimension<>"" Then
+                        If factor<>"" Then
                             ' CLng rounds the reference value to a whole number, and assigning the
                             ' Single product back to num rounds again, with halves going to even.
                             ' So 1003 with factor 0.125 gives 125.375 and stores 125, and 400 with
@@ -271,21 +271,21 @@ Public Class CrlParMergeComparevb
                             Dim num As Int64=CLng(Valsrc)
                             ' The factor is parsed with en-US, so "0.125" reads the same whatever
                             ' the system decimal separator is.
-                            Dim scl As Single=num*Convert.ToSingle(dimension, New CultureInfo("en-US"))
+                            Dim scl As Single=num*Convert.ToSingle(factor, New CultureInfo("en-US"))
                             num=scl
                             Valsrc=num
                         End If
                         CrlParam_dest.ValueParamSet(DestCn, Valsrc)
                     End If
                 Catch ex As Exception
-                    flRes_onRefRemap=True
+                    conversionFailed=True
                 End Try
             Next
         End If
-        If flRes_onRefRemap Then
+        If conversionFailed Then
             MsgBox("Some parameters were not converted !")
         End If
-        Btn_Convert.BackColor=CverObeColor
+        Btn_Convert.BackColor=oldBackColor
     End Sub
 
     Private Sub Ckb_Board_CheckedChanged(sender As Object, e As EventArgs) Handles Ckb_Board.CheckedChanged

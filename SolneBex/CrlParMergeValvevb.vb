@@ -466,12 +466,12 @@ Public Class CrlParMergeValvevb
                             ' are read with a dot as the decimal separator on any system locale.
                             ' Single keeps about 7 significant digits, so values above 16777216
                             ' can lose their low digits before being rounded back.
-                            Dim resf As Single = scaledVal * Convert.ToSingle(Factor, New CultureInfo("en-US"))
+                            Dim scaledValue As Single = scaledVal * Convert.ToSingle(Factor, New CultureInfo("en-US"))
                             ' Converting Single to Long rounds to the nearest integer, with halves
                             ' going to even. So 100 * 0.125 = 12.5 gives 12, 108 * 0.125 = 13.5
                             ' gives 14, and 800 * 1.25 gives 1000. A non-numeric value throws at
                             ' the CType above, and the Catch skips the row.
-                            scaledVal = CType(resf, Long)
+                            scaledVal = CType(scaledValue, Long)
                             OrigVal = scaledVal
 
                         End If
@@ -674,13 +674,13 @@ Public Class CrlParMergeValvevb
         Rsp = MsgBox("You Are sure Want Save Data PERMANENT on Board ?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Save Data on Board ")
         If Rsp = MsgBoxResult.Yes Then
             sender.BackColor = Color.Red
-            Dim sET_cloned As New SendEventArgsClsSrv(ClsHwCom.en_Store.enSTORE_ALL)
+            Dim storeArgs As New SendEventArgsClsSrv(ClsHwCom.en_Store.enSTORE_ALL)
 
-            FrmMain.Instance.ClientsBoardParEEWrite(sender, sET_cloned)
+            FrmMain.Instance.ClientsBoardParEEWrite(sender, storeArgs)
 
             ' Only OK counts as success, and any other result is logged as saved with error. An
             ' exception from the write leaves the button red and writes no log.
-            If sET_cloned.Res = SendEventArgsClsSrv.enResult.OK Then
+            If storeArgs.Res = SendEventArgsClsSrv.enResult.OK Then
                 MsgBox("Parameters correct Saved !")
                 'Save Log 
                 FrmMain.Instance.Logs_ParametersChanges.RegDataOpStorage("Saved ALL CAL,USR,FACT")

@@ -9,7 +9,6 @@ Public Class Ctl_Fnc_DSx
     Dim _CtrlParm As CrlParam
     Dim _CtrlMonitor As CrlMonitor
     Dim _CtrlDiagnostic As CrlDiagnostic
-    Dim _Elm_CalcPg_Enb = False
     Private bMxMode As en_BoardMxMode = en_BoardMxMode.Unknow
     Private _Elm_Signal_Enb = False
     Private _Elm_Param_Enb = False

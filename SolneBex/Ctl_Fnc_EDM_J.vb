@@ -147,12 +147,10 @@ Public Class Ctl_Fnc_EDM_J
     '------------------------------------------------------------------------------
     Public Sub Ctl_ReLoad()
         'constants
-        Dim rScaleSignalGain1, rScaleSignalGain2, rMaxCur1, rMaxCur2, rMaxGrad1, rMaxGrad2, rSnsGain1, rSnsGain2 As Single
+        Dim rMaxCur1, rMaxCur2, rMaxGrad1, rMaxGrad2, rSnsGain1, rSnsGain2 As Single
         Dim MxDithFrqMax As Single = 250.0F
         Dim inTypeE0, inTypeE1 As en_Frm_var_type
 
-        rScaleSignalGain1 = 1.0F
-        rScaleSignalGain2 = 1.0F
         rMaxCur1 = 1.0F 'by default
         rMaxCur2 = 1.0F 'by default
         ' Defaults match rMaxCur1 = 1. Only the channel-1 values are replaced from the board
@@ -165,7 +163,6 @@ Public Class Ctl_Fnc_EDM_J
         rSnsGain2 = 10.0F / (12000.0F)
 
         Dim bHwCfg_50pin As Boolean = True
-        Dim MxDithFrqMax2 As Single = 250.0F
 
         ' Only _CtrlParm is checked here. _CtrlComm is used on the next line without a check, so
         ' Set_Ctrls must have supplied both before any reload that gets past this point.
@@ -384,11 +381,7 @@ Public Class Ctl_Fnc_EDM_J
 
         End Select
 
-        Dim minX, maxX, minY, maxY As Single
-        Dim HelpXMin, HelpUnitXMin As String
-        Dim HelpXMax, HelpUnitXMax As String 'per ogni proprietà avaluable = 6 *ogni proprietà
-        Dim HelpYMin, HelpUnitYMin As String
-        Dim HelpYMax, HelpUnitYMax As String
+        Dim minX, maxX As Single
 
         ' An exception inside this block is swallowed without a message. The Init_param calls
         ' after the failing one are skipped, and those elements keep whatever setup they had
@@ -406,10 +399,6 @@ Public Class Ctl_Fnc_EDM_J
                 CtrlParam_Elm_SignalGain1.Init_param(_CtrlParm, P_R1_Scale, CtrlParam_Elm.enStrcScale.Gain, inTypeE0, inTypeE1)
                 CtrlParam_Elm_SignalOffset1.Init_param(_CtrlParm, P_R1_Scale, CtrlParam_Elm.enStrcScale.Offset, inTypeE0, inTypeE1)
                 CtrlParam_Elm_SignalType1.Init_param(_CtrlParm, P_R1_Scale, CtrlParam_Elm.enStrcScale.Mode, inTypeE0, inTypeE1)
-
-                Dim unitSignalType As String = CtrlParam_Elm_SignalType1.Sc_Unit()
-                Dim Sc_Get_Gain As Single = CtrlParam_Elm_SignalGain1.Sc_KValUni()
-                Dim Sc_Get_Bias As String = CtrlParam_Elm_SignalOffset1.Sc_BiasValUni()
 
                 ''===================>1<================================================
                 minX = _CtrlParm.SearchParam(P_R1_minP).Val
@@ -432,9 +421,6 @@ Public Class Ctl_Fnc_EDM_J
                 CtrlParam_Elm_AdjMax1B.Init_param(_CtrlParm, P_R1_maxN, "", "mA", rMaxCur1, 0, minX * rMaxCur1, 12000 * rMaxCur1, Chk_AbsoluteInt.Checked)
 
                 ''===================>2<================================================
-                Dim bAbsoluteVal As Boolean
-                bAbsoluteVal = False
-
                 CtrlParam_Elm_RampUpp1A.Init_param(_CtrlParm, P_R1_RupP)
                 CtrlParam_Elm_RampDwn1A.Init_param(_CtrlParm, P_R1_RdwP)
                 CtrlParam_Elm_RampUpp1B.Init_param(_CtrlParm, P_R1_RupN)

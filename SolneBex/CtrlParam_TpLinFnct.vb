@@ -234,8 +234,6 @@ Public Class CtrlParam_TpLinFnct
 
     Private Sub Calc_poli()
         Dim order As Integer
-        Dim Ref_order As Integer
-        Dim Lin_order As Integer
         Dim Coef() As Double
         Dim poliRefPoints As Integer
         Dim ref_N_npoints As Integer
@@ -886,12 +884,10 @@ Public Class CtrlParam_TpLinFnct
 
     Private Function FindObject(ByVal xPos As Double, ByVal yPos As Double, ByVal fullAproximation As Boolean) As Object
         Dim xTolerancePct As Integer
-        Dim yyApprox As Integer
         Dim yTolerance As Integer
         Dim seriesIdx As Integer
         Dim iCurvePts As Integer
         xTolerancePct = 5
-        yyApprox = 3
         'search for the vertical click index on the curves
         For seriesIdx = NEGATIVE_CURVE_INDEX To POSITIVE_CURVE_INDEX
             For iCurvePts = 0 To Me.Cht_Curve.Series.Item(seriesIdx).Points.Count - 1

@@ -385,10 +385,10 @@ Partial Public Class FrmMain
         CtrlStatusBar1.SetProgress("Loading parameters")
         ' A Nothing reply means the query failed. It sets the abort flag and clears the grid to
         ' match the emptied list.
-        Dim Cmd_QueryPar_tmp As IxdeDex.Communication.SOLVETROProtocol.Stc_ParRow() = CrlComm.vCom.Cmd_QueryPar(CrlParam_All.ExtendedConfig_Mode)
+        Dim queriedParams As IxdeDex.Communication.SOLVETROProtocol.Stc_ParRow() = CrlComm.vCom.Cmd_QueryPar(CrlParam_All.ExtendedConfig_Mode)
 
-        If Not IsNothing(Cmd_QueryPar_tmp) Then
-            RecParAR.Param.ParmList = Cmd_QueryPar_tmp
+        If Not IsNothing(queriedParams) Then
+            RecParAR.Param.ParmList = queriedParams
             CtrlStatusBar1.SetProgress("Loading parameters", 33)
 
             CrlParam_All.ListClear()                                                                    ' Clear Windows Control 
@@ -418,10 +418,10 @@ Partial Public Class FrmMain
         ' monitors or they are built against an empty monitor list.
         MonAR = (New ClsHwCom.MonitorSubscription() {})                                                   'Svuoto la struttura
         CtrlStatusBar1.SetProgress("Loading monitors")
-        Dim Cmd_QueryMon_tmp As ClsHwCom.MonitorSubscription() = CrlComm.vCom.Cmd_QueryMon(CrlParam_All.ExtendedConfig_Mode)
+        Dim queriedMonitors As ClsHwCom.MonitorSubscription() = CrlComm.vCom.Cmd_QueryMon(CrlParam_All.ExtendedConfig_Mode)
 
-        If Not IsNothing(Cmd_QueryMon_tmp) Then
-            MonAR = Cmd_QueryMon_tmp
+        If Not IsNothing(queriedMonitors) Then
+            MonAR = queriedMonitors
             CtrlStatusBar1.SetProgress("Loading monitors", 20)
 
             CtrlStatusBar1.SetProgress("Loading monitors", 40)
@@ -458,10 +458,10 @@ Partial Public Class FrmMain
         TraceAR = (New ClsHwCom.Stc_TraceRow() {})                                                  'Svuoto la struttura
 
         CtrlStatusBar1.SetProgress("Loading traces")
-        Dim Cmd_QueryTrace_tmp As ClsHwCom.Stc_TraceRow() = CrlComm.vCom.Cmd_QueryTrace(CrlParam_All.ExtendedConfig_Mode)
+        Dim queriedTraces As ClsHwCom.Stc_TraceRow() = CrlComm.vCom.Cmd_QueryTrace(CrlParam_All.ExtendedConfig_Mode)
 
-        If Not IsNothing(Cmd_QueryTrace_tmp) Then
-            TraceAR = Cmd_QueryTrace_tmp
+        If Not IsNothing(queriedTraces) Then
+            TraceAR = queriedTraces
             CtrlStatusBar1.SetProgress("Loading traces", 20)
 
             CtrlStatusBar1.SetProgress("Loading traces", 40)
@@ -538,12 +538,12 @@ Partial Public Class FrmMain
 
         Dim PdfPrint As New PdfPrint(Me)
         ' The form title must contain a colon: the first header is the text between the first and
-        ' second colon. Without one, Str1(1) is out of range.
-        Dim Str1 = Text.Split(":")
+        ' second colon. Without one, titleParts(1) is out of range.
+        Dim titleParts = Text.Split(":")
         Dim Headers(1) As String
         Dim Simple As Boolean = False
 
-        Headers(0) = Str1(1)
+        Headers(0) = titleParts(1)
         Headers(1) = "Firmware : " + CrlComm.vCom.VersFw + "; Hardware : -Parameters Ver : -"
 
         ' Only developer level gets the choice. Every other level always prints the simplified

@@ -218,14 +218,14 @@ Partial Public Class FrmMain
                     ris = CrlComm.vCom.Cmd_EEStore(e.StoreType)
                     e.Res = CInt(IIf(ris, SendEventArgsClsSrv.enResult.OK, SendEventArgsClsSrv.enResult.NOTOK))
                 Case ClsHwCom.en_Store.enSTORE_ALL
-                    Dim r1 As Boolean = True
-                    r1 = r1 And CrlComm.vCom.Cmd_EEStore(ClsHwCom.en_Store.enSTORE_USER)
+                    Dim allStored As Boolean = True
+                    allStored = allStored And CrlComm.vCom.Cmd_EEStore(ClsHwCom.en_Store.enSTORE_USER)
                     Thread.Sleep(300)
-                    r1 = r1 And CrlComm.vCom.Cmd_EEStore(ClsHwCom.en_Store.enSTORE_FACTORY)
+                    allStored = allStored And CrlComm.vCom.Cmd_EEStore(ClsHwCom.en_Store.enSTORE_FACTORY)
                     Thread.Sleep(300)
-                    r1 = r1 And CrlComm.vCom.Cmd_EEStore(ClsHwCom.en_Store.enSTORE_CALIB)
+                    allStored = allStored And CrlComm.vCom.Cmd_EEStore(ClsHwCom.en_Store.enSTORE_CALIB)
                     Thread.Sleep(300)
-                    e.Res = CInt(IIf(r1, SendEventArgsClsSrv.enResult.OK, SendEventArgsClsSrv.enResult.NOTOK))
+                    e.Res = CInt(IIf(allStored, SendEventArgsClsSrv.enResult.OK, SendEventArgsClsSrv.enResult.NOTOK))
                 Case Else
                     e.Res = SendEventArgsClsSrv.enResult.NOTOK
             End Select

@@ -223,13 +223,6 @@ Public Class PdfPrint
         ' -Values-
         Dim val As String = SolneBex.ParRowToStringConverter.GetCompleteValue(d)
         StartItemsID = 8
-        Dim tempHeight As Double = row.Items.Max(Function(pi As PrintItem) As Double
-                                                     If pi.Type = "String" Then
-                                                         Return CType(pi, String_PrintItem).Height
-                                                     Else
-                                                         Return 0
-                                                     End If
-                                                 End Function)
         ' Same splitting rule as the short layout; each kept line takes the next item id, counting
         ' up from 8.
         Dim splitStr As String() = val.Replace(Chr(10), "").Split(vbCr)
@@ -304,16 +297,13 @@ Public Class PdfPrint
         Dim marginRight As Double = MmToPt(195), marginBottom As Double = MmToPt(282)
 
         Dim bodyWidth As Double = marginRight - marginLeft
-        Dim bodyHeight As Double = marginBottom - marginTop
         Dim row_Y As Double = marginTop
         ' Each pass either draws one row or, when it does not fit, finishes the current page and
         ' retries the same row on a new page. A row is never split across pages.
         Do
-            Dim pageSize As XSize
             If advancePage Then
                 pdfPage = pdfDoc.AddPage
                 xGraph = XGraphics.FromPdfPage(pdfPage)
-                pageSize = xGraph.PageSize
             End If
             ' Titolo
             If page = 0 And advancePage Then
@@ -361,7 +351,6 @@ Public Class PdfPrint
                     Select Case item.Type
                         Case "String"
                             Dim it As String_PrintItem = item
-                            Dim space As Double = IIf(it.StringFormat.LineAlignment = XLineAlignment.BaseLine, 0, MmToPt(it.Height))
                             xGraph.DrawString(it.Value, it.Font, XBrushes.Black, New XRect(marginLeft + MmToPt(it.X), row_Y + MmToPt(it.Y), MmToPt(it.Width), MmToPt(it.Height)), it.StringFormat)
                         Case "Line"
                             Dim line As Line_PrintItem = item
@@ -429,9 +418,9 @@ Public Class PdfPrint
         Return CDec(millimeters) * 841D / 297D
     End Function
 
-    Private Function PtToMm(ByVal pixels As Double) As Double
+    Private Function PtToMm(ByVal points As Double) As Double
         ' Inverse of MmToPt: 28.32 points → 10 mm.
-        Return CDec(pixels) * 297D / 841D
+        Return CDec(points) * 297D / 841D
     End Function
 
     ''' <summary>

@@ -2107,8 +2107,7 @@ Partial Public Class clsTCPservice
                     Select Case TypePar
 
                         Case "CONFIG", "CALIB", "ALL"
-                            Dim TypeSta As String = Var(0)
-                            Select Case TypeSta
+                            Select Case TypePar
                                 Case "CONFIG"
                                     Dim sea As New SendEventArgsClsSrv(ClsHwCom.en_Store.enSTORE_ALL, Var(1).Trim(""""), False, True)
                                     RaiseEvent ClientsParameterFileLoad(Me, sea)

@@ -97,7 +97,6 @@ Partial Public Class clsTCPservice
     Private  WithEvents _vCom As ClsHwCom
     Private  _ctlMon As CrlMonitor
 	Private  _ctlPar As CrlParam
-    Dim _LastMonRead As String = ""
     Public FrmMsg As FrmServerCon
     Friend _EventResult As SendEventArgsClsSrv.enResult
 #End Region
@@ -126,11 +125,11 @@ Partial Public Class clsTCPservice
 	''' </summary>
 	Public Function OnStart(ByRef vCom As ClsHwCom, ctlmon As CrlMonitor, ctlpar As CrlParam) As String
         ' Start Server
-        Dim forever As New Thread(AddressOf ListenForClients)
+        Dim listenerThread As New Thread(AddressOf ListenForClients)
         _vCom 		= vCom
 		_ctlMon     = ctlmon
 		_ctlPar     = ctlpar
-        forever.Start()
+        listenerThread.Start()
 
         'populate msg box
         FrmMsg = FrmMain.Instance.frmServer
