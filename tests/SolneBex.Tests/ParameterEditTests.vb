@@ -35,15 +35,21 @@ Public Class ParameterEditTests
                                     .Min = -100, .Max = 100, .Format = If(type = en_CfgVarType.FRM_VAR_TP_SEL_UCHAR, "Open,Closed", ""), .Atrib = atrib}
     End Function
 
-    <Fact>
-    Public Sub ValuesOutsideTheirRowAreRefused()
+    ' A parameter list at the USER level, holding the rows.
+    Private Shared Function UserList(ParamArray rows As Stc_ParRow()) As CrlParam
         Dim list As New CrlParam
         Dim level As New Ctlr_Userlevel
         level.setlevel(Ctlr_Userlevel.enUI_Level.USER)
         list.SetUserLevel(level)
+        list.ListAddPar(Nothing, rows)
+        Return list
+    End Function
+
+    <Fact>
+    Public Sub ValuesOutsideTheirRowAreRefused()
+        Dim list As CrlParam = UserList(Row("Gain", en_CfgVarType.FRM_VAR_TP_INT, 5, 0), Row("Loop", en_CfgVarType.FRM_VAR_TP_SEL_UCHAR, 1, 0))
         Dim sends As Integer = 0
         AddHandler list.ParmSend, Sub() sends += 1
-        list.ListAddPar(Nothing, Row("Gain", en_CfgVarType.FRM_VAR_TP_INT, 5, 0), Row("Loop", en_CfgVarType.FRM_VAR_TP_SEL_UCHAR, 1, 0))
 
         Assert.False(list.ValueParamSet("Gain", "101"))
         Assert.False(list.ValueParamSet("Gain", "abc"))
@@ -57,13 +63,9 @@ Public Class ParameterEditTests
     ' The editor of a FLOAT row, clicked without typing, sends nothing.
     <Fact>
     Public Sub EditorClickedWithoutAnEdit_SendsNothing()
-        Dim list As New CrlParam
-        Dim level As New Ctlr_Userlevel
-        level.setlevel(Ctlr_Userlevel.enUI_Level.USER)
-        list.SetUserLevel(level)
+        Dim list As CrlParam = UserList(Row("Filter", en_CfgVarType.FRM_VAR_TP_FLOAT, 3, 0))
         Dim sends As Integer = 0
         AddHandler list.ParmSend, Sub() sends += 1
-        list.ListAddPar(Nothing, Row("Filter", en_CfgVarType.FRM_VAR_TP_FLOAT, 3, 0))
         list.GetType().GetMethod("ShowEditor", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(list, {list.SearchParam("Filter")})
         Dim editor As CtrlParam_TpNum = list.Controls.Find("Pnl_Editor", True)(0).Controls.OfType(Of CtrlParam_TpNum)().Single()
 
