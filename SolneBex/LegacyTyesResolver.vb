@@ -26,6 +26,6 @@ Public Class LegacyTyesResolver
         If typeName.StartsWith(OldHwCom) Then
             Return GetType(Stc_ParRow).Assembly.GetType(GetType(Stc_ParRow).Namespace & "." & typeName.Substring(OldHwCom.Length), False, True)
         End If
-        Return Nothing
+        Return NewTyesResolver.KnownType(assemblyName, typeName)
     End Function
 End Class
