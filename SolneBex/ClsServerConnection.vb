@@ -62,10 +62,10 @@ Public Class ClsServerConnection
             ServerStream.Write(OutStream, 0, OutStream.Length)
             ServerStream.Flush()
 
-            ServerStream.Read(bytesFrom, 0, bytesFrom.Length)
+            Dim received As Integer = ServerStream.Read(bytesFrom, 0, bytesFrom.Length)
 
 
-            ReceivedData = System.Text.Encoding.ASCII.GetString(bytesFrom, 0, bytesFrom.Length)
+            ReceivedData = System.Text.Encoding.ASCII.GetString(bytesFrom, 0, received)
 
             HandleReceivedDate(ReceivedData)
             temp = "VALVE_CONNECT"
@@ -73,10 +73,10 @@ Public Class ClsServerConnection
             ServerStream.Write(OutStream, 0, OutStream.Length)
             ServerStream.Flush()
 
-            ServerStream.Read(bytesFrom, 0, bytesFrom.Length)
+            received = ServerStream.Read(bytesFrom, 0, bytesFrom.Length)
 
 
-            ReceivedData = System.Text.Encoding.ASCII.GetString(bytesFrom, 0, bytesFrom.Length)
+            ReceivedData = System.Text.Encoding.ASCII.GetString(bytesFrom, 0, received)
 
             HandleReceivedDate(ReceivedData)
             temp = ReceivedData
@@ -113,9 +113,10 @@ Public Class ClsServerConnection
             ReceivedData = System.Text.Encoding.ASCII.GetString(bytesFrom1, 0, bytesFrom1.Length)
             replyFields = ReceivedData.Split(";")
             ' A reply such as "X ; V=12.5" is split on ";" then "=", and the text after the first
-            ' "=" in the second field becomes the Single. A reply with no ";" or no "=" throws,
-            ' which the Catch turns into 0.
+            ' "=" in the second field becomes the Single. A reply with no ";" or no "=", or with
+            ' text there that is no number, throws, which the Catch turns into 0.
             valueParts = replyFields(1).Split("=")
+            Return valueParts(1)
 
         Catch e As Exception
             ' Any failed write, read or parse returns 0, so a zero reading looks the same as a
@@ -177,10 +178,10 @@ Public Class ClsServerConnection
             Valve_con.Flush()
 
             Dim bytesFrom1(100000) As Byte
-            Valve_con.Read(bytesFrom1, 0, bytesFrom1.Length)
+            Dim received As Integer = Valve_con.Read(bytesFrom1, 0, bytesFrom1.Length)
 
 
-            ReceivedData = System.Text.Encoding.ASCII.GetString(bytesFrom1, 0, bytesFrom1.Length)
+            ReceivedData = System.Text.Encoding.ASCII.GetString(bytesFrom1, 0, received)
 
 
         Catch e As Exception

@@ -18,8 +18,12 @@ Public Class RemotePairTests
                 MonitorTests.NewMain()
                 Dim copy As New ClsServerConnection("127.0.0.1")
                 ProgramRun.Client().Close()
-                Assert.StartsWith("OK; VALVE_CONNECT;", copy.connect())
+                ' Each reply is read alone: the second, shorter than the first, holds none of it.
+                Assert.Equal("OK; VALVE_CONNECT;" & vbCrLf, copy.connect())
                 Assert.StartsWith("GET_FW_REV = ""OBE4_FW_v40.04.00""", copy.Direct_Cmd("GET_FW_REV"))
+                ' A monitor the copy doesn't know reads "????", which gives 0.
+                Dim unknown As New CrlMonitorElm With {.MonRowReq = New ClsHwCom.MonitorSubscription(New Stc_ParRow With {.Name = "NoSuchMonitor"}, Nothing)}
+                Assert.Equal(0.0F, copy.Direct_RD_monitor(unknown))
             End Using
             ' The copy's download: Gain (table 2, row 8) = 777, then the update of all parameters.
             Assert.Contains("0x006D [03 00 08 02 09 03 00 00]", board.Log)
