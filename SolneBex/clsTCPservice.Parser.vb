@@ -37,7 +37,7 @@ Partial Public Class clsTCPservice
             ReDim ss(1)
             If (n1 >= 0) Then
                 '' se c'è un ":"
-                ss(0) = Cmd.Substring(0, n1 - 1).Trim(" ")
+                ss(0) = Cmd.Substring(0, n1).Trim(" ")
                 ss(1) = Cmd.Substring(n1 + 1, Cmd.Length - n1 - 1).Trim(" ")
             Else
                 '' se non c'è un ":"
@@ -854,7 +854,7 @@ Partial Public Class clsTCPservice
                                 Me, _
                                 New SendEventArgsClsSrvCmd( _
                                     enOff, _
-                                    ClsHwCom.en_CMD_DEVICE_SELECTION.Lvdt0, _
+                                    ClsHwCom.en_CMD_DEVICE_SELECTION.Monitor1, _
                                     x1, _
                                     Vabr(1)))
 

@@ -13,7 +13,7 @@ Public Class TcpRemoteControlTests
                 Assert.Equal("OK; VALVE_CONNECT;", ProgramRun.Send(client, "VALVE_CONNECT : OBE4 : FW_BOOT : COM7"))
                 Assert.Equal("GET_FW_REV = ""OBE4_FW_v40.04.00""", ProgramRun.Send(client, "GET_FW_REV"))
                 Assert.Equal("OK; Gain = 1234; t1", ProgramRun.Send(client, "READ_PARAMETER : Gain ; t1"))
-                Assert.Equal("OK; Gain = 1500;", ProgramRun.Send(client, "WRITE_PARAMETER : Gain = 1500"))
+                Assert.Equal("OK; Gain = 1500;", ProgramRun.Send(client, "WRITE_PARAMETER: Gain = 1500"))
                 Assert.StartsWith("OK; F1_Final = ", ProgramRun.Send(client, "READ_MONITOR : F1_Final ; RAW"))
                 Assert.Equal("OK; Cmd Reference.Cmd0 = 50;100", ProgramRun.Send(client, "CMD : Reference.Cmd0 = 50;100"))
                 Assert.Equal("OK; PARAM_WRITE : USER", ProgramRun.Send(client, "PARAM_WRITE : USER"))
