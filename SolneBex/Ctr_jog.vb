@@ -27,9 +27,9 @@ Public Class Ctr_jog
     End Property
 
     Private Sub Button_Cmd_ForceRef_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_Cmd_ForceRef.Click
-        ' Forcing is sent only in position jog mode, so slider and text edits do nothing
-        ' otherwise.
-        If (IsNothing(vCom) = False) And (Chb_Jog_Pos.Checked = True) Then
+        ' Forcing is sent only in position jog mode and with a number in the box, so slider and
+        ' text edits do nothing otherwise.
+        If (IsNothing(vCom) = False) And (Chb_Jog_Pos.Checked = True) And IsNumeric(Txb_CmdForce.Text) Then
             Select Case Cbx_ForceReftype.SelectedIndex
                 Case 0, 3, 4, 10, 11, 12, 13 'Reference, FOrce_CMDREF0, FORCE_Cmdref1
                     Dim val_cmd As Integer = CInt(Txb_CmdForce.Text)
@@ -164,6 +164,8 @@ Public Class Ctr_jog
 
     Private Sub JogCmdPos(ByVal enable As Boolean, ByVal val As Integer, ByVal sett As Boolean)
         If enable = True Then
+            ' Without a number in the box there is no position to move from.
+            If IsNumeric(Txb_CmdForce.Text) = False Then Return
             Dim CmdRef As Single = CSng(Txb_CmdForce.Text)
             ' Each plus or minus press moves the position by one percent, held within 0..100.
             Dim newRef As Single = CmdRef + val

@@ -60,7 +60,7 @@ Public Class FunctionPageTests
     End Sub
 
     <Fact>
-    Public Sub PositionJog_TurnedOffAfterLettersInItsBox_StillReleases()
+    Public Sub PositionJog_WithLettersInItsBox_ForcesNothingAndStillReleases()
         Using board As New BoardStandIn("OBE10_FW_v40.01.00")
             Dim log As String = EdmMPageTests.OwnThread(
                 Function()
@@ -71,6 +71,10 @@ Public Class FunctionPageTests
                         Dim jog As Ctr_jog = Find(Of Ctr_jog)(page, "Ctr_jog1")
                         Find(Of CheckBox)(jog, "Chb_Jog_Pos").Checked = True
                         Find(Of TextBox)(jog, "Txb_CmdForce").Text = "abc"
+                        ' Letters in the box give no position: the force button and plus send nothing.
+                        Dim nonPublic = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+                        GetType(Button).GetMethod("OnClick", nonPublic).Invoke(Find(Of Button)(jog, "Button_Cmd_ForceRef"), {EventArgs.Empty})
+                        GetType(Control).GetMethod("OnMouseDown", nonPublic).Invoke(Find(Of Button)(jog, "Btn_Plus"), {New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)})
                         Find(Of CheckBox)(jog, "Chb_Jog_Pos").Checked = False
                         Return board.Log
                     End Using
