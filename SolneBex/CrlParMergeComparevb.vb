@@ -216,12 +216,12 @@ Public Class CrlParMergeComparevb
         ' Btn_Load_Ref fixes to "OBE10_FW v12.50.04".
         refNameCol=3
         ' Turns the chosen firmware into the 24K text that heads a column of Obe10_Par_List. It
-        ' also picks the scale column: 2 ("K->16k") for the 16K boot, 1 ("K->24k") otherwise. The
-        ' first matching row wins, so every row with "v06.05.01" resolves to "OBE10_FW v06.15.03".
-        ' RevFw_text was read from the same column, so some row always matches.
+        ' also picks the scale column: 2 ("K->16k") for the 16K boot, 1 ("K->24k") otherwise. A
+        ' 16K text such as "v10.10.3" stands in several rows with different 24K firmware, so the
+        ' 16K boot takes the chosen row itself.
         For Each le As String() In Obe10_Vers_List
             If isBoot16k Then
-                If RevFw_text=le(1).Replace(vbTab, " ").TrimEnd(" ") Then
+                If le Is Obe10_Vers_List(Cbx_revFw_Dest.SelectedIndex) Then
                     BT_Rev_text=le(2).Replace(vbTab, " ").TrimEnd(" ")
                     factorCol=2
                     Exit For

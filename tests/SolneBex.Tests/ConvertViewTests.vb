@@ -43,4 +43,22 @@ Public Class ConvertViewTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub Convert_16kBoot_TakesTheColumnOfTheChosenValve()
+        ' VED03MX - L05 (row 13) shares its 16K text "v10.10.3" with DXE3J - L05, but its firmware
+        ' OBE10_FW v20.10.22 has no C.TrackChanges.
+        Using view As New CrlParMergeComparevb
+            Dim dest = Grid(view, "CrlParam_dest", Row("C.TrackChanges", en_CfgVarType.FRM_VAR_TP_INT, 0))
+            Grid(view, "CrlParam_source", Row("C.TrackChanges", en_CfgVarType.FRM_VAR_TP_INT, 7))
+            CType(view.Controls.Find("Cbx_BootType", True)(0), ComboBox).SelectedIndex = 1
+            Dim fw = CType(view.Controls.Find("Cbx_revFw_Dest", True)(0), ComboBox)
+            fw.Items.AddRange(Enumerable.Range(0, 14).Select(Function(i) CObj(i)).ToArray())
+            fw.SelectedIndex = 13
+
+            Click(view, "Btn_Convert")
+
+            Assert.Equal(0L, CLng(dest.ValueParam("C.TrackChanges")))
+        End Using
+    End Sub
+
 End Class
