@@ -172,6 +172,7 @@ Public Class FrmBootUpdateST
         Catch ex As Exception
             updateError = ex
         End Try
+        If updateError IsNot Nothing Then Rich_MsgList.AppendText(updateError.Message + vbNewLine)
 
     End Sub
 
@@ -227,8 +228,12 @@ Public Class FrmBootUpdateST
 
         DisableButtons()
         ' With the defaults, this erases 16384 bytes starting at 32768. Text that does not parse
-        ' throws before any erase is sent.
-        Await Bootloader.EraseRange(ParseNumber(Txt_EE_StartAdd.Text), ParseNumber(Txt_EE_len.Text))
+        ' is reported in the message list before any erase is sent.
+        Try
+            Await Bootloader.EraseRange(ParseNumber(Txt_EE_StartAdd.Text), ParseNumber(Txt_EE_len.Text))
+        Catch ex As Exception
+            Rich_MsgList.AppendText(ex.Message + vbNewLine)
+        End Try
         EnableButtons()
 
 

@@ -60,6 +60,12 @@ Public Class StmUpdateTests
             Try
                 Using form As New FrmBootUpdateST With {.vCom = com}
                     form.Show()
+                    ' An erase address that doesn't parse is listed, and the buttons come back.
+                    CType(form.Controls.Find("Txt_EE_StartAdd", True)(0), TextBox).Text = "zz"
+                    Dim eraseButton As Button = form.Controls.Find("Btn_EE_Erase", True)(0)
+                    eraseButton.PerformClick()
+                    Assert.True(eraseButton.Enabled)
+                    Assert.Contains("""zz""", form.Controls.Find("Rich_MsgList", True)(0).Text)
                     CType(form.Controls.Find("Btn_BootModeStart", True)(0), Button).PerformClick()
                     For i As Integer = 1 To 50
                         If board.Log.Contains("STM cmd [02 FD]") Then Exit For
