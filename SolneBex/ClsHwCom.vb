@@ -2805,6 +2805,7 @@ Public Class ClsHwCom
             Case Else
                 PMRowSize = PM33F_ROW_SIZE
         End Select
+        ReDim RxBuf(PMRowSize * 3 - 1)
 
         Dim PMRowSubBuffSize As Integer
         PMRowSubBuffSize = BUFFER_SIZE
@@ -2822,8 +2823,7 @@ Public Class ClsHwCom
 
         Try
             ' Each pass prints 16 bytes (15 increments inside plus the Next) and one line. The
-            ' line prefix is a counter that starts at the buffer size and grows by 8. Reading past
-            ' RxBuf ends the listing silently through the Catch.
+            ' line prefix is a counter that starts at the buffer size and grows by 8.
             For i = 0 To PMRowSize * 3 - 1
 
                 _MsgRich.AppendText((CType(PMRowSubBuffSize, UInt32) & " "))
@@ -2884,7 +2884,7 @@ Public Class ClsHwCom
         Dim PMRowSubBuffSize As Integer
         PMRowSubBuffSize = BUFFER_SIZE
         PMRowSubBuffSize = PMRowSubBuffSize - PMRowSubBuffSize Mod (PMRowSize * 2)
-        TxBuf(0) = COMMAND_READ_PM
+        TxBuf(0) = COMMAND_READ_EE
         TxBuf(1) = PMRowSubBuffSize And &HFF
         TxBuf(2) = (PMRowSubBuffSize >> 8) And &HFF
         TxBuf(3) = (PMRowSubBuffSize >> 16) And &HFF

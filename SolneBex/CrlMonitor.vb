@@ -69,7 +69,7 @@ Public Class CrlMonitor
 
 
     Public Sub ListClear()
-        ReDim _MonRow(0)
+        ReDim _MonRow(-1)
         For Each Element In _MonClt
             Element.ListClear()
         Next

@@ -431,10 +431,11 @@ Public Class CtrlParam_TpLinFnct
     Private Sub poliNormCoefS(ByRef fval As Single, ByRef Cf As Int16, ByRef sh As Int16, ByVal nsh As Integer)
         Dim ULval As Int64
         Try
-            ' On an exception the overflow label is shown and fval is left unchanged.
-            ULval = CLng(CDbl(Cf) / CDbl(Me.Y_SCALE))
-            fval = CSng(ULval << nsh)
+            ' The inverse of poliCoefNormS: fval = (Cf << sh) / 32767, with the stored shift. On an
+            ' exception the overflow label is shown and fval is left unchanged.
             nsh = CInt(sh)
+            ULval = CLng(Cf) << nsh
+            fval = CSng(ULval / CDbl(Me.Y_SCALE))
         Catch ex As Exception
             Me.Lbl_Overflow.Visible = True
         End Try

@@ -405,9 +405,9 @@ Public Class PdfPrint
         End If
 
         If FileName = "" Then
-            SavePdfDocument(pdfDoc)
+            Return SavePdfDocument(pdfDoc)
         Else
-            SavePdfDocument(pdfDoc, FileName)
+            Return SavePdfDocument(pdfDoc, FileName)
         End If
 
     End Function
