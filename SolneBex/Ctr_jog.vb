@@ -27,9 +27,9 @@ Public Class Ctr_jog
     End Property
 
     Private Sub Button_Cmd_ForceRef_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_Cmd_ForceRef.Click
-        ' Forcing is sent only in position jog mode and with a number in the box, so slider and
-        ' text edits do nothing otherwise.
-        If (IsNothing(vCom) = False) And (Chb_Jog_Pos.Checked = True) And IsNumeric(Txb_CmdForce.Text) Then
+        ' Forcing is sent only in position jog mode and with numbers in the value and time boxes,
+        ' so slider and text edits do nothing otherwise.
+        If (IsNothing(vCom) = False) And (Chb_Jog_Pos.Checked = True) And IsNumeric(Txb_CmdForce.Text) And IsNumeric(Txb_CmdFrzTime.Text) Then
             Select Case Cbx_ForceReftype.SelectedIndex
                 Case 0, 3, 4, 10, 11, 12, 13 'Reference, FOrce_CMDREF0, FORCE_Cmdref1
                     Dim val_cmd As Integer = CInt(Txb_CmdForce.Text)
@@ -149,7 +149,7 @@ Public Class Ctr_jog
             TimerRepeat.Interval = 250
             TimerRepeat.Enabled = True
             If sett = True Then JogDir = val
-            vCom.Cmd_ForceJog(True, 0, JogDir, Txb_CmdFrzTime.Text * 1000)
+            If IsNumeric(Txb_CmdFrzTime.Text) Then vCom.Cmd_ForceJog(True, 0, JogDir, Txb_CmdFrzTime.Text * 1000)
             ' Yellow means jog is active at rest. Orange means it is moving.
             If JogDir = 0 Then Me.BackColor = Color.Yellow
             If JogDir <> 0 Then Me.BackColor = Color.Orange

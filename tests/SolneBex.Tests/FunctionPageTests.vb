@@ -60,7 +60,7 @@ Public Class FunctionPageTests
     End Sub
 
     <Fact>
-    Public Sub PositionJog_WithLettersInItsBox_ForcesNothingAndStillReleases()
+    Public Sub Jog_WithLettersInItsBoxes_ForcesNothingAndStillReleases()
         Using board As New BoardStandIn("OBE10_FW_v40.01.00")
             Dim log As String = EdmMPageTests.OwnThread(
                 Function()
@@ -76,6 +76,10 @@ Public Class FunctionPageTests
                         GetType(Button).GetMethod("OnClick", nonPublic).Invoke(Find(Of Button)(jog, "Button_Cmd_ForceRef"), {EventArgs.Empty})
                         GetType(Control).GetMethod("OnMouseDown", nonPublic).Invoke(Find(Of Button)(jog, "Btn_Plus"), {New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)})
                         Find(Of CheckBox)(jog, "Chb_Jog_Pos").Checked = False
+                        ' Nor does the velocity jog with letters in the time box.
+                        Find(Of TextBox)(jog, "Txb_CmdFrzTime").Text = "x"
+                        Find(Of CheckBox)(jog, "Chb_Jog_Vel").Checked = True
+                        Find(Of CheckBox)(jog, "Chb_Jog_Vel").Checked = False
                         Return board.Log
                     End Using
                 End Function)
