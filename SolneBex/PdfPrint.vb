@@ -299,7 +299,8 @@ Public Class PdfPrint
         Dim bodyWidth As Double = marginRight - marginLeft
         Dim row_Y As Double = marginTop
         ' Each pass either draws one row or, when it does not fit, finishes the current page and
-        ' retries the same row on a new page. A row is never split across pages.
+        ' retries the same row on a new page. A row is never split across pages: one taller than
+        ' the body is drawn at the top of its own page.
         Do
             If advancePage Then
                 pdfPage = pdfDoc.AddPage
@@ -341,7 +342,7 @@ Public Class PdfPrint
             advancePage = False
             ' Body
             Dim state As XGraphicsState = xGraph.Save()
-            If row_Y + MmToPt(DocBodyPrint.Item(rowID).Height) > marginBottom Then
+            If row_Y + MmToPt(DocBodyPrint.Item(rowID).Height) > marginBottom And row_Y > marginTop Then
                 row_Y = marginTop
                 xGraph.Restore(state)
                 advancePage = True

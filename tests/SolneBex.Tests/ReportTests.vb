@@ -83,6 +83,18 @@ Public Class ReportTests
     End Sub
 
     <Fact>
+    Public Sub PdfReport_ARowTallerThanThePage_StandsOnAPageOfItsOwn()
+        ' 100 choices give 100 value lines, more than the 262 mm body holds.
+        Dim choices As String = String.Join(",", Enumerable.Range(0, 100).Select(Function(i) "Choice" & i))
+
+        Dim pages As String() = Report({Row("Gain", 0, en_CfgVarType.FRM_VAR_TP_UINT, "%;x", 1234), Row("Mode", 1, en_CfgVarType.FRM_VAR_TP_SEL_UCHAR, choices, 0)}, False)
+
+        Assert.Equal(2, pages.Length)
+        Assert.Contains("|Nome = Mode|", pages(1))
+        Assert.Contains("|99 = Choice99|", pages(1))
+    End Sub
+
+    <Fact>
     Public Sub PdfReport_WithNoRowToPrint_Throws()
         Dim set1 As New ClsStoreSet
         set1.Param.ParmList = {Row("Hidden", 0, en_CfgVarType.FRM_VAR_TP_INT, "", 5, False)}
