@@ -708,10 +708,10 @@ Public Class CtrlParam_TpLinFnct
 
     Private Sub Txb_limitMax_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles Txb_limitMax.Leave
         Me.Txb_ModifyValue(sender, Me.Limit_max_check, Me.Limit_max, MIN_LIMIT_MAX, MAX_LIMIT_MAX)
-        Me.DrawCurveReferences()
         Me.DrawGuideLines()
-        Me.Calc_poli()
         Me.DrawReferenceLines()
+        Me.Calc_poli()
+        Me.DrawCurveReferences()
         Me.UpdateValuesLines()
     End Sub
 
@@ -784,10 +784,10 @@ Public Class CtrlParam_TpLinFnct
             Return
         End If
         ' Converts the reference percent to drive units, so 50 gives 12000; the sample is scaled
-        ' back by /240. Thread.Sleep blocks the UI for 2 s between forcing and sampling. isForceOn
-        ' is not set here.
+        ' back by /240. Thread.Sleep blocks the UI for 2 s between forcing and sampling. ForceOn
+        ' sets isForceOn, so closing the editor releases the reference.
         valVar = CSng(CDbl(Me.Txb_reference.Text) * 24000 / 100)
-        FrmMain.Instance.CrlMonitor.SetReference(True, 0, CLng(valVar))
+        Me.ForceOn(valVar)
         System.Threading.Thread.Sleep(2000)
         Me.Cht_Curve.Series.Item(Me.objectToMove.foundedObject).Points(Me.objectToMove.pointIndex).YValues(0) = Convert.ToDouble(CrlMonitorElm_Y.GetSample()) / 240.0
         Me.Txb_readedVal.Text = FormatNumber(Me.Cht_Curve.Series.Item(Me.objectToMove.foundedObject).Points(Me.objectToMove.pointIndex).YValues(0).ToString, 2)

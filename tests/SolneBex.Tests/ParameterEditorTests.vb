@@ -79,6 +79,24 @@ Public Class ParameterEditorTests
             ' both sides, after Active and Type.
             MonitorTests.Child(Of Windows.Forms.ComboBox)(editor, "Cbx_plynomial").SelectedIndex = 1
             Assert.Contains("0x0064 [12 00 0E 02 01 00 07 00 FF 7F 00 00 00 00 00 00 00 00 00 00 01 00 01 00 01 00 F9 FF FF 7F", board.Log)
+
+            ' A new maximum limit refits the curve through the new reference points, so the fitted
+            ' positive side (series 6) ends at the limit.
+            Dim chart = MonitorTests.Child(Of Windows.Forms.DataVisualization.Charting.Chart)(editor, "Cht_Curve")
+            Dim limitMax = MonitorTests.Child(Of Windows.Forms.TextBox)(editor, "Txb_limitMax")
+            limitMax.Text = "16000"
+            GetType(Windows.Forms.Control).GetMethod("OnKeyUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(limitMax, {New Windows.Forms.KeyEventArgs(Windows.Forms.Keys.Enter)})
+            Assert.InRange(chart.Series(6).Points.Last().YValues(0), 15900, 16100)
+
+            ' A single read at a chosen point forces its reference, which closing the editor
+            ' (ForceOff, as CrlParam's dialog does) releases.
+            Dim area = chart.ChartAreas(0), point = chart.Series(4).Points(5)
+            Dim click As New Windows.Forms.MouseEventArgs(Windows.Forms.MouseButtons.Left, 1, CInt(area.AxisX.ValueToPixelPosition(point.XValue)), CInt(area.AxisY.ValueToPixelPosition(point.YValues(0))), 0)
+            GetType(CtrlParam_TpLinFnct).GetMethod("Cht_curve_MouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(editor, {chart, click})
+            MonitorTests.Child(Of Windows.Forms.TextBox)(MonitorTests.Child(Of CrlMonitorElm)(editor, "CrlMonitorElm_Y"), "Txb_Mon").Text = "0"
+            MonitorTests.Handler(editor, "Btn_ReadSingle_Click")
+            editor.ForceOff()
+            Assert.Contains("0x0049 [02 00 00 00 00 00 00 00 00 00 00 00 00 00 00 00 FF FF FF FF]", board.Log)
             com.ComManager.Disconnect()
         End Using
     End Sub
