@@ -210,6 +210,8 @@ Partial Public Class clsTCPservice
     Private Sub HandleClientComm()
         Dim clientConn As TcpClient = client
         clientTaken.Set()
+        ' Commands read and write numbers as the program's window thread does.
+        Thread.CurrentThread.CurrentCulture = Globalization.CultureInfo.InvariantCulture
         Dim clientStream As NetworkStream = clientConn.GetStream()
         Dim message As [Byte]() = New [Byte](4095) {}
         Dim bytesRead As Integer
