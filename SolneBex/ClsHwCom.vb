@@ -564,9 +564,9 @@ Public Class ClsHwCom
                     VersFwHwCal = en_FWHWCalibrationGroup.OBE10
                 Case "OBE5_FW", "OBE5"
                     VersFwHwCal = en_FWHWCalibrationGroup.OBE5
-                Case "OBE4_FW", "OBE4C_FW", "OBE4CO_FW"
+                Case "OBE4_FW", "OBE4C_FW", "OBE4CO_FW", "OBE4", "OBE4C", "OBE4CO"
                     VersFwHwCal = en_FWHWCalibrationGroup.OBE4
-                Case "EDM_FW", "EDMM_FW", "EDMMI_FW", "EDMJ_FW", "EDMJI_FW"
+                Case "EDM_FW", "EDMM_FW", "EDMMI_FW", "EDMJ_FW", "EDMJI_FW", "EDM", "EDMM", "EDMMI", "EDMJ", "EDMJI"
                     VersFwHwCal = en_FWHWCalibrationGroup.EDM
                 Case "OBE50_FW", "OBE50P_FW", "OBE50S_FW", "OBE50_P", "OBE50_ST"
                     VersFwHwCal = en_FWHWCalibrationGroup.OBE50
@@ -2006,7 +2006,7 @@ Public Class ClsHwCom
                 ' This send mode not use transmit flow control 8 bit bidirectional
 
                 resWriteBuf = TaskEx.Run(Of ComResult(Of LINFrame))(Function() Me.ComManager.SendAndReceiveLINMessage(TxBuf.Take(TxLen).ToArray(), TimeSpan.FromMilliseconds(timeout)).Result).Result
-                resReadBuf = ComResult(Of Byte()).FromResult(resWriteBuf.Result.GetBytes())
+                resReadBuf = If(resWriteBuf.Successful, ComResult(Of Byte()).FromResult(resWriteBuf.Result.GetBytes()), ComResult(Of Byte()).FromError(resWriteBuf))
 
             Case en_TxRxMode.RX_NO_PROTO_FIXLEN
                 ' Simple byte stream receiver

@@ -185,11 +185,10 @@ Public Class ClsServerConnection
 
 
         Catch e As Exception
-
+            ReceivedData = Nothing
         End Try
 
-        ' After a failure this returns the reply kept from an earlier call, or Nothing if there
-        ' was none.
+        ' After a failure this returns Nothing, not the reply kept from an earlier call.
         Return ReceivedData
     End Function
 

@@ -149,14 +149,14 @@ Public Class Ctr_jog
             TimerRepeat.Interval = 250
             TimerRepeat.Enabled = True
             If sett = True Then JogDir = val
-            If IsNumeric(Txb_CmdFrzTime.Text) Then vCom.Cmd_ForceJog(True, 0, JogDir, Txb_CmdFrzTime.Text * 1000)
+            If IsNumeric(Txb_CmdFrzTime.Text) And IsNothing(vCom) = False Then vCom.Cmd_ForceJog(True, 0, JogDir, Txb_CmdFrzTime.Text * 1000)
             ' Yellow means jog is active at rest. Orange means it is moving.
             If JogDir = 0 Then Me.BackColor = Color.Yellow
             If JogDir <> 0 Then Me.BackColor = Color.Orange
         Else
             Me.BackColor = System.Windows.Forms.Control.DefaultBackColor
             TimerRepeat.Enabled = False
-            vCom.Cmd_ForceJog(False, 0, 0, 0)
+            If IsNothing(vCom) = False Then vCom.Cmd_ForceJog(False, 0, 0, 0)
         End If
 
     End Sub
